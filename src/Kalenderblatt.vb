@@ -35,7 +35,7 @@ Partial Public Class Kalenderblatt
     End Sub
 #End Region
 
-    Public Async Sub Form1_Shown(sender As Object, e As EventArgs)
+    Public Async Sub Form1_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         ' The pause only happens on the first start after a restart, before the instance check;
         ' the flag is cleared and saved at once.
         If My.Settings.Restart = True Then

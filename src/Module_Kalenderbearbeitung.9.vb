@@ -10,7 +10,7 @@ Imports Vadavo.NEscPos
 Imports FastColoredTextBoxNS
 Imports System.Drawing.Printing
 
-Module Module_Kalenderbearbeitung
+Partial Module Module_Kalenderbearbeitung
     ''' <summary>
     ''' Swaps T and N between two booked slots. Index 0 of every array is the marked appointment and
     ''' index 1 the target, so each array needs at least two elements. Returns True only when both

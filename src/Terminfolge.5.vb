@@ -163,7 +163,7 @@ Partial Public Class Terminfolge
         ElseIf NumericUpDown_TD.Value > vRezeptDauer AndAlso vRezeptDauer > 0 Then
             NumericUpDown_TD.ForeColor = Color.Green
         Else
-            NumericUpDown_TD.ForeColor = Terminplan.DefaultForeColor
+            NumericUpDown_TD.ForeColor = Terminfolge.DefaultForeColor
         End If
     End Sub
 #End Region

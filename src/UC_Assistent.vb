@@ -100,6 +100,7 @@ Public Class UC_Assistent
                 '###########################################################################################################################
                 Dim tempOBJECT(5) As String
                 Dim Mdauer(1) As Integer
+                Dim temptime(1) As Integer
 
                 Dim MyConnection0 = newSQLconnection()
                 Dim MyCommand0 = newSQLcommand()

@@ -47,7 +47,7 @@ Partial Public Class UC_BehandlerTag
             ' generell Fehlerzeile neu erstellen und auch in der Datenbank wenn wird immer Anfahrsblock gezogen --> Teilweises Reinschreiben
             ' --------------------------------------------------------------------------------------
 
-            For n = 1 To vDragBlock.Length \ 5 - 1
+            For n As Integer = 1 To vDragBlock.Length \ 5 - 1
 
                 ' vDragBlock has 5 columns, so Length \ 5 is its row count, and row 0 is not a
                 ' block row. Example: 4 rows give 20 \ 5 - 1 = 3, so n runs from 1 to 3. Rows with
@@ -147,7 +147,7 @@ Partial Public Class UC_BehandlerTag
             ' generell Fehlerzeile neu erstellen und auch in der Datenbank wenn wird immer Anfahrsblock gezogen --> Teilweises Reinschreiben
             ' --------------------------------------------------------------------------------------
 
-            For n = 1 To vDragBlock.Length \ 5 - 1
+            For n As Integer = 1 To vDragBlock.Length \ 5 - 1
 
                 If Not vDragBlock(n, 0) Is Nothing Then
 
@@ -224,7 +224,7 @@ Partial Public Class UC_BehandlerTag
             ' generell Fehlerzeile neu erstellen und auch in der Datenbank wenn wird immer Anfahrsblock gezogen --> Teilweises Reinschreiben
             ' --------------------------------------------------------------------------------------
 
-            For n = 1 To vDragBlock.Length \ 5 - 1
+            For n As Integer = 1 To vDragBlock.Length \ 5 - 1
 
                 If Not vDragBlock(n, 0) Is Nothing Then
 

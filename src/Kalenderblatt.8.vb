@@ -1,0 +1,100 @@
+Option Compare Text
+
+Partial Public Class Kalenderblatt
+    Inherits System.Windows.Forms.Form
+
+    ''' <summary>
+    ''' Returns the grid control (UC_BehandlerTag) of the marked appointment, with the marked row
+    ''' selected and vRowDGV set, the way TerminEinfügenToolStripMenuItem_Click prepares the paste.
+    ''' Nothing when no appointment is marked.
+    ''' </summary>
+    Private Function MarkierteTerminspalte() As Object
+        If markierterTermin(0) = -1 OrElse markierterTermin(1) = -1 Then Return Nothing
+
+        Dim Controls() As Object = {UC_KalenderTag1, UC_KalenderTag2, UC_KalenderTag3, UC_KalenderTag4, UC_KalenderTag5, UC_KalenderTag6, UC_KalenderTag7}
+        Dim CDataGridView() As Object = {Controls(markierterTermin(0)).UC_BehandlerTag1, Controls(markierterTermin(0)).UC_BehandlerTag2, Controls(markierterTermin(0)).UC_BehandlerTag3, Controls(markierterTermin(0)).UC_BehandlerTag4, Controls(markierterTermin(0)).UC_BehandlerTag5, Controls(markierterTermin(0)).UC_BehandlerTag6, Controls(markierterTermin(0)).UC_BehandlerTag7}
+
+        Dim vSpalte As Object = CDataGridView(markierterTermin(1))
+        If markierterTermin(2) > -1 AndAlso markierterTermin(2) < vSpalte.DataGridView1.Rows.Count Then
+            vSpalte.DataGridView1.Rows(markierterTermin(2)).Selected = True
+            vSpalte.vRowDGV = markierterTermin(2)
+        End If
+        Return vSpalte
+    End Function
+
+    Private Sub TerminKopierenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TerminKopierenToolStripMenuItem.Click
+        Try
+            Dim vSpalte As Object = MarkierteTerminspalte()
+            If vSpalte IsNot Nothing Then vSpalte.ContextMenu_TerminKopieren.PerformClick()
+        Catch ex As Exception
+            ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    Private Sub TerminVerschiebenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TerminVerschiebenToolStripMenuItem.Click
+        Try
+            Dim vSpalte As Object = MarkierteTerminspalte()
+            If vSpalte IsNot Nothing Then vSpalte.ContextMenu_TerminVerschieben.PerformClick()
+        Catch ex As Exception
+            ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    Private Sub AbbrechenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AbbrechenToolStripMenuItem.Click
+        Try
+            Dim vSpalte As Object = MarkierteTerminspalte()
+            If vSpalte IsNot Nothing Then vSpalte.ContextMenu2_Abbrechen.PerformClick()
+        Catch ex As Exception
+            ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    Private Sub BehandlertagLöschenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BehandlertagLöschenToolStripMenuItem.Click
+        Try
+            Dim vSpalte As Object = MarkierteTerminspalte()
+            If vSpalte IsNot Nothing Then vSpalte.GesamtenTagLöschenWirdFreizeitToolStripMenuItem.PerformClick()
+        Catch ex As Exception
+            ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    Private Sub TerminOKdialogToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TerminOKdialogToolStripMenuItem.Click
+        Try
+            Dim vSpalte As Object = MarkierteTerminspalte()
+            If vSpalte IsNot Nothing Then vSpalte.ToolStripMenuItem_BehandeltDialog.PerformClick()
+        Catch ex As Exception
+            ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    Private Sub TerminOKdirektToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TerminOKdirektToolStripMenuItem.Click
+        Try
+            Dim vSpalte As Object = MarkierteTerminspalte()
+            If vSpalte IsNot Nothing Then vSpalte.ToolStripMenuItem_BehandlungDirekt.PerformClick()
+        Catch ex As Exception
+            ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' Shows or hides the menu bar. The hidden shortcuts keep working while it is hidden, so the
+    ''' same shortcut brings it back.
+    ''' </summary>
+    Private Sub MenüEinAusToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MenüEinAusToolStripMenuItem.Click
+        MenuStrip1.Visible = Not MenuStrip1.Visible
+        MenüEinAusToolStripMenuItem.Checked = MenuStrip1.Visible
+        vTastensperre = True
+    End Sub
+
+    ''' <summary>
+    ''' Opens the editor of the group templates, as the button of Form_Gruppenauswahl does.
+    ''' </summary>
+    Private Sub GruppentermineDefinierenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GruppentermineDefinierenToolStripMenuItem.Click
+        Try
+            Form_GruppenbehandlungenDefinieren.ShowDialog()
+        Catch ex As Exception
+            ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        End Try
+    End Sub
+
+End Class

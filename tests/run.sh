@@ -1,0 +1,23 @@
+#!/bin/bash
+# Builds the program and its tests, brings up the stand-ins (stubs/env.sh) and runs the xunit
+# tests under Mono inside Xvfb. Ends with the line "N passed, N failed".
+set -u
+cd "$(dirname "$0")/.."
+export MONO_IOMAP=all
+dotnet build tests/Wochenplan.Tests.vbproj -nologo -v q -clp:ErrorsOnly || exit 1
+bash stubs/env.sh start >/dev/null || { echo "stand-ins did not start"; exit 1; }
+RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net4*/xunit.console.exe | tail -1)
+OUT=tests/bin/Debug/net48
+rm -f "$OUT/ergebnis.xml"
+xvfb-run -a -s "-screen 0 1600x1000x24" mono "$RUNNER" "$OUT/Wochenplan.Tests.dll" -noshadow -parallel none -xml "$OUT/ergebnis.xml" "$@"
+rc=$?
+if [ -f "$OUT/ergebnis.xml" ]; then
+    python3 - "$OUT/ergebnis.xml" <<'PY'
+import sys, xml.etree.ElementTree as ET
+a = ET.parse(sys.argv[1]).getroot().find('assembly')
+print(f"{int(a.get('passed'))} passed, {int(a.get('failed')) + int(a.get('errors', 0))} failed")
+PY
+else
+    echo "0 passed, 1 failed"; rc=1
+fi
+exit $rc
