@@ -16,7 +16,12 @@ Public Class Form_DatumInput
         End Set
     End Property
 
-    Private Sub Form_DatumInput_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    ''' <summary>
+    ''' The default instance is shown again with a new Termin, so the picker is set each time the
+    ''' window becomes visible.
+    ''' </summary>
+    Private Sub Form_DatumInput_VisibleChanged(sender As Object, e As EventArgs) Handles MyBase.VisibleChanged
+        If Not Me.Visible Then Exit Sub
         ' A date the picker cannot show (e.g. an unset Date before 1753) opens on today.
         If pTermin < DateTimePicker1.MinDate Or pTermin > DateTimePicker1.MaxDate Then
             DateTimePicker1.Value = Today

@@ -48,6 +48,7 @@ Partial Public Class Kalenderblatt
         ' one.
         If AppPrevInstance(False, Not My.Application.CommandLineArgs.Contains("-multistart"), My.Application.CommandLineArgs.Contains("-multistart")) Then
             Application.Exit()
+            Exit Sub
         End If
 
         InitLogging()

@@ -43,7 +43,7 @@ Partial Module Module_Kalenderbearbeitung
             If Form_WAZuebertragen.DataGridView1.Rows(pCheckOK(1, i - 1)).Cells(d).Value Then
                 'hier das SQL-Statement zusammenbauen und ausführen
                 'Es muss lediglich die ID auf Gruppentermine gesetzt werden und für jeden Zeitraum der Verweis auf den Text und die Zeitschnittmenge
-                If dbLock(Behandler(a(Val(pCheckOK(1, i - 1)))), pCheckOK(0, i - 1), -1) Then
+                If dbLock(a(Val(pCheckOK(1, i - 1))), Convert.ToDateTime(pCheckOK(0, i - 1)).ToString("dd.MM.yyyy"), -1) Then
                     k = "UPDATE flexkc SET "
                     ' Templates hold 45 slots. The calendar row has 60, so T46 to T60 are left
                     ' unchanged.
@@ -116,7 +116,7 @@ Partial Module Module_Kalenderbearbeitung
                 Form_Progressbar.ProgressBar_Gesamtstatus.PerformStep()
                 d = DatumToIndexTag(Convert.ToDateTime(pCheck(0, m)), 0)
                 'prüfen ob vorhanden
-                If dbLock(Behandler(a(Val(pCheck(1, m)))), pCheck(0, m), -1) Then
+                If dbLock(a(Val(pCheck(1, m))), Convert.ToDateTime(pCheck(0, m)).ToString("dd.MM.yyyy"), -1) Then
                     For z = 1 To BelegteTermineWAZ(d, a(Val(pCheck(1, m))))
                         ' A slot is booked only when its two-digit number is absent from the slot
                         ' string. For "0307", slots 3 and 7 go to the report instead.

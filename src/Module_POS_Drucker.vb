@@ -6,7 +6,6 @@ Imports System.IO.Ports
 
 Imports Vadavo.NEscPos
 Imports MessagingToolkit.QRCode.Codec
-Imports System.Windows
 
 Module Module_POS_Drucker
     ''' <summary>
@@ -27,6 +26,48 @@ Module Module_POS_Drucker
     Friend vAlign As New StringFormat
 
     Public Sub Testdruck()
+        ' Prints a short slip through the configured connection: title, connection settings and
+        ' one ruler line each for the normal and the compressed characters per line.
+        Try
+            Dim vArray() As Object = ESCPOSconect()
+            If vArray(1) Is Nothing Then Exit Sub
+            Dim vPrinter As Printer = CType(vArray(1), Printer)
+            Dim vZeichen As Integer = 48
+            Dim vZeichenKomprimiert As Integer = 64
+            If My.Settings.ESCPOS.Count > 7 Then
+                vZeichen = Val(My.Settings.ESCPOS.Item(6))
+                vZeichenKomprimiert = Val(My.Settings.ESCPOS.Item(7))
+            End If
+            If vZeichen < 20 Then vZeichen = 48
+            If vZeichenKomprimiert < 20 Then vZeichenKomprimiert = 64
+            Dim vVerbindung As String
+            If My.Settings.ESCPOS(0) = "1" Then
+                vVerbindung = "Netzwerk " & My.Settings.ESCPOS(1) & ":" & My.Settings.ESCPOS(2)
+            Else
+                vVerbindung = "Seriell " & My.Settings.ESCPOS(3) & " " & My.Settings.ESCPOS(4) & " Baud"
+            End If
+            escpos_RESET(False, vPrinter, "[RESET]")
+            escpos_AUSRICHTUNG(False, vPrinter, "[AUSRICHTUNG]1")
+            escpos_FONT(False, vPrinter, "[FONT]56")
+            escpos_TEXT(False, vPrinter, "[TEXT]1,Testdruck")
+            escpos_FONT(False, vPrinter, "[FONT]0")
+            escpos_AUSRICHTUNG(False, vPrinter, "[AUSRICHTUNG]0")
+            escpos_TEXT(False, vPrinter, "[TEXT]1," & My.Application.Info.ProductName & " " & Now.ToString("dd.MM.yyyy HH:mm"))
+            escpos_TEXT(False, vPrinter, "[TEXT]1," & vVerbindung)
+            escpos_TEXT(False, vPrinter, "[TEXT]1," & vZeichen.ToString & " Zeichen je Zeile:")
+            escpos_TEXT(False, vPrinter, "[TEXT]1," & Left(String.Concat(Enumerable.Repeat("1234567890", vZeichen \ 10 + 1)), vZeichen))
+            escpos_FONT(False, vPrinter, "[FONT]1")
+            escpos_TEXT(False, vPrinter, "[TEXT]1," & vZeichenKomprimiert.ToString & " Zeichen je Zeile (komprimiert):")
+            escpos_TEXT(False, vPrinter, "[TEXT]1," & Left(String.Concat(Enumerable.Repeat("1234567890", vZeichenKomprimiert \ 10 + 1)), vZeichenKomprimiert))
+            escpos_FONT(False, vPrinter, "[FONT]0")
+            escpos_FEED(False, vPrinter, "[FEED]")
+            escpos_CUT(False, vPrinter, "[CUT]")
+            ' As in escposGenerieren: the printer is disposed before its connector.
+            vPrinter.Dispose()
+            vArray(0).dispose()
+        Catch ex As Exception
+            ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Hand)
+        End Try
     End Sub
 
     Private Function Druck_QR(pText As String, pModus As Boolean, pSize As Byte, pErrorLevel As Byte)
@@ -465,7 +506,7 @@ Module Module_POS_Drucker
                 Dim vVorlagezeilen() As String = Split(My.Computer.FileSystem.ReadAllText(vPfadVorlagen + vMandant + "\" + vTerminvorlage_ESCPOS(1, 0)), vbCrLf)
                 ' The number after [PRAXIS] is a 1-based line number in the practice template
                 ' file.
-                If vVorlagezeilen.Length < Val(vBefehlStringsplit) - 1 Then Return "Syntaxfehler"
+                If vVorlagezeilen.Length < Val(vBefehlStringsplit) Then Return "Syntaxfehler"
 
                 If pVorschau Then
                     ' pStringOnly returns the raw line without preview rendering.

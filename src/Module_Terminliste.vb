@@ -211,7 +211,7 @@ Module Module_Terminliste
             belegtetermine = BelegteTermineWAZ
         Else
             Kalenderdaten = Kalender
-            belegtetermine = BelegteTermine
+            belegtetermine = Module_Allgemein.BelegteTermine
         End If
 
         Dim PayloadFrei As Boolean = False

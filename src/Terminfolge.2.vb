@@ -351,7 +351,7 @@ Partial Public Class Terminfolge
 
     End Sub
 
-    Private Sub CheckBox_Anfahrt_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox_Anfahrt_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox_Anfahrt.CheckedChanged
         Try
             If markierterTermin(0) > -1 And markierterTermin(1) > -1 And markierterTermin(2) > -1 Then
                 Call Terminfolge_Vorschlagslisten_initialisieren()
@@ -361,7 +361,7 @@ Partial Public Class Terminfolge
         End Try
     End Sub
 
-    Private Sub CheckBox_Abfahrt_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CheckBox_Abfahrt_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckBox_Abfahrt.CheckedChanged
         Try
             If markierterTermin(0) > -1 And markierterTermin(1) > -1 And markierterTermin(2) > -1 Then
                 Call Terminfolge_Vorschlagslisten_initialisieren()

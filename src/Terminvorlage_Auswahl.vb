@@ -84,7 +84,7 @@ Public Class Terminvorlage_Auswahl
                 If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
                     ' Only files directly in the template folder are accepted, because just the
                     ' bare file name is stored.
-                    If OpenFileDialog1.InitialDirectory & "\" & OpenFileDialog1.SafeFileName = OpenFileDialog1.FileName Then
+                    If IO.Path.Combine(OpenFileDialog1.InitialDirectory, OpenFileDialog1.SafeFileName) = OpenFileDialog1.FileName Then
                         DataGridView1.Rows.Item(e.RowIndex).Cells(1).Value = OpenFileDialog1.SafeFileName
                         ' Picking a file on the placeholder row turns it into a real entry and
                         ' adds a new placeholder.

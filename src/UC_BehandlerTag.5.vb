@@ -59,7 +59,7 @@ Partial Public Class UC_BehandlerTag
                 vreihenfolge(i) = 10000 + i
             Next
 
-            For t = 2 To vDropInfo.Length - 1
+            For t As Integer = 2 To vDropInfo.Length - 1
                 vStatus = TerminStatusErmitteln(Convert.ToInt16(vDropInfo(0)), Convert.ToInt16(vDropInfo(1)), Convert.ToInt16(vDropInfo(t)))
                 vreihenfolge(t - 2) = Val(vDropInfo(t))
                 vinhalt(t - 2, 0) = vDropInfo(t)
@@ -77,7 +77,7 @@ Partial Public Class UC_BehandlerTag
             Array.Sort(vreihenfolge)
 
             'Umsortierung Start
-            For t = 0 To vreihenfolge.Length - 1
+            For t As Integer = 0 To vreihenfolge.Length - 1
                 ' IndexOf returns the first match, so duplicate slot numbers in pDrop write to the
                 ' same sorted row and leave another row of vinhaltsort empty.
                 vSpalte = Array.IndexOf(vreihenfolge, Convert.ToInt16(vinhalt(t, 0)))
@@ -89,7 +89,7 @@ Partial Public Class UC_BehandlerTag
                 End If
             Next
 
-            For t = 0 To vreihenfolge.Length - 1
+            For t As Integer = 0 To vreihenfolge.Length - 1
                 For i = 0 To 5
                     vinhalt(t, i) = vinhaltsort(t, i)
                 Next
@@ -240,7 +240,7 @@ Partial Public Class UC_BehandlerTag
             ' below 900.
             Array.Sort(vreihenfolge) 'Sortieren
 
-            For t = 0 To vreihenfolge.Length - 1
+            For t As Integer = 0 To vreihenfolge.Length - 1
                 vSpalte = Array.IndexOf(vreihenfolge, Convert.ToInt16(vinhalt(t, 0)))
 
                 If Not vSpalte = -1 Then
@@ -251,7 +251,7 @@ Partial Public Class UC_BehandlerTag
             Next
 
             'Umsortierung 
-            For t = 0 To vreihenfolge.Length - 1
+            For t As Integer = 0 To vreihenfolge.Length - 1
                 For i = 0 To 5
                     vinhalt(t, i) = vinhaltsort(t, i)
                 Next

@@ -36,9 +36,12 @@ Public Class UserControl5_Zeitachse
         ' With Pixel_je_Stunde 40 the grid is 680, 640 or 600 pixels high for 17, 16 or 15 visible
         ' rows.
         If vTagesbeginn(0) = True Then
+            DataGridView1.Rows(0).Visible = True
+            DataGridView1.Rows(1).Visible = True
             DataGridView1.Height = Val(My.Settings.Pixel_je_Stunde) * 17
         Else
             If vTagesbeginn(1) = True Then
+                DataGridView1.Rows(1).Visible = True
                 DataGridView1.Rows(0).Visible = False
                 DataGridView1.Height = Val(My.Settings.Pixel_je_Stunde) * 16
             Else

@@ -9,7 +9,7 @@ bash stubs/env.sh start >/dev/null || { echo "stand-ins did not start"; exit 1; 
 RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net4*/xunit.console.exe | tail -1)
 OUT=tests/bin/Debug/net48
 rm -f "$OUT/ergebnis.xml"
-xvfb-run -a -s "-screen 0 1600x1000x24" mono "$RUNNER" "$OUT/Wochenplan.Tests.dll" -noshadow -parallel none -xml "$OUT/ergebnis.xml" "$@"
+xvfb-run -a -s "-screen 0 1920x1080x24" mono "$RUNNER" "$OUT/Wochenplan.Tests.dll" -noshadow -parallel none -xml "$OUT/ergebnis.xml" "$@"
 rc=$?
 if [ -f "$OUT/ergebnis.xml" ]; then
     python3 - "$OUT/ergebnis.xml" <<'PY'

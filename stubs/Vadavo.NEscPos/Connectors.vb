@@ -1,5 +1,6 @@
 ' Stand-in for the ESC/POS library Vadavo.NEscPos: the two printer links of src/Module_POS_Drucker.vb
 ' (ESCPOSconect): raw TCP to a network printer and a serial port (System.IO.Ports.SerialPort, 8N1).
+Imports System.IO
 Imports System.IO.Ports
 Imports System.Net.Sockets
 
@@ -53,20 +54,36 @@ Namespace Global.Vadavo.NEscPos.Connectors
         Implements IPrinterConnector
 
         Private mPort As SerialPort
+        Private mDevice As FileStream
 
         ''' <summary>Opens the port at once; a missing port throws here.</summary>
         Public Sub New(portName As String, baudRate As Integer)
             mPort = New SerialPort(portName, baudRate, Parity.None, 8, StopBits.One)
             mPort.Handshake = Handshake.None
-            mPort.Open()
+            Try
+                mPort.Open()
+            Catch ex As IOException When File.Exists(portName)
+                ' A terminal device without modem control lines (a pseudo terminal) refuses the
+                ' DTR/RTS setting that Mono's SerialPort makes on opening; such a device has no
+                ' line settings to apply, so the bytes are written to the device directly.
+                mPort.Dispose()
+                mPort = Nothing
+                mDevice = New FileStream(portName, FileMode.Open, FileAccess.Write, FileShare.ReadWrite)
+            End Try
         End Sub
 
         Public Sub Write(data As Byte()) Implements IPrinterConnector.Write
-            If mPort Is Nothing Then Throw New ObjectDisposedException(NameOf(SerialPortConnector))
-            mPort.Write(data, 0, data.Length)
+            If mPort IsNot Nothing Then
+                mPort.Write(data, 0, data.Length)
+            ElseIf mDevice IsNot Nothing Then
+                mDevice.Write(data, 0, data.Length)
+            Else
+                Throw New ObjectDisposedException(NameOf(SerialPortConnector))
+            End If
         End Sub
 
         Public Sub Flush() Implements IPrinterConnector.Flush
+            If mDevice IsNot Nothing Then mDevice.Flush()
             If mPort Is Nothing Then Return
             ' Waits until the output buffer is empty.
             Do While mPort.BytesToWrite > 0
@@ -76,11 +93,16 @@ Namespace Global.Vadavo.NEscPos.Connectors
 
         ''' <summary>Sends what is left and closes the port; a second call does nothing.</summary>
         Public Sub Dispose() Implements IDisposable.Dispose
-            If mPort Is Nothing Then Return
             Flush()
-            mPort.Close()
-            mPort.Dispose()
-            mPort = Nothing
+            If mPort IsNot Nothing Then
+                mPort.Close()
+                mPort.Dispose()
+                mPort = Nothing
+            End If
+            If mDevice IsNot Nothing Then
+                mDevice.Close()
+                mDevice = Nothing
+            End If
         End Sub
     End Class
 

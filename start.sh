@@ -1,0 +1,38 @@
+#!/bin/bash
+# Starts Wochenplan with its stand-ins: builds it when needed, brings up stubs/env.sh (MariaDB with
+# the host's schema and data, the Thera-Pi folder, printer and host-socket listeners), points the
+# TP_Pfad setting at the stand-in folder and runs the program under Mono, on $DISPLAY or in an
+# Xvfb of its own. Arguments are handed to the program (e.g. -U:'name' or -multistart).
+set -eu
+cd "$(dirname "$0")"
+RUN="${RUN:-/tmp/wochenplan-run}"; export RUN
+EXE=src/bin/Debug/net48/Wochenplan.exe
+dotnet build src/Wochenplan.vbproj -nologo -v q -clp:ErrorsOnly
+bash stubs/env.sh start
+# Points the user setting TP_Pfad at the stand-in folder: Mono keeps user settings in
+# ~/.local/share/Wochenplan/Wochenplan.exe_Url_<sha1 of the exe's file URL>/user.config.
+python3 - "$(readlink -f "$EXE")" "$RUN/tp" <<'PY'
+import hashlib, os, re, sys
+exe, tp = sys.argv[1], sys.argv[2]
+d = os.path.expanduser('~/.local/share/Wochenplan/Wochenplan.exe_Url_' + hashlib.sha1(('file://' + exe).encode()).hexdigest())
+p = os.path.join(d, 'user.config')
+os.makedirs(d, exist_ok=True)
+s = open(p, encoding='utf-8').read() if os.path.exists(p) else ''
+if '<section name="Wochenplan.My.MySettings"' not in s:
+    s = ('<?xml version="1.0" encoding="utf-8"?>\n<configuration>\n  <configSections>\n'
+         '    <sectionGroup name="userSettings" type="System.Configuration.UserSettingsGroup, System, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089">\n'
+         '      <section name="Wochenplan.My.MySettings" type="System.Configuration.ClientSettingsSection, System, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089" requirePermission="false" />\n'
+         '    </sectionGroup>\n  </configSections>\n  <userSettings><Wochenplan.My.MySettings>\n</Wochenplan.My.MySettings></userSettings>\n</configuration>\n')
+entry = '  <setting name="TP_Pfad" serializeAs="String">\n    <value>%s</value>\n  </setting>\n' % tp
+if '<setting name="TP_Pfad"' in s:
+    s = re.sub(r'  <setting name="TP_Pfad".*?</setting>\n', lambda m: entry, s, flags=re.S)
+else:
+    s = s.replace('</Wochenplan.My.MySettings>', entry + '</Wochenplan.My.MySettings>', 1)
+open(p, 'w', encoding='utf-8').write(s)
+PY
+export MONO_IOMAP=all
+if [ -n "${DISPLAY:-}" ]; then
+    exec mono "$EXE" "$@"
+else
+    exec xvfb-run -a -s "-screen 0 1920x1080x24" mono "$EXE" "$@"
+fi

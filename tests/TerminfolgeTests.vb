@@ -1,0 +1,229 @@
+Imports System.Reflection
+Imports Wochenplan.My
+
+' Tests of issue 8 (appointment series window Terminfolge, appointment slip Terminliste). They run
+' the program's own code on the UI thread of TerminUi (TerminTests.vb) against the stand-ins of
+' stubs/env.sh: the seeded practice (therapist 01: Tuesdays free from 08:00 to 12:00 and 13:00 to
+' 17:00 in 30-minute slots; Mondays 08:30 "Mustermann, Max\1" / KG1001), the host folder with
+' its templates and the ESC/POS network printer on 127.0.0.1:WP_PRINTER_PORT.
+Public Class TerminfolgeTests
+
+    Private Shared ReadOnly vRun As String = If(Environment.GetEnvironmentVariable("RUN"), "/tmp/wochenplan-run")
+
+    ''' <summary>
+    ''' Shows the week of pDatum and marks the day and therapist 01 the way a click into the
+    ''' calendar does (day, column, grid row; Behandler(7) and Datum_Org of the edit panel).
+    ''' </summary>
+    Private Shared Async Function TagMarkieren(pDatum As Date) As Task(Of Integer)
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Await TerminUi.WocheAnzeigen(pDatum.AddDays(-DatumToIndexTag(pDatum, 0)))
+        Dim vSpalte As Integer = TerminUi.Spalte(1)
+        markierterTermin = {DatumToIndexTag(pDatum, 0), vSpalte, 1}
+        Behandler(7) = Behandler(vSpalte)
+        MyProject.Forms.Kalenderblatt.UserControl3_Editierfeld1.Datum_Org = pDatum.ToString("dd.MM.yyyy")
+        Return vSpalte
+    End Function
+
+    ' ---------------------------------------------------------------------------------------------
+    ' Jobs
+
+    <Fact>
+    Public Sub Terminfolge_schlaegtFreieZeitenDesMarkiertenTagesVor()
+        TerminUi.Ausfuehren(
+            Async Function()
+                Dim vDienstag As Date = TerminUi.Werktag(1, 1)
+                TerminUi.TagZuruecksetzen(vDienstag, 1)
+                Await TagMarkieren(vDienstag)
+                Dim vForm As Terminfolge = frm_Terminfolge
+                vForm.NumericUpDown_TD.Value = 30
+                vForm.Terminfolge_Vorschlagslisten_initialisieren()
+
+                Assert.Equal(5, vForm.DataGridView1.Columns.Count)
+                Assert.True(vForm.DataGridView1.Rows.Count > 0)
+                Dim vFrei As New List(Of String)
+                For Each vSlot As String In TerminUi.Tag(vDienstag, 1)
+                    Dim vTeile() As String = vSlot.Split("|"c)
+                    If vTeile(0) = "" AndAlso vTeile(1) = "" Then vFrei.Add(vTeile(2))
+                Next
+                ' Every proposed start lies in a free slot of the day and leaves room for 30 minutes.
+                For Each vZeile As DataGridViewRow In vForm.DataGridView1.Rows
+                    Dim vBeginn As String = CStr(vZeile.Cells(0).Value)
+                    Assert.Contains(vFrei, Function(s) s <= vBeginn AndAlso TimeSpan.Parse(vBeginn).Add(TimeSpan.FromMinutes(30)) <= TimeSpan.Parse("17:00"))
+                Next
+                Assert.Equal("08:00", CStr(vForm.DataGridView1.Rows(0).Cells(0).Value))
+                Assert.Equal(Matchcode(1), vForm.TerminStart_Behandler.Text)
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub Terminfolge_buchtVorgemerktenTerminInDenKalender()
+        TerminUi.Ausfuehren(
+            Async Function()
+                Dim vDienstag As Date = TerminUi.Werktag(1, 1)
+                TerminUi.TagZuruecksetzen(vDienstag, 1)
+                Await TagMarkieren(vDienstag)
+                Dim vForm As Terminfolge = frm_Terminfolge
+                vForm.ButtonListeLoeschen.PerformClick()
+                vForm.Editierpanel_T_Neu.Text = "Mustermann, Max\1"
+                vForm.Editierpanel_N_Neu.Text = "KG1001"
+                vForm.NumericUpDown_TD.Value = 30
+                vForm.Terminfolge_Vorschlagslisten_initialisieren()
+                ' Reserve the first proposal (its ">" button, column 1) as a click would.
+                GetType(Terminfolge).GetMethod("DataGridView1_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+                    Invoke(vForm, {vForm.DataGridView1, New DataGridViewCellEventArgs(1, 0)})
+                Assert.Equal(1, vForm.ListView1.Items.Count)
+                Assert.Equal("offen", vForm.ListView1.Items(0).SubItems(5).Text)
+
+                vForm.Button_Buchen.PerformClick()
+                Dim vEnde As Date = Now.AddSeconds(120)
+                While vForm.ListView1.Items(0).SubItems(5).Text = "offen" AndAlso Now < vEnde
+                    Await Task.Delay(100)
+                End While
+                Await Task.Delay(2500)
+                Assert.Equal("gebucht", vForm.ListView1.Items(0).SubItems(5).Text)
+                Assert.Contains("Mustermann, Max\1|KG1001|08:00|08:30", TerminUi.Tag(vDienstag, 1))
+                vForm.ButtonListeLoeschen.PerformClick()
+                TerminUi.TagZuruecksetzen(vDienstag, 1)
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub Terminzettel_zeigtMarkiertenTerminMitQRCode()
+        TerminUi.Ausfuehren(
+            Async Function()
+                Dim vMontag As Date = TerminUi.Werktag(1, 0)
+                TerminUi.TagZuruecksetzen(vMontag, 1)
+                Dim vSpalte As Integer = Await TagMarkieren(vMontag)
+                ' Grid row of slot 3 (index 2, 08:30 "Mustermann, Max\1").
+                Dim vZeile As Integer = 0
+                While KalenderIndexErmitteln(0, vSpalte, vZeile) < 2
+                    vZeile += 1
+                End While
+                markierterTermin(2) = vZeile
+                ' A print template with the QR code of each appointment's calendar entry.
+                Dim vVorlage As String = IO.Path.Combine(vRun, "tp", "vorlagen", vMandant, "test_qr.shtml")
+                IO.File.WriteAllText(vVorlage, "<html><body>[TERMINE]<p><!--DATUMxx--> <!--ZEITxx--> <!--STAMM04xx--></p><!--QRaxx-->[/TERMINE]</body></html>")
+                vTerminvorlage_Druck = New String(1, 1) {{"1", "QR"}, {vTerminvorlage_Druck(1, 0), "test_qr.shtml"}}
+
+                MyProject.Forms.Kalenderblatt.TerminzettelAnzeigenToolStripMenuItem.PerformClick()
+
+                Assert.Equal(1, TerminlisteCount)
+                Assert.Equal("Mustermann, Max\1", Terminlistenfeld(2, 1))
+                Assert.Equal("08:30", Terminlistenfeld(1, 1))
+                Dim vZettel As Terminliste = MyProject.Forms.Terminliste
+                Assert.True(vZettel.Visible)
+                Assert.Contains(vMontag.ToString("dd.MM.yyyy") & " 08:30 Mustermann", vZettel.vHTML)
+                Assert.Contains("<img src='data:image/png;base64,", vZettel.vHTML)
+                Assert.NotNull(vZettel.PictureBox_Vorschau.Image)
+                ' The QR code holds the appointment's VEVENT: at 4 pixels per module and the
+                ' 4-module quiet zone a version-1 code is already 116 pixels wide.
+                Using vQR As Bitmap = vZettel.qrcodeGen(Get_icsExportString(1, True))
+                    Assert.Equal(vQR.Width, vQR.Height)
+                    Assert.True(vQR.Width >= 116)
+                End Using
+                vZettel.Close()
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub Terminzettel_druckenSendetBelegAnDenBelegdrucker()
+        TerminUi.Ausfuehren(
+            Async Function()
+                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                Dim vDatei As String = IO.Path.Combine(vRun, "printer-net.bin")
+                Dim vPort As String = If(Environment.GetEnvironmentVariable("WP_PRINTER_PORT"), "9100")
+                Dim vEinstellung As New Specialized.StringCollection
+                vEinstellung.AddRange({"1", "127.0.0.1", vPort, "", "", "576", "48", "64"})
+                MySettings.Default.ESCPOS = vEinstellung
+                GlobaleVariablenLesen()
+                Terminlistenfeld = New String(6, 99) {}
+                Terminlistenfeld(0, 1) = "15.12.2026" : Terminlistenfeld(1, 1) = "09:00" : Terminlistenfeld(2, 1) = "Mustermann, Max\1"
+                Terminlistenfeld(3, 1) = "KG1001" : Terminlistenfeld(4, 1) = "30" : Terminlistenfeld(5, 1) = "09:30" : Terminlistenfeld(6, 1) = Matchcode(1)
+                TerminlisteCount = 1
+                Dim vVorher As Long = New IO.FileInfo(vDatei).Length
+                Dim vZettel As Terminliste = MyProject.Forms.Terminliste
+                vZettel.Show()
+                Dim vIndex As Integer = -1
+                For i As Integer = 0 To vZettel.ComboBox_Vorlage.Items.Count - 1
+                    If CStr(vZettel.ComboBox_Vorlage.Items(i)).StartsWith("Belegdrucker") Then vIndex = i
+                Next
+                Assert.True(vIndex >= 0)
+                vZettel.ComboBox_Vorlage.SelectedIndex = vIndex
+                vZettel.Button2_Reload.PerformClick()
+                vZettel.Drucken(False)
+                Dim vEnde As Date = Now.AddSeconds(10)
+                While New IO.FileInfo(vDatei).Length = vVorher AndAlso Now < vEnde
+                    Await Task.Delay(100)
+                End While
+                Await Task.Delay(300)
+                Dim vBytes() As Byte = IO.File.ReadAllBytes(vDatei).Skip(CInt(vVorher)).ToArray()
+                Dim vText As String = Text.Encoding.GetEncoding(850).GetString(vBytes)
+                Assert.Contains("15.12.2026 09:00", vText)
+                Assert.Contains("Mustermann, Max", vText)
+                vZettel.Close()
+            End Function)
+    End Sub
+
+    ' ---------------------------------------------------------------------------------------------
+    ' Rules
+
+    <Fact>
+    Public Sub Terminfolge_SchliessenVerstecktDasEineFenster()
+        TerminUi.Ausfuehren(
+            Async Function()
+                Dim vForm As Terminfolge = frm_Terminfolge
+                MyProject.Forms.Kalenderblatt.TerminfolgeAnlegenToolStripMenuItem.PerformClick()
+                Assert.True(vForm.Visible)
+                Assert.True(frm_TerminfolgeAktiv)
+                vForm.Close()
+                Await Task.Delay(10)
+                Assert.False(vForm.IsDisposed)
+                Assert.False(vForm.Visible)
+                Assert.False(frm_TerminfolgeAktiv)
+                Assert.Same(vForm, frm_Terminfolge)
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub Terminfolge_AnfahrtHakenBerechnetVorschlaegeNeu()
+        TerminUi.Ausfuehren(
+            Async Function()
+                Dim vDienstag As Date = TerminUi.Werktag(1, 1)
+                Await TagMarkieren(vDienstag)
+                Dim vForm As Terminfolge = frm_Terminfolge
+                vForm.DataGridView1.Rows.Clear()
+                vForm.CheckBox_Anfahrt.Checked = Not vForm.CheckBox_Anfahrt.Checked
+                Assert.True(vForm.DataGridView1.Rows.Count > 0)
+                vForm.DataGridView1.Rows.Clear()
+                vForm.CheckBox_Abfahrt.Checked = Not vForm.CheckBox_Abfahrt.Checked
+                Assert.True(vForm.DataGridView1.Rows.Count > 0)
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub Terminzettel_wiederholtTerminblockJeTermin()
+        TerminUi.Ausfuehren(
+            Async Function()
+                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                Dim vVorlage As String = IO.Path.Combine(vRun, "tp", "vorlagen", vMandant, "test_block.shtml")
+                IO.File.WriteAllText(vVorlage, "<p>Kopf <!--NAME02--> <!--TEXT1--></p>[TERMINE]<p>T<!--Nxx-->=<!--ZEITxx--></p>[/TERMINE]<p>Ende</p>")
+                vTerminvorlage_Druck = New String(1, 1) {{"1", "Block"}, {"", "test_block.shtml"}}
+                Terminlistenfeld = New String(6, 99) {}
+                For i As Integer = 1 To 2
+                    Terminlistenfeld(0, i) = "1" & i & ".12.2026" : Terminlistenfeld(1, i) = "0" & (7 + i) & ":00"
+                    Terminlistenfeld(2, i) = "Person " & i : Terminlistenfeld(3, i) = "" : Terminlistenfeld(4, i) = "30"
+                    Terminlistenfeld(5, i) = "0" & (7 + i) & ":30" : Terminlistenfeld(6, i) = ""
+                Next
+                TerminlisteCount = 2
+                Dim vZettel As Terminliste = MyProject.Forms.Terminliste
+                vZettel.Show()
+                vZettel.ComboBox_Vorlage.SelectedIndex = 0
+                vZettel.TextBox1.Text = "a<b"
+                vZettel.Button2_Reload.PerformClick()
+                Assert.Equal("<p>Kopf Person 2 a&lt;b</p><p>T01=08:00</p><p>T02=09:00</p><p>Ende</p>", vZettel.vHTML)
+                vZettel.Close()
+                Await Task.Delay(1)
+            End Function)
+    End Sub
+
+End Class
