@@ -135,6 +135,8 @@ Partial Class Form_GruppenbehandlungenDefinieren
         Me.dgv_Gruppen.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgv_Gruppen.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.gr_ID, Me.gr_Bezeichnung})
         Me.dgv_Gruppen.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.dgv_Gruppen.Location = New System.Drawing.Point(6, 22)
+        Me.dgv_Gruppen.Size = New System.Drawing.Size(248, 472)
         Me.dgv_Gruppen.MultiSelect = False
         Me.dgv_Gruppen.Name = "dgv_Gruppen"
         Me.dgv_Gruppen.ReadOnly = True
@@ -201,6 +203,8 @@ Partial Class Form_GruppenbehandlungenDefinieren
         'TextBox_Beschreibung
         '
         Me.TextBox_Beschreibung.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TextBox_Beschreibung.Location = New System.Drawing.Point(6, 22)
+        Me.TextBox_Beschreibung.Size = New System.Drawing.Size(238, 262)
         Me.TextBox_Beschreibung.MaxLength = 1024
         Me.TextBox_Beschreibung.Multiline = True
         Me.TextBox_Beschreibung.Name = "TextBox_Beschreibung"
@@ -290,6 +294,8 @@ Partial Class Form_GruppenbehandlungenDefinieren
         Me.dgv_Teilnehmer.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgv_Teilnehmer.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.tn_Nr, Me.tn_Patient, Me.tn_Rezeptcode})
         Me.dgv_Teilnehmer.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.dgv_Teilnehmer.Location = New System.Drawing.Point(6, 22)
+        Me.dgv_Teilnehmer.Size = New System.Drawing.Size(238, 460)
         Me.dgv_Teilnehmer.Name = "dgv_Teilnehmer"
         Me.dgv_Teilnehmer.RowHeadersVisible = False
         Me.dgv_Teilnehmer.TabIndex = 0
@@ -351,6 +357,7 @@ Partial Class Form_GruppenbehandlungenDefinieren
         Me.GroupBox4.ResumeLayout(False)
         CType(Me.dgv_Teilnehmer, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
+        Me.PerformLayout()
 
     End Sub
 

@@ -20,13 +20,13 @@ Public Class Form_Stammdatenansicht
                 Exit Sub
             End If
 
-            Dim kalender As Object
-            If WAZaktiv Then kalender = KalenderWAZ Else kalender = Kalender
+            Dim vKalender As Object
+            If WAZaktiv Then vKalender = KalenderWAZ Else vKalender = Kalender
             Dim vTag As Integer = markierterTermin(0)
             Dim vSpalte As Integer = markierterTermin(1)
             Dim vIndex As Integer = KalenderIndexErmitteln(vTag, vSpalte, markierterTermin(2))
-            Dim vT As String = kalender(vTag, vSpalte, vIndex, 0) & ""
-            Dim vN As String = kalender(vTag, vSpalte, vIndex, 1) & ""
+            Dim vT As String = vKalender(vTag, vSpalte, vIndex, 0) & ""
+            Dim vN As String = vKalender(vTag, vSpalte, vIndex, 1) & ""
 
             Dim vDatum As String
             If WAZaktiv Then
@@ -34,7 +34,7 @@ Public Class Form_Stammdatenansicht
             Else
                 vDatum = monDatum.AddDays(vTag).ToString("ddd dd.MM.yyyy")
             End If
-            Label_Termin.Text = vDatum & "   " & sLeft(kalender(vTag, vSpalte, vIndex, 2) & "", 5) & " - " & sLeft(kalender(vTag, vSpalte, vIndex, 4) & "", 5) &
+            Label_Termin.Text = vDatum & "   " & sLeft(vKalender(vTag, vSpalte, vIndex, 2) & "", 5) & " - " & sLeft(vKalender(vTag, vSpalte, vIndex, 4) & "", 5) &
                 "   " & Matchcode(Behandler(vSpalte)) & vbNewLine & vT & "   " & vN
 
             Dim vTeile() As String = Split(vT, "\")

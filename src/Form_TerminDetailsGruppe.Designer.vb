@@ -156,6 +156,8 @@ Partial Class Form_TerminDetailsGruppe
         'TextBox_Beschreibung
         '
         Me.TextBox_Beschreibung.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TextBox_Beschreibung.Location = New System.Drawing.Point(3, 20)
+        Me.TextBox_Beschreibung.Size = New System.Drawing.Size(304, 167)
         Me.TextBox_Beschreibung.MaxLength = 1024
         Me.TextBox_Beschreibung.Multiline = True
         Me.TextBox_Beschreibung.Name = "TextBox_Beschreibung"
@@ -244,6 +246,8 @@ Partial Class Form_TerminDetailsGruppe
         Me.dgv_Teilnehmer.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgv_Teilnehmer.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.tn_Nr, Me.tn_Patient, Me.tn_Rezeptcode})
         Me.dgv_Teilnehmer.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.dgv_Teilnehmer.Location = New System.Drawing.Point(3, 20)
+        Me.dgv_Teilnehmer.Size = New System.Drawing.Size(374, 423)
         Me.dgv_Teilnehmer.Name = "dgv_Teilnehmer"
         Me.dgv_Teilnehmer.RowHeadersVisible = False
         Me.dgv_Teilnehmer.TabIndex = 0
@@ -362,6 +366,7 @@ Partial Class Form_TerminDetailsGruppe
         CType(Me.dgv_Teilnehmer, System.ComponentModel.ISupportInitialize).EndInit()
         Me.Panel1.ResumeLayout(False)
         Me.ResumeLayout(False)
+        Me.PerformLayout()
 
     End Sub
     Friend WithEvents GroupBox1 As GroupBox

@@ -108,15 +108,17 @@ Partial Class Form_TerminblockVerschiebenDialogA
         Me.Panel2.Controls.Add(Me.lbl_besonders)
         Me.Panel2.Controls.Add(Me.lbl_normal)
         Me.Panel2.Dock = System.Windows.Forms.DockStyle.Bottom
-        Me.Panel2.Location = New System.Drawing.Point(0, 376)
+        Me.Panel2.Location = New System.Drawing.Point(0, 346)
         Me.Panel2.Name = "Panel2"
         Me.Panel2.Padding = New System.Windows.Forms.Padding(8, 4, 8, 4)
-        Me.Panel2.Size = New System.Drawing.Size(884, 120)
+        Me.Panel2.Size = New System.Drawing.Size(884, 150)
         Me.Panel2.TabIndex = 2
         '
         'lbl_normal
         '
         Me.lbl_normal.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.lbl_normal.Location = New System.Drawing.Point(8, 4)
+        Me.lbl_normal.Size = New System.Drawing.Size(868, 142)
         Me.lbl_normal.Name = "lbl_normal"
         Me.lbl_normal.TabIndex = 0
         Me.lbl_normal.Text = "- Termin(e) verschieben -" & vbNewLine & vbNewLine &
@@ -127,6 +129,8 @@ Partial Class Form_TerminblockVerschiebenDialogA
         'lbl_besonders
         '
         Me.lbl_besonders.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.lbl_besonders.Location = New System.Drawing.Point(8, 4)
+        Me.lbl_besonders.Size = New System.Drawing.Size(868, 142)
         Me.lbl_besonders.ForeColor = System.Drawing.Color.Red
         Me.lbl_besonders.Name = "lbl_besonders"
         Me.lbl_besonders.TabIndex = 1
@@ -143,7 +147,7 @@ Partial Class Form_TerminblockVerschiebenDialogA
         Me.GroupBox_Quelle.Location = New System.Drawing.Point(0, 0)
         Me.GroupBox_Quelle.Name = "GroupBox_Quelle"
         Me.GroupBox_Quelle.Padding = New System.Windows.Forms.Padding(6)
-        Me.GroupBox_Quelle.Size = New System.Drawing.Size(470, 376)
+        Me.GroupBox_Quelle.Size = New System.Drawing.Size(470, 346)
         Me.GroupBox_Quelle.TabIndex = 0
         Me.GroupBox_Quelle.TabStop = False
         Me.GroupBox_Quelle.Text = "Quelle"
@@ -155,7 +159,7 @@ Partial Class Form_TerminblockVerschiebenDialogA
         Me.GroupBox_Ziel.Location = New System.Drawing.Point(470, 0)
         Me.GroupBox_Ziel.Name = "GroupBox_Ziel"
         Me.GroupBox_Ziel.Padding = New System.Windows.Forms.Padding(6)
-        Me.GroupBox_Ziel.Size = New System.Drawing.Size(414, 376)
+        Me.GroupBox_Ziel.Size = New System.Drawing.Size(414, 346)
         Me.GroupBox_Ziel.TabIndex = 1
         Me.GroupBox_Ziel.TabStop = False
         Me.GroupBox_Ziel.Text = "Ziel"
@@ -166,6 +170,8 @@ Partial Class Form_TerminblockVerschiebenDialogA
         Me.TabControl1.Controls.Add(Me.TabPage2)
         Me.TabControl1.Controls.Add(Me.TabPage3)
         Me.TabControl1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.TabControl1.Location = New System.Drawing.Point(6, 22)
+        Me.TabControl1.Size = New System.Drawing.Size(402, 318)
         Me.TabControl1.Name = "TabControl1"
         Me.TabControl1.SelectedIndex = 0
         Me.TabControl1.TabIndex = 0
@@ -173,7 +179,9 @@ Partial Class Form_TerminblockVerschiebenDialogA
         'TabPage1
         '
         Me.TabPage1.Controls.Add(Me.dgv2)
+        Me.TabPage1.Location = New System.Drawing.Point(4, 26)
         Me.TabPage1.Name = "TabPage1"
+        Me.TabPage1.Size = New System.Drawing.Size(394, 288)
         Me.TabPage1.Padding = New System.Windows.Forms.Padding(3)
         Me.TabPage1.TabIndex = 0
         Me.TabPage1.Text = "vor Termin bündig"
@@ -182,7 +190,9 @@ Partial Class Form_TerminblockVerschiebenDialogA
         'TabPage2
         '
         Me.TabPage2.Controls.Add(Me.dgv3)
+        Me.TabPage2.Location = New System.Drawing.Point(4, 26)
         Me.TabPage2.Name = "TabPage2"
+        Me.TabPage2.Size = New System.Drawing.Size(394, 288)
         Me.TabPage2.Padding = New System.Windows.Forms.Padding(3)
         Me.TabPage2.TabIndex = 1
         Me.TabPage2.Text = "nach Termin bündig"
@@ -191,7 +201,9 @@ Partial Class Form_TerminblockVerschiebenDialogA
         'TabPage3
         '
         Me.TabPage3.Controls.Add(Me.dgv4)
+        Me.TabPage3.Location = New System.Drawing.Point(4, 26)
         Me.TabPage3.Name = "TabPage3"
+        Me.TabPage3.Size = New System.Drawing.Size(394, 288)
         Me.TabPage3.Padding = New System.Windows.Forms.Padding(3)
         Me.TabPage3.TabIndex = 2
         Me.TabPage3.Text = "nicht bündig"
@@ -206,6 +218,8 @@ Partial Class Form_TerminblockVerschiebenDialogA
         Me.dgv1.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgv1.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.dgv1_Datum, Me.dgv1_Beginn, Me.dgv1_Dauer, Me.dgv1_Name, Me.dgv1_Rezeptcode, Me.dgv1_Tag, Me.dgv1_Behandler, Me.dgv1_Zeile})
         Me.dgv1.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.dgv1.Location = New System.Drawing.Point(6, 22)
+        Me.dgv1.Size = New System.Drawing.Size(458, 318)
         Me.dgv1.MultiSelect = False
         Me.dgv1.Name = "dgv1"
         Me.dgv1.ReadOnly = True
@@ -286,6 +300,8 @@ Partial Class Form_TerminblockVerschiebenDialogA
         Me.dgv2.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgv2.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.dgv2_Eintrag, Me.dgv2_Beginn, Me.dgv2_Dauer})
         Me.dgv2.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.dgv2.Location = New System.Drawing.Point(3, 3)
+        Me.dgv2.Size = New System.Drawing.Size(388, 282)
         Me.dgv2.MultiSelect = False
         Me.dgv2.Name = "dgv2"
         Me.dgv2.ReadOnly = True
@@ -326,6 +342,8 @@ Partial Class Form_TerminblockVerschiebenDialogA
         Me.dgv3.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgv3.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.dgv3_Eintrag, Me.dgv3_Beginn, Me.dgv3_Dauer})
         Me.dgv3.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.dgv3.Location = New System.Drawing.Point(3, 3)
+        Me.dgv3.Size = New System.Drawing.Size(388, 282)
         Me.dgv3.MultiSelect = False
         Me.dgv3.Name = "dgv3"
         Me.dgv3.ReadOnly = True
@@ -366,6 +384,8 @@ Partial Class Form_TerminblockVerschiebenDialogA
         Me.dgv4.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
         Me.dgv4.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.dgv4_Eintrag, Me.dgv4_Beginn, Me.dgv4_Dauer})
         Me.dgv4.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.dgv4.Location = New System.Drawing.Point(3, 3)
+        Me.dgv4.Size = New System.Drawing.Size(388, 282)
         Me.dgv4.MultiSelect = False
         Me.dgv4.Name = "dgv4"
         Me.dgv4.ReadOnly = True
@@ -430,6 +450,7 @@ Partial Class Form_TerminblockVerschiebenDialogA
         CType(Me.dgv3, System.ComponentModel.ISupportInitialize).EndInit()
         CType(Me.dgv4, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
+        Me.PerformLayout()
 
     End Sub
 

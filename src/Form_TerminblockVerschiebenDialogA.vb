@@ -45,10 +45,13 @@ Public Class Form_TerminblockVerschiebenDialogA
     Friend Sub TabellenAufbauen()
 
         Dim vKal As Object
+        Dim vBel As Object
         If WAZaktiv Then
             vKal = KalenderWAZ
+            vBel = BelegteTermineWAZ
         Else
             vKal = Kalender
+            vBel = BelegteTermine
         End If
 
         Dim vBehandlerQuelle As Integer = CInt(Val(KalenderMarkierung(2)))
@@ -88,6 +91,8 @@ Public Class Form_TerminblockVerschiebenDialogA
             For n As Integer = vErsteZeile To vLetzteZeile
                 If vDragBlock(n, 0) IsNot Nothing Then
                     Dim vDauer As Integer = CInt(Val(vDragBlock(n, 4)))
+                    ' Start of the dragged grid row (a row can be a later part of a split slot).
+                    vZeit = ZeilenStart(vKal, vBel, vBehandlerQuelle, CInt(Val(vDragBlock(n, 1))), vZeit)
                     QuellzeileAnfuegen(vZeit, vDauer, vDragBlock(n, 2), vDragBlock(n, 3), CInt(Val(vDragBlock(n, 1))))
                     vZeit = vZeit.AddMinutes(vDauer)
                     vBlockMinuten += vDauer
@@ -220,6 +225,13 @@ Public Class Form_TerminblockVerschiebenDialogA
     Private Function IstFahrt(pKal As Object, pBehandler As Integer, pSlot As Integer) As Boolean
         If pSlot < 0 OrElse pSlot > 59 Then Return False
         Return Trim(pKal(7, pBehandler, pSlot, 1)) = vTerminstatusString(3) AndAlso Val(pKal(7, pBehandler, pSlot, 3)) > 0
+    End Function
+
+    ''' <summary>Start of grid row pZeile in the marked column, or pErsatz when it has none.</summary>
+    Private Function ZeilenStart(pKal As Object, pBel As Object, pBehandler As Integer, pZeile As Integer, pErsatz As Date) As Date
+        Dim vStatus() As String = ModulTerminStatusErmitteln(7, pBehandler, pZeile, pKal, pBel)
+        If vStatus IsNot Nothing AndAlso vStatus(0) <> "" AndAlso Trim(vStatus(2)) <> "" Then Return Convert.ToDateTime(vStatus(2))
+        Return QuellZeit(pKal, pBehandler, CInt(Val(vStatus(1))), pErsatz)
     End Function
 
     ''' <summary>Start of a slot in the marked column, or pErsatz when the slot has no time.</summary>

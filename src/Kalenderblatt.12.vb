@@ -263,7 +263,9 @@ Partial Public Class Kalenderblatt
             If FolderBrowserDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
             My.Settings.TP_Pfad = FolderBrowserDialog1.SelectedPath
             My.Settings.Save()
-            ' The ini files, templates and icons are read again from the new folder.
+            ' The ini files, templates and icons are read again from the new folder; the template
+            ' path follows TP_Pfad through MandantBestimmen, as at the start.
+            MandantBestimmen(True)
             GlobaleVariablenLesen(Nothing)
             Form1NeuAufbauen()
             Await DatumAnzeigen()

@@ -82,6 +82,11 @@ Partial Public Class Kalenderblatt
                 For b As Integer = 0 To 6
                     BehandlerTagHolen(d, b).BackColor = Farbe(b)
                 Next
+                ' The day table has 7 columns; column styles beyond them take no width.
+                For s As Integer = 7 To vTage(d).TableLayoutPanel1.ColumnStyles.Count - 1
+                    vTage(d).TableLayoutPanel1.ColumnStyles(s).SizeType = SizeType.Absolute
+                    vTage(d).TableLayoutPanel1.ColumnStyles(s).Width = 0
+                Next
                 vTage(d).InaktiveSpaltenAusblenden(vAktiv)
             Next
             MobileAnsichtToolStripMenuItem.Checked = vHandymodus
@@ -442,6 +447,9 @@ Partial Public Class Kalenderblatt
                 If vHandymodusBehandler > 6 Then vHandymodusBehandler = 0
             End If
         End If
+        ' Kept for the next start (GlobaleVariablenLesen reads both).
+        AnsichtSpeichern("Handymodus", If(vHandymodus, "1", "0"))
+        AnsichtSpeichern("HandymodusBehandler", vHandymodusBehandler.ToString)
         Form1NeuAufbauen()
         Await KalenderAnzeigen(-100, True, False)
     End Sub

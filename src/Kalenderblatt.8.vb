@@ -8,13 +8,14 @@ Partial Public Class Kalenderblatt
     ''' selected and vRowDGV set, the way TerminEinfügenToolStripMenuItem_Click prepares the paste.
     ''' Nothing when no appointment is marked.
     ''' </summary>
-    Private Function MarkierteTerminspalte() As Object
+    Private Function MarkierteTerminspalte() As UC_BehandlerTag
         If markierterTermin(0) = -1 OrElse markierterTermin(1) = -1 Then Return Nothing
 
-        Dim Controls() As Object = {UC_KalenderTag1, UC_KalenderTag2, UC_KalenderTag3, UC_KalenderTag4, UC_KalenderTag5, UC_KalenderTag6, UC_KalenderTag7}
-        Dim CDataGridView() As Object = {Controls(markierterTermin(0)).UC_BehandlerTag1, Controls(markierterTermin(0)).UC_BehandlerTag2, Controls(markierterTermin(0)).UC_BehandlerTag3, Controls(markierterTermin(0)).UC_BehandlerTag4, Controls(markierterTermin(0)).UC_BehandlerTag5, Controls(markierterTermin(0)).UC_BehandlerTag6, Controls(markierterTermin(0)).UC_BehandlerTag7}
+        Dim Controls() As UC_KalenderTag = {UC_KalenderTag1, UC_KalenderTag2, UC_KalenderTag3, UC_KalenderTag4, UC_KalenderTag5, UC_KalenderTag6, UC_KalenderTag7}
+        Dim vTag As UC_KalenderTag = Controls(markierterTermin(0))
+        Dim CDataGridView() As UC_BehandlerTag = {vTag.UC_BehandlerTag1, vTag.UC_BehandlerTag2, vTag.UC_BehandlerTag3, vTag.UC_BehandlerTag4, vTag.UC_BehandlerTag5, vTag.UC_BehandlerTag6, vTag.UC_BehandlerTag7}
 
-        Dim vSpalte As Object = CDataGridView(markierterTermin(1))
+        Dim vSpalte As UC_BehandlerTag = CDataGridView(markierterTermin(1))
         If markierterTermin(2) > -1 AndAlso markierterTermin(2) < vSpalte.DataGridView1.Rows.Count Then
             vSpalte.DataGridView1.Rows(markierterTermin(2)).Selected = True
             vSpalte.vRowDGV = markierterTermin(2)
@@ -24,7 +25,7 @@ Partial Public Class Kalenderblatt
 
     Private Sub TerminKopierenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TerminKopierenToolStripMenuItem.Click
         Try
-            Dim vSpalte As Object = MarkierteTerminspalte()
+            Dim vSpalte As UC_BehandlerTag = MarkierteTerminspalte()
             If vSpalte IsNot Nothing Then vSpalte.ContextMenu_TerminKopieren.PerformClick()
         Catch ex As Exception
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -33,7 +34,7 @@ Partial Public Class Kalenderblatt
 
     Private Sub TerminVerschiebenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TerminVerschiebenToolStripMenuItem.Click
         Try
-            Dim vSpalte As Object = MarkierteTerminspalte()
+            Dim vSpalte As UC_BehandlerTag = MarkierteTerminspalte()
             If vSpalte IsNot Nothing Then vSpalte.ContextMenu_TerminVerschieben.PerformClick()
         Catch ex As Exception
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -42,7 +43,7 @@ Partial Public Class Kalenderblatt
 
     Private Sub AbbrechenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AbbrechenToolStripMenuItem.Click
         Try
-            Dim vSpalte As Object = MarkierteTerminspalte()
+            Dim vSpalte As UC_BehandlerTag = MarkierteTerminspalte()
             If vSpalte IsNot Nothing Then vSpalte.ContextMenu2_Abbrechen.PerformClick()
         Catch ex As Exception
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -51,7 +52,7 @@ Partial Public Class Kalenderblatt
 
     Private Sub BehandlertagLöschenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BehandlertagLöschenToolStripMenuItem.Click
         Try
-            Dim vSpalte As Object = MarkierteTerminspalte()
+            Dim vSpalte As UC_BehandlerTag = MarkierteTerminspalte()
             If vSpalte IsNot Nothing Then vSpalte.GesamtenTagLöschenWirdFreizeitToolStripMenuItem.PerformClick()
         Catch ex As Exception
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -60,7 +61,7 @@ Partial Public Class Kalenderblatt
 
     Private Sub TerminOKdialogToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TerminOKdialogToolStripMenuItem.Click
         Try
-            Dim vSpalte As Object = MarkierteTerminspalte()
+            Dim vSpalte As UC_BehandlerTag = MarkierteTerminspalte()
             If vSpalte IsNot Nothing Then vSpalte.ToolStripMenuItem_BehandeltDialog.PerformClick()
         Catch ex As Exception
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -69,7 +70,7 @@ Partial Public Class Kalenderblatt
 
     Private Sub TerminOKdirektToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TerminOKdirektToolStripMenuItem.Click
         Try
-            Dim vSpalte As Object = MarkierteTerminspalte()
+            Dim vSpalte As UC_BehandlerTag = MarkierteTerminspalte()
             If vSpalte IsNot Nothing Then vSpalte.ToolStripMenuItem_BehandlungDirekt.PerformClick()
         Catch ex As Exception
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)

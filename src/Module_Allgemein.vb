@@ -38,7 +38,7 @@ Partial Public Module Module_Allgemein
     ''' <summary>(0) day offset, (1) Behandler index, (2) grid row; -1 = nothing marked.</summary>
     Public markierterTermin() As Integer = {-1, -1, -1}
     Public KalenderMarkierung(4) As String
-    Public vDragBlock(,) As String
+    Public vDragBlock(0, 4) As String
     ''' <summary>0 = none, 2 = copy marked, 3 = move marked.</summary>
     Public vStatusMarkierung As Integer = 0
     ''' <summary>Monday of the displayed week.</summary>
@@ -168,9 +168,9 @@ Partial Public Module Module_Allgemein
     ''' </summary>
     Public vPfadLokal As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "Wochenplan")
 
-    ' Files of the workstation (never in the Thera-Pi folder).
+    ' Files of the workstation (vPfadLokal first).
     Private ReadOnly cLokaleIniDateien As String() = {"color.ini", "wochenplan_lokal.ini"}
-    ' Host files kept per mandant: written into the mandant's folder.
+    ' Host files kept per mandant: written into the mandant's file when there are two.
     Private ReadOnly cMandantIniDateien As String() = {"usertask.ini", "preisgruppen.ini"}
 
     Private ReadOnly m_IniSperre As New Object
@@ -209,14 +209,19 @@ Partial Public Module Module_Allgemein
 
     ''' <summary>
     ''' Full path of an INI file: the first existing one of IniKandidaten, or, when none exists,
-    ''' the place where it is created (workstation files in vPfadLokal, per-mandant host files in
-    ''' the mandant's folder, all others in TP_Pfad\ini).
+    ''' the place where it is created: workstation files in vPfadLokal, mandanten.ini in
+    ''' TP_Pfad\ini, all others in the mandant's folder TP_Pfad\ini\&lt;IK&gt; (TP_Pfad\ini while
+    ''' no mandant is known).
     ''' </summary>
     Public Function IniDateiPfad(pDatei As String, Optional pMandantZuerst As Boolean = False) As String
         Dim liste = IniKandidaten(pDatei, pMandantZuerst)
         For Each p As String In liste
             If IO.File.Exists(p) Then Return p
         Next
+        If Not cLokaleIniDateien.Contains(pDatei.ToLowerInvariant) AndAlso Not pDatei.Equals("mandanten.ini", StringComparison.OrdinalIgnoreCase) _
+            AndAlso Not IO.Path.IsPathRooted(pDatei) AndAlso vMandant > "" AndAlso My.Settings.TP_Pfad > "" Then
+            Return IO.Path.Combine(My.Settings.TP_Pfad, "ini", vMandant, pDatei)
+        End If
         Return liste(0)
     End Function
 
@@ -529,12 +534,12 @@ Partial Public Module Module_Allgemein
             Dim exeName As String = IO.Path.GetFileName(Application.ExecutablePath)
             Dim andere As New List(Of Integer)
             For Each p As Process In Process.GetProcessesByName(ich.ProcessName)
-                If p.Id <> ich.Id Then andere.Add(p.Id)
+                If p.Id <> ich.Id AndAlso GleicheSitzung(p, ich) Then andere.Add(p.Id)
             Next
             ' Under Mono other managed programs appear as "mono": their command line names the exe.
             For Each name As String In {"mono", "mono-sgen"}
                 For Each p As Process In Process.GetProcessesByName(name)
-                    If p.Id = ich.Id Then Continue For
+                    If p.Id = ich.Id OrElse Not GleicheSitzung(p, ich) Then Continue For
                     Dim cmdline As String = "/proc/" & p.Id.ToString & "/cmdline"
                     Try
                         If IO.File.Exists(cmdline) AndAlso IO.File.ReadAllText(cmdline).Split(ChrW(0)).Any(Function(a) IO.Path.GetFileName(a).Equals(exeName, StringComparison.OrdinalIgnoreCase)) Then andere.Add(p.Id)
@@ -555,6 +560,22 @@ Partial Public Module Module_Allgemein
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         Return False
+    End Function
+
+    ' Only an instance of the same user counts (session on Windows, user id on Linux).
+    Private Function GleicheSitzung(pAnderer As Process, pIch As Process) As Boolean
+        Try
+            If pAnderer.SessionId <> pIch.SessionId Then Return False
+            Dim statusAnderer As String = "/proc/" & pAnderer.Id.ToString & "/status"
+            Dim statusIch As String = "/proc/" & pIch.Id.ToString & "/status"
+            If IO.File.Exists(statusAnderer) AndAlso IO.File.Exists(statusIch) Then
+                Dim uid = Function(pDatei As String) IO.File.ReadAllLines(pDatei).FirstOrDefault(Function(z) z.StartsWith("Uid:"))
+                Return uid(statusAnderer) = uid(statusIch)
+            End If
+            Return True
+        Catch ex As Exception
+            Return False
+        End Try
     End Function
 
     ''' <summary>

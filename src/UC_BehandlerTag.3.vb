@@ -19,7 +19,7 @@ Partial Public Class UC_BehandlerTag
                 kalender = KalenderWAZ
                 belegtertermin = BelegteTermineWAZ
             Else
-                kalender = Kalender
+                kalender = Module_Allgemein.Kalender
                 belegtertermin = BelegteTermine
             End If
 

@@ -2,7 +2,7 @@
 # Stand-in environment for the program's outside world (host database, host folder, printers, host
 # socket). Starts, idempotently and as the current user:
 #   * a private MariaDB server (datadir, socket and logs under $RUN, TCP 127.0.0.1:$WP_DB_PORT) and,
-#     when missing, the database `wochenplan` (stubs/db/schema.sql + seed.sql) and its user
+#     when missing, the database `wochenplan` (stubs/db/schema.sql + seed.sql + benutzer.sql) and its user
 #     (stubs/db/users.sql);
 #   * the host folder: a copy of stubs/tp at $RUN/tp (what My.Settings.TP_Pfad points at);
 #   * the ESC/POS network printer: TCP listener 127.0.0.1:$WP_PRINTER_PORT appending every byte to
@@ -78,13 +78,14 @@ load_db() {
     sql_root -e "DROP DATABASE IF EXISTS \`$DB_NAME\`; CREATE DATABASE \`$DB_NAME\` CHARACTER SET utf8mb4 COLLATE utf8mb4_general_ci"
     sql_root "$DB_NAME" < "$STUBS/db/schema.sql"
     sql_root "$DB_NAME" < "$STUBS/db/seed.sql"
+    sql_root "$DB_NAME" < "$STUBS/db/benutzer.sql"
 }
 
 start_tp() {
     if [ ! -d "$RUN/tp" ]; then
         cp -a "$STUBS/tp" "$RUN/tp"
         mkdir -p "$RUN/tp/terminlisten/$MANDANT_IK"
-        sed -i "s|@TP@|$RUN/tp|g" "$RUN/tp/ini/$MANDANT_IK/wochenplan.ini"
+        sed -i "s|@TP@|$RUN/tp|g; s|^SocketPort=.*|SocketPort=$WP_HOST_SOCKET_PORT|" "$RUN/tp/ini/$MANDANT_IK/wochenplan.ini"
         sed -i "s|^DBPort1=.*|DBPort1=$WP_DB_PORT|" "$RUN/tp/ini/$MANDANT_IK/rehajava.ini"
     fi
 }

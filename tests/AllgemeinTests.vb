@@ -61,7 +61,7 @@ Public Class AllgemeinTests
     Public Sub IniSchreibenUndLesen_RundreiseImThera_PiOrdner()
         Module_Allgemein.iniSchreiben("wochenplan.ini", "TERMIN_DRUCK", "Anzahl", "3")
         Assert.Equal("3", Module_Allgemein.iniLesen("wochenplan.ini", "TERMIN_DRUCK", "Anzahl", False, ""))
-        Assert.True(File.Exists(Path.Combine(tp, "ini", "wochenplan.ini")))
+        Assert.True(File.Exists(MandantDatei("wochenplan.ini")))
     End Sub
 
     <Fact>
@@ -169,6 +169,19 @@ Public Class AllgemeinTests
         Assert.Equal(SourceLevels.Warning, Module_Allgemein.vLogLevel)
         Assert.Equal("3", Module_Allgemein.iniLesen("wochenplan_lokal.ini", "LOGGING", "Level", False, ""))
         Assert.Equal(3, Module_Allgemein.LogLevelIndex())
+    End Sub
+
+    <Fact>
+    Public Sub InitLogging_ArchiviertLogVomVortag()
+        Directory.CreateDirectory(Path.GetDirectoryName(Module_Allgemein.vLogDatei))
+        File.WriteAllText(Module_Allgemein.vLogDatei, "gestern" & Environment.NewLine)
+        File.SetLastWriteTime(Module_Allgemein.vLogDatei, Today.AddDays(-1).AddHours(12))
+        Module_Allgemein.InitLogging()
+        Dim archiviert = Directory.GetFiles(Path.Combine(lokal, "log", "archiv"), "*.log")
+        Assert.Single(archiviert)
+        Assert.Equal("gestern", File.ReadAllLines(archiviert(0))(0))
+        Assert.Contains(LogZeilen(), Function(z) z.Contains("Programmstart"))
+        Assert.DoesNotContain(LogZeilen(), Function(z) z = "gestern")
     End Sub
 
     <Fact>

@@ -22,6 +22,22 @@ Public Class DialogeTests
         Return (pDatum.Date - Today).Days
     End Function
 
+    ''' <summary>
+    ''' Answers the dialog of type T with pAktion; any other modal window (an error message of the
+    ''' code under test) is closed, so that no test waits on it.
+    ''' </summary>
+    Private Shared Function Waechter(Of T As Form)(pAktion As Action(Of T)) As WAZTests.Dialogwaechter
+        Return New WAZTests.Dialogwaechter(
+            Sub(dlg)
+                If TypeOf dlg Is T Then
+                    pAktion(CType(dlg, T))
+                Else
+                    dlg.DialogResult = DialogResult.OK
+                    dlg.Close()
+                End If
+            End Sub)
+    End Function
+
     ' ---------------------------------------------------------------------------------------------
     ' Form5_Anmelden
 
@@ -82,10 +98,8 @@ Public Class DialogeTests
                 Try
                     Dim vNeu As Byte = If(Behandler(6) = 3, CByte(2), CByte(3))
                     Dim vErgebnis As DialogResult
-                    Using w As New WAZTests.Dialogwaechter(
-                        Sub(dlg)
-                            Dim f = TryCast(dlg, Form6_Behandler_bearbeiten)
-                            If f Is Nothing Then Exit Sub
+                    Using w = Waechter(Of Form6_Behandler_bearbeiten)(
+                        Sub(f)
                             f.ComboBox_Set.SelectedIndex = 0
                             f.ComboBox7.SelectedItem = Matchcode(vNeu) & " (" & vNeu.ToString & ")"
                             f.Button_OK.PerformClick()
@@ -115,11 +129,7 @@ Public Class DialogeTests
         TerminUi.Ausfuehren(
             Async Function()
                 Dim vErgebnis As DialogResult
-                Using w As New WAZTests.Dialogwaechter(
-                    Sub(dlg)
-                        Dim f = TryCast(dlg, Form6_Behandler_bearbeiten)
-                        If f IsNot Nothing Then f.Button_OK.PerformClick()
-                    End Sub)
+                Using w = Waechter(Of Form6_Behandler_bearbeiten)(Sub(f) f.Button_OK.PerformClick())
                     vErgebnis = MyProject.Forms.Form6_Behandler_bearbeiten.ShowDialog()
                 End Using
                 Assert.Equal(DialogResult.Cancel, vErgebnis)
@@ -135,10 +145,8 @@ Public Class DialogeTests
         TerminUi.Ausfuehren(
             Async Function()
                 Dim vErgebnis As DialogResult
-                Using w As New WAZTests.Dialogwaechter(
-                    Sub(dlg)
-                        Dim f = TryCast(dlg, Form_BehandlerAuswahl)
-                        If f Is Nothing Then Exit Sub
+                Using w = Waechter(Of Form_BehandlerAuswahl)(
+                    Sub(f)
                         f.CheckBox_AlleAuswaehlen.Checked = False
                         f.CheckBox_AlleAuswaehlen.Checked = True
                         f.Button_OK.PerformClick()
@@ -185,11 +193,7 @@ Public Class DialogeTests
                 vForm.defaultPatName = ""
                 vForm.defaultRezeptcode = "KG1002\1"
                 Dim vErgebnis As DialogResult
-                Using w As New WAZTests.Dialogwaechter(
-                    Sub(dlg)
-                        Dim f = TryCast(dlg, Form_Patientenauswahl)
-                        If f IsNot Nothing Then f.Button_OK.PerformClick()
-                    End Sub)
+                Using w = Waechter(Of Form_Patientenauswahl)(Sub(f) f.Button_OK.PerformClick())
                     vErgebnis = vForm.ShowDialog()
                 End Using
                 Assert.Equal(DialogResult.OK, vErgebnis)
@@ -266,10 +270,8 @@ Public Class DialogeTests
         Dim vSpalte As Integer = TerminUi.Spalte(1)
         markierterTermin = {0, vSpalte, KalenderZeileErmitteln(0, vSpalte, pSlot)}
         Dim vZeilen As New List(Of String)
-        Using w As New WAZTests.Dialogwaechter(
-            Sub(dlg)
-                Dim f = TryCast(dlg, Form_Stammdatenansicht)
-                If f Is Nothing Then Exit Sub
+        Using w = Waechter(Of Form_Stammdatenansicht)(
+            Sub(f)
                 For Each vZeile As DataGridViewRow In f.DataGridView1.Rows
                     vZeilen.Add(vZeile.Cells(0).Value & "=" & vZeile.Cells(1).Value)
                 Next
@@ -327,6 +329,7 @@ Public Class DialogeTests
                             dlg.Close()
                         Else
                             dlg.DialogResult = DialogResult.OK
+                            dlg.Close()
                         End If
                     End Sub)
                     vForm.Button_Fristencheck.PerformClick()
@@ -347,16 +350,16 @@ Public Class DialogeTests
                 Dim vForm = MyProject.Forms.Form_DatumInput
                 Dim vVorher As New Date(2026, 3, 2)
                 vForm.Termin = vVorher
-                Using w As New WAZTests.Dialogwaechter(
-                    Sub(dlg)
-                        Dim f = TryCast(dlg, Form_DatumInput)
-                        If f Is Nothing Then Exit Sub
-                        Assert.Equal(vVorher, f.DateTimePicker1.Value.Date)
+                Dim vAngezeigt As Date
+                Using w = Waechter(Of Form_DatumInput)(
+                    Sub(f)
+                        vAngezeigt = f.DateTimePicker1.Value.Date
                         f.DateTimePicker1.Value = vVorher.AddDays(5)
                         f.Button_Abbrechen.PerformClick()
                     End Sub)
                     Assert.Equal(DialogResult.Cancel, vForm.ShowDialog())
                 End Using
+                Assert.Equal(vVorher, vAngezeigt)
                 Assert.Equal(vVorher, vForm.Termin)
                 Await Task.Delay(1)
             End Function)

@@ -21,7 +21,9 @@ Public Class EinstellungenTests
                 Sub()
                     For Each vForm As Form In Application.OpenForms.Cast(Of Form)().ToList()
                         If vForm.GetType().Name = "MessageBoxForm" Then
-                            Texte.Add(String.Join(" ", vForm.Controls.Cast(Of Control)().Select(Function(c) c.Text)) & " " & vForm.Text)
+                            ' Mono draws the text itself and keeps it in the field msgbox_text.
+                            Dim vFeld = vForm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                            Texte.Add(vForm.Text & ": " & If(vFeld Is Nothing, "", CStr(vFeld.GetValue(vForm))))
                             vForm.DialogResult = pAntwort
                         End If
                     Next
@@ -340,6 +342,41 @@ Public Class EinstellungenTests
         Assert.Equal(Not vVorher, vTabellenasicht)
         Assert.Equal(vTabellenasicht, vKB.DarstellungTabellenansichtToolStripMenuItem.Checked)
         Assert.Equal(If(vTabellenasicht, "1", "0"), iniLesen("wochenplan_lokal.ini", "ANSICHT", "Tabellenansicht", False, ""))
+    End Sub
+
+    <Fact>
+    Public Sub Einrichtungsassistent_PrueftDieDatenbankUndFragtDieSchritteNacheinander()
+        Dim vKB As Kalenderblatt = Hauptfenster()
+        Using vMeldungen As New Meldungen(DialogResult.No)
+            vKB.EinrichtungsassistentToolStripMenuItem.PerformClick()
+            Assert.Equal(3, vMeldungen.Texte.Count)
+            Assert.Contains("Schritt 1 von 3", vMeldungen.Texte(0))
+            Assert.Contains("in Ordnung", vMeldungen.Texte(0))                   ' stand-in database reachable
+            Assert.Contains("color.ini", vMeldungen.Texte(1))
+            Assert.Contains("usertask.ini", vMeldungen.Texte(2))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Info_ZeigtNameVersionUndLizenztexte()
+        Dim vKB As Kalenderblatt = Hauptfenster()
+        Using vMeldungen As New Meldungen(DialogResult.OK)
+            vKB.InfoToolStripMenuItem.PerformClick()
+            Dim vText As String = Assert.Single(vMeldungen.Texte)
+            Assert.Contains("Wochenplan - Version 1.0.0", vText)
+            Assert.Contains(Wochenplan.My.Resources.Resources.COPYING, vText)
+            Assert.Contains(Wochenplan.My.Resources.Resources.lizenzen, vText)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Hilfe_ListetDieTastenbefehle()
+        Dim vKB As Kalenderblatt = Hauptfenster()
+        Using vMeldungen As New Meldungen(DialogResult.OK)
+            vKB.HilfeToolStripMenuItem.PerformClick()
+            Dim vText As String = Assert.Single(vMeldungen.Texte)
+            Assert.Contains(vKB.TerminAusschneidenToolStripMenuItem.Text & ":  F8", vText)
+        End Using
     End Sub
 
 #End Region

@@ -50,6 +50,9 @@ Friend NotInheritable Class TerminUi
         SyncLock vSperre
             If vThread IsNot Nothing Then Return
             vThread = New Thread(Sub()
+                                     ' The program works with German dates ("dd.MM.yyyy"), as on the practice's computers.
+                                     Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+                                     Thread.CurrentThread.CurrentUICulture = New Globalization.CultureInfo("de-DE")
                                      WindowsFormsSynchronizationContext.AutoInstall = False
                                      SynchronizationContext.SetSynchronizationContext(New TerminUi)
                                      Dim vEintrag As Tuple(Of SendOrPostCallback, Object) = Nothing
@@ -68,24 +71,35 @@ Friend NotInheritable Class TerminUi
     End Sub
 
     ''' <summary>Runs pAktion on the UI thread (after the one-time preparation) and waits for it.</summary>
-    Friend Shared Sub Ausfuehren(pAktion As Func(Of Task), Optional pTimeoutMs As Integer = 180000)
+    Friend Shared Sub Ausfuehren(pAktion As Func(Of Task), Optional pTimeoutMs As Integer = 90000)
         Starten()
         Dim vErgebnis As New TaskCompletionSource(Of Boolean)
         vWarteschlange.Add(Tuple.Create(Of SendOrPostCallback, Object)(
             Async Sub(s)
                 Try
-                    If Not vVorbereitet Then
-                        Await Vorbereiten()
-                        vVorbereitet = True
-                    End If
-                    Await pAktion()
+                    vMeldungen.Clear()
+                    Await MitMeldungen(
+                        Async Function()
+                            If Not vVorbereitet Then
+                                Await Vorbereiten()
+                                vVorbereitet = True
+                            End If
+                            Await pAktion()
+                        End Function)
                     vErgebnis.SetResult(True)
                 Catch ex As Exception
                     vErgebnis.SetException(ex)
                 End Try
             End Sub, Nothing))
-        If Not vErgebnis.Task.Wait(pTimeoutMs) Then Throw New TimeoutException("UI-Thread: Zeitüberschreitung")
+        Try
+            If Not vErgebnis.Task.Wait(pTimeoutMs) Then Throw New TimeoutException("UI-Thread: Zeitüberschreitung | Meldungen: " & String.Join(" / ", vMeldungen))
+        Catch ex As AggregateException
+            Throw New Exception(ex.InnerException.Message & " | Meldungen: " & String.Join(" / ", vMeldungen), ex.InnerException)
+        End Try
     End Sub
+
+    ''' <summary>Texts of the message boxes the program showed during the last Ausfuehren.</summary>
+    Friend Shared ReadOnly vMeldungen As New List(Of String)
 
     ''' <summary>
     ''' Start-up the program would do: host folder and mandant, database from rehajava.ini,
@@ -111,6 +125,7 @@ Friend NotInheritable Class TerminUi
     ' ---------------------------------------------------------------- database helpers of the tests
 
     Friend Shared Function Verbindung() As MySqlConnection
+        If Not vVorbereitet Then Ausfuehren(Function() Task.Delay(1))
         Dim vConn As New MySqlConnection(vConnectionString)
         vConn.Open()
         Return vConn
@@ -148,10 +163,9 @@ Friend NotInheritable Class TerminUi
             vCmd.Parameters.AddWithValue("@datum", pDatum.Date)
             Using vReader = vCmd.ExecuteReader()
                 If vReader.Read() Then
-                    For i As Integer = 1 To 60
-                        If IsDBNull(vReader("TS" & i)) Then Exit For
+                    For i As Integer = 1 To CInt(Val(vReader("BELEGT").ToString))
                         vListe.Add(vReader("T" & i).ToString.Trim & "|" & vReader("N" & i).ToString.Trim & "|" &
-                                   vReader("TS" & i).ToString.Substring(0, 5) & "|" & vReader("TE" & i).ToString.Substring(0, 5))
+                                   Microsoft.VisualBasic.Left(vReader("TS" & i).ToString, 5) & "|" & Microsoft.VisualBasic.Left(vReader("TE" & i).ToString, 5))
                     Next
                 End If
             End Using
@@ -188,7 +202,10 @@ Friend NotInheritable Class TerminUi
             AddHandler vTimer.Tick, Sub()
                                         For Each vForm As Form In Application.OpenForms.Cast(Of Form).ToList()
                                             If vForm.GetType.Name.Contains("MessageBox") Then
-                                                vTexte.Add(String.Join(" ", vForm.Controls.Cast(Of Control).Select(Function(c) c.Text)))
+                                                Dim vText As String = vForm.Text & ": " & String.Join(" ", vForm.Controls.Cast(Of Control).Select(Function(c) c.Text))
+                                                vTexte.Add(vText)
+                                                vMeldungen.Add(vText)
+                                                Console.WriteLine("Meldung: " & vText)
                                                 vForm.DialogResult = DialogResult.OK
                                                 vForm.Close()
                                             End If
@@ -453,6 +470,15 @@ Public Class TerminTests
                         Kalender(7, vBeh, 4 + i, f) = vQuelle(i, f)
                     Next
                 Next
+                For i As Integer = 0 To 3
+                    Kalender(7, vBeh, i, 0) = "" : Kalender(7, vBeh, i, 1) = "" : Kalender(7, vBeh, i, 3) = "15"
+                    Kalender(7, vBeh, i, 2) = TimeSpan.FromMinutes(7 * 60 + 15 * i).ToString("hh\:mm\:ss")
+                    Kalender(7, vBeh, i, 4) = TimeSpan.FromMinutes(7 * 60 + 15 * (i + 1)).ToString("hh\:mm\:ss")
+                Next
+                For i As Integer = 0 To 59
+                    vDummyRows(7, vBeh, i) = 0
+                Next
+                BelegteTermine(7, vBeh) = 7
                 KalenderMarkierung(0) = "17.03.2026" : KalenderMarkierung(1) = "1" : KalenderMarkierung(2) = vBeh.ToString
                 ReDim vDragBlock(1, 4)
                 vDragBlock(0, 0) = "30" : vDragBlock(0, 1) = "15" : vDragBlock(0, 2) = "15" : vDragBlock(0, 4) = "5"

@@ -11,17 +11,53 @@ Public Class TerminfolgeTests
     Private Shared ReadOnly vRun As String = If(Environment.GetEnvironmentVariable("RUN"), "/tmp/wochenplan-run")
 
     ''' <summary>
+    ''' The program reads and writes dates as "dd.MM.yyyy" in the current culture, as on a German
+    ''' workstation.
+    ''' </summary>
+    Shared Sub New()
+        Globalization.CultureInfo.DefaultThreadCurrentCulture = New Globalization.CultureInfo("de-DE")
+        Globalization.CultureInfo.DefaultThreadCurrentUICulture = New Globalization.CultureInfo("de-DE")
+    End Sub
+
+    ''' <summary>
     ''' Shows the week of pDatum and marks the day and therapist 01 the way a click into the
     ''' calendar does (day, column, grid row; Behandler(7) and Datum_Org of the edit panel).
     ''' </summary>
     Private Shared Async Function TagMarkieren(pDatum As Date) As Task(Of Integer)
-        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
         Await TerminUi.WocheAnzeigen(pDatum.AddDays(-DatumToIndexTag(pDatum, 0)))
         Dim vSpalte As Integer = TerminUi.Spalte(1)
         markierterTermin = {DatumToIndexTag(pDatum, 0), vSpalte, 1}
         Behandler(7) = Behandler(vSpalte)
         MyProject.Forms.Kalenderblatt.UserControl3_Editierfeld1.Datum_Org = pDatum.ToString("dd.MM.yyyy")
         Return vSpalte
+    End Function
+
+    ''' <summary>
+    ''' Runs the Click handler of a main menu item. (The main window is not shown in the tests, and
+    ''' Mono ignores PerformClick on items of a hidden menu.)
+    ''' </summary>
+    Private Shared Sub Menue(pItem As String)
+        GetType(Kalenderblatt).GetMethod(pItem & "_Click", BindingFlags.NonPublic Or BindingFlags.Instance).
+            Invoke(MyProject.Forms.Kalenderblatt, {MyProject.Forms.Kalenderblatt, EventArgs.Empty})
+    End Sub
+
+    ''' <summary>The filled slots of a calendar day as "T|N|TS|TE".</summary>
+    Private Shared Function Eintraege(pDatum As Date, pNummer As Integer) As List(Of String)
+        Dim vListe As New List(Of String)
+        Using vConn = TerminUi.Verbindung(), vCmd As New MySqlConnector.MySqlCommand("SELECT * FROM flexkc WHERE BEHANDLER=@beh AND DATUM=@datum", vConn)
+            vCmd.Parameters.AddWithValue("@beh", pNummer.ToString("00") & "BEHANDLER")
+            vCmd.Parameters.AddWithValue("@datum", pDatum.Date)
+            Using vReader = vCmd.ExecuteReader()
+                If vReader.Read() Then
+                    For i As Integer = 1 To 60
+                        If Not IsDBNull(vReader("T" & i)) AndAlso vReader("T" & i).ToString.Trim <> "" Then
+                            vListe.Add(vReader("T" & i).ToString.Trim & "|" & vReader("N" & i).ToString.Trim & "|" & vReader("TS" & i).ToString & "|" & vReader("TE" & i).ToString)
+                        End If
+                    Next
+                End If
+            End Using
+        End Using
+        Return vListe
     End Function
 
     ' ---------------------------------------------------------------------------------------------
@@ -63,9 +99,12 @@ Public Class TerminfolgeTests
                 TerminUi.TagZuruecksetzen(vDienstag, 1)
                 Await TagMarkieren(vDienstag)
                 Dim vForm As Terminfolge = frm_Terminfolge
+                vForm.Show()
                 vForm.ButtonListeLoeschen.PerformClick()
                 vForm.Editierpanel_T_Neu.Text = "Mustermann, Max\1"
                 vForm.Editierpanel_N_Neu.Text = "KG1001"
+                ' The name change reloads the patient's appointments behind a progress window.
+                Await Task.Delay(1500)
                 vForm.NumericUpDown_TD.Value = 30
                 vForm.Terminfolge_Vorschlagslisten_initialisieren()
                 ' Reserve the first proposal (its ">" button, column 1) as a click would.
@@ -81,8 +120,60 @@ Public Class TerminfolgeTests
                 End While
                 Await Task.Delay(2500)
                 Assert.Equal("gebucht", vForm.ListView1.Items(0).SubItems(5).Text)
-                Assert.Contains("Mustermann, Max\1|KG1001|08:00|08:30", TerminUi.Tag(vDienstag, 1))
+                Assert.Contains("Mustermann, Max\1|KG1001|08:00:00|08:30:00", Eintraege(vDienstag, 1))
                 vForm.ButtonListeLoeschen.PerformClick()
+                vForm.Close()
+                TerminUi.TagZuruecksetzen(vDienstag, 1)
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub Terminfolge_buchtGruppentermin()
+        TerminUi.Ausfuehren(
+            Async Function()
+                Dim vDienstag As Date = TerminUi.Werktag(1, 1)
+                TerminUi.TagZuruecksetzen(vDienstag, 1)
+                ' A group template, as defined with "Gruppentermine definieren".
+                Dim vVorlage As Integer
+                Using vConn = TerminUi.Verbindung(), vCmd As New MySqlConnector.MySqlCommand("INSERT INTO flexkcgruppentermine (vorlage, Bezeichnung) VALUES (1, @b); SELECT LAST_INSERT_ID()", vConn)
+                    vCmd.Parameters.AddWithValue("@b", "Terminfolge-Gruppe")
+                    vVorlage = CInt(vCmd.ExecuteScalar())
+                End Using
+                Await TagMarkieren(vDienstag)
+                Dim vForm As Terminfolge = frm_Terminfolge
+                vForm.Show()
+                vForm.ButtonListeLoeschen.PerformClick()
+                ' What the group dialog (Button_NameGruppe) hands back for the chosen template.
+                vForm.Editierpanel_T_Neu.Text = "Terminfolge-Gruppe"
+                vForm.Editierpanel_N_Neu.Text = vVorlage.ToString("000") & vTerminstatusString(2)
+                Await Task.Delay(1500)
+                vForm.NumericUpDown_TD.Value = 30
+                vForm.Terminfolge_Vorschlagslisten_initialisieren()
+                GetType(Terminfolge).GetMethod("DataGridView1_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+                    Invoke(vForm, {vForm.DataGridView1, New DataGridViewCellEventArgs(1, 0)})
+                vForm.Button_Buchen.PerformClick()
+                Dim vEnde As Date = Now.AddSeconds(120)
+                While vForm.ListView1.Items(0).SubItems(5).Text = "offen" AndAlso Now < vEnde
+                    Await Task.Delay(100)
+                End While
+                Await Task.Delay(2500)
+                Assert.Equal("gebucht", vForm.ListView1.Items(0).SubItems(5).Text)
+                ' The slot carries a new group record (a copy of the template), not the template.
+                Dim vEintrag As String = Eintraege(vDienstag, 1).Single(Function(x) x.StartsWith("Terminfolge-Gruppe|"))
+                Dim vGruppe As Integer = CInt(Val(vEintrag.Split("|"c)(1)))
+                Assert.EndsWith(vTerminstatusString(2), vEintrag.Split("|"c)(1))
+                Assert.True(vGruppe > vVorlage)
+                Using vConn = TerminUi.Verbindung(), vCmd As New MySqlConnector.MySqlCommand("SELECT vorlage FROM flexkcgruppentermine WHERE id=@id", vConn)
+                    vCmd.Parameters.AddWithValue("@id", vGruppe)
+                    Assert.Equal(0, CInt(vCmd.ExecuteScalar()))
+                End Using
+                vForm.ButtonListeLoeschen.PerformClick()
+                vForm.Close()
+                Using vConn = TerminUi.Verbindung(), vCmd As New MySqlConnector.MySqlCommand("DELETE FROM flexkcgruppentermine WHERE id IN (@v, @g)", vConn)
+                    vCmd.Parameters.AddWithValue("@v", vVorlage)
+                    vCmd.Parameters.AddWithValue("@g", vGruppe)
+                    vCmd.ExecuteNonQuery()
+                End Using
                 TerminUi.TagZuruecksetzen(vDienstag, 1)
             End Function)
     End Sub
@@ -91,12 +182,23 @@ Public Class TerminfolgeTests
     Public Sub Terminzettel_zeigtMarkiertenTerminMitQRCode()
         TerminUi.Ausfuehren(
             Async Function()
-                Dim vMontag As Date = TerminUi.Werktag(1, 0)
-                TerminUi.TagZuruecksetzen(vMontag, 1)
-                Dim vSpalte As Integer = Await TagMarkieren(vMontag)
-                ' Grid row of slot 3 (index 2, 08:30 "Mustermann, Max\1").
+                Dim vTag As Date = TerminUi.Werktag(2, 1)
+                TerminUi.TagZuruecksetzen(vTag, 1)
+                ' The appointment 08:30 "Mustermann, Max\1" (slot 3 of the day).
+                Using vConn = TerminUi.Verbindung(), vCmd As New MySqlConnector.MySqlCommand("UPDATE flexkc SET T3=@t, N3=@n WHERE BEHANDLER='01BEHANDLER' AND DATUM=@datum", vConn)
+                    vCmd.Parameters.AddWithValue("@t", "Mustermann, Max\1")
+                    vCmd.Parameters.AddWithValue("@n", "KG1001")
+                    vCmd.Parameters.AddWithValue("@datum", vTag.Date)
+                    vCmd.ExecuteNonQuery()
+                End Using
+                Dim vSpalte As Integer = Await TagMarkieren(vTag)
+                Dim vSlot As Integer = -1
+                For i As Integer = 0 To BelegteTermine(1, vSpalte) - 1
+                    If Kalender(1, vSpalte, i, 0) = "Mustermann, Max\1" AndAlso Kalender(1, vSpalte, i, 2).StartsWith("08:30") Then vSlot = i
+                Next
+                Assert.True(vSlot >= 0)
                 Dim vZeile As Integer = 0
-                While KalenderIndexErmitteln(0, vSpalte, vZeile) < 2
+                While KalenderIndexErmitteln(1, vSpalte, vZeile) < vSlot
                     vZeile += 1
                 End While
                 markierterTermin(2) = vZeile
@@ -105,14 +207,14 @@ Public Class TerminfolgeTests
                 IO.File.WriteAllText(vVorlage, "<html><body>[TERMINE]<p><!--DATUMxx--> <!--ZEITxx--> <!--STAMM04xx--></p><!--QRaxx-->[/TERMINE]</body></html>")
                 vTerminvorlage_Druck = New String(1, 1) {{"1", "QR"}, {vTerminvorlage_Druck(1, 0), "test_qr.shtml"}}
 
-                MyProject.Forms.Kalenderblatt.TerminzettelAnzeigenToolStripMenuItem.PerformClick()
+                Menue("TerminzettelAnzeigenToolStripMenuItem")
 
                 Assert.Equal(1, TerminlisteCount)
                 Assert.Equal("Mustermann, Max\1", Terminlistenfeld(2, 1))
                 Assert.Equal("08:30", Terminlistenfeld(1, 1))
                 Dim vZettel As Terminliste = MyProject.Forms.Terminliste
                 Assert.True(vZettel.Visible)
-                Assert.Contains(vMontag.ToString("dd.MM.yyyy") & " 08:30 Mustermann", vZettel.vHTML)
+                Assert.Contains(vTag.ToString("dd.MM.yyyy") & " 08:30 Mustermann", vZettel.vHTML)
                 Assert.Contains("<img src='data:image/png;base64,", vZettel.vHTML)
                 Assert.NotNull(vZettel.PictureBox_Vorschau.Image)
                 ' The QR code holds the appointment's VEVENT: at 4 pixels per module and the
@@ -122,6 +224,7 @@ Public Class TerminfolgeTests
                     Assert.True(vQR.Width >= 116)
                 End Using
                 vZettel.Close()
+                TerminUi.TagZuruecksetzen(vTag, 1)
             End Function)
     End Sub
 
@@ -129,8 +232,7 @@ Public Class TerminfolgeTests
     Public Sub Terminzettel_druckenSendetBelegAnDenBelegdrucker()
         TerminUi.Ausfuehren(
             Async Function()
-                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-                Dim vDatei As String = IO.Path.Combine(vRun, "printer-net.bin")
+                        Dim vDatei As String = IO.Path.Combine(vRun, "printer-net.bin")
                 Dim vPort As String = If(Environment.GetEnvironmentVariable("WP_PRINTER_PORT"), "9100")
                 Dim vEinstellung As New Specialized.StringCollection
                 vEinstellung.AddRange({"1", "127.0.0.1", vPort, "", "", "576", "48", "64"})
@@ -172,7 +274,7 @@ Public Class TerminfolgeTests
         TerminUi.Ausfuehren(
             Async Function()
                 Dim vForm As Terminfolge = frm_Terminfolge
-                MyProject.Forms.Kalenderblatt.TerminfolgeAnlegenToolStripMenuItem.PerformClick()
+                Menue("TerminfolgeAnlegenToolStripMenuItem")
                 Assert.True(vForm.Visible)
                 Assert.True(frm_TerminfolgeAktiv)
                 vForm.Close()
@@ -204,8 +306,7 @@ Public Class TerminfolgeTests
     Public Sub Terminzettel_wiederholtTerminblockJeTermin()
         TerminUi.Ausfuehren(
             Async Function()
-                Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
-                Dim vVorlage As String = IO.Path.Combine(vRun, "tp", "vorlagen", vMandant, "test_block.shtml")
+                        Dim vVorlage As String = IO.Path.Combine(vRun, "tp", "vorlagen", vMandant, "test_block.shtml")
                 IO.File.WriteAllText(vVorlage, "<p>Kopf <!--NAME02--> <!--TEXT1--></p>[TERMINE]<p>T<!--Nxx-->=<!--ZEITxx--></p>[/TERMINE]<p>Ende</p>")
                 vTerminvorlage_Druck = New String(1, 1) {{"1", "Block"}, {"", "test_block.shtml"}}
                 Terminlistenfeld = New String(6, 99) {}

@@ -1,85 +1,91 @@
-Imports System.Threading
 Imports MySqlConnector
-Imports Wochenplan
+Imports Wochenplan.My
 
 ''' <summary>
 ''' Jobs of the Datei menu around the weekly template (WAZ): transfer of the template into the
 ''' calendar, clearing the calendar and the template, a new empty calendar year, the booking journal
-''' and the locks of this workstation -- run through the program's own routines against the stub
-''' MariaDB (stubs/env.sh). The tests use days in 2039/2040 and therapist numbers the seed does not
-''' use (or restore what they change), so the seeded weeks stay as they are.
+''' and the locks of this workstation -- run through the program's own routines on the UI thread of
+''' TerminUi (TerminTests.vb) against the stub MariaDB (stubs/env.sh). The tests write only days
+''' from 2030 on and an unused therapist number (and remove them again), so the seeded weeks stay.
 ''' </summary>
 Public Class WAZTests
+    Implements IDisposable
 
 #Region "Umgebung"
 
-    Private Shared ReadOnly Property KB As Kalenderblatt
-        Get
-            Return Global.Wochenplan.My.MyProject.Forms.Kalenderblatt
-        End Get
-    End Property
+    Private ReadOnly vRechteAlt As Object
+    Private Shared vBehandlerAlt As Byte()
 
-    Private Shared ReadOnly Property WAZDialog As Form_WAZuebertragen
-        Get
-            Return Global.Wochenplan.My.MyProject.Forms.Form_WAZuebertragen
-        End Get
-    End Property
+    ' Several runs of the suite may share the stub database at once, so each run writes its own
+    ' weeks and its own unused therapist number, both taken from the process id.
+    Private Shared ReadOnly vLauf As Integer = Process.GetCurrentProcess().Id Mod 100
+    Private Shared ReadOnly vTestBehandler As Integer = 40 + vLauf Mod 50
 
-    ''' <summary>The stub database of stubs/env.sh (port WP_DB_PORT, default 3306).</summary>
-    Private Shared Function Verbindungstext() As String
-        Dim b As New MySqlConnectionStringBuilder With {
-            .Server = "127.0.0.1",
-            .Port = CUInt(If(Environment.GetEnvironmentVariable("WP_DB_PORT"), "3306")),
-            .UserID = "wochenplan",
-            .Password = "wochenplan_pw",
-            .Database = "wochenplan",
-            .Pooling = False}
-        Return b.ConnectionString
+    ''' <summary>Monday of week pNr of this run (from 2030 on).</summary>
+    Private Shared Function Testwoche(pNr As Integer) As Date
+        Return New Date(2030, 1, 7).AddDays(7 * (vLauf * 6 + pNr))
     End Function
 
+    ''' <summary>The program's start-up (TerminUi) is done before the first test writes its data.</summary>
+    Public Sub New()
+        TerminUi.Ausfuehren(Function() Task.CompletedTask)
+        vRechteAlt = UserLevelAktiv
+    End Sub
+
+    ''' <summary>The host user's rights as they were before the test.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        UserLevelAktiv = vRechteAlt
+        If vBehandlerAlt IsNot Nothing Then
+            Array.Copy(vBehandlerAlt, Behandler, vBehandlerAlt.Length)
+            vBehandlerAlt = Nothing
+        End If
+    End Sub
+
     ''' <summary>
-    ''' The state the program has after its start for the stub practice: connection, the therapists
-    ''' 01..03 in the first three columns, the dated calendar and no marked appointment.
+    ''' The state each test starts from: the dated calendar, nothing marked, no batch connection,
+    ''' therapist 02 (whose seeded template week the transfer tests copy) in a column, a host user
+    ''' with the rights 0, 2 and 4 (right 4: clear calendar/WAZ, transfer WAZ, new year,
+    ''' delete locks) as the host lookup at the start hands them over (UserLevelAktiv), the frame
+    ''' rebuilt with these rights and the refresh timer stopped.
     ''' </summary>
     Private Shared Sub ProgrammVorbereiten()
-        vConnectionString = Verbindungstext()
-        vConnectionTyp = 1
-        gMyConnection = Nothing
-        Behandler = New Byte() {1, 2, 3, 0, 0, 0, 0, 0}
-        For i As Integer = 1 To 99
-            If String.IsNullOrEmpty(Matchcode(i)) Then Matchcode(i) = i.ToString
-        Next
-        Matchcode(1) = "Anna" : Matchcode(2) = "Bert" : Matchcode(3) = "Carla" : Matchcode(9) = "Test09"
-        MatchcodeAktiv(1) = True : MatchcodeAktiv(2) = True : MatchcodeAktiv(3) = True : MatchcodeAktiv(9) = True
         WAZaktiv = False
         datenTabelle = "flexkc"
         datenMaxTermine = 60
         markierterTermin = {-1, -1, -1}
-        KB.Form1NeuAufbauen()
+        gMyConnection = Nothing
+        ' Under Mono a My.Settings.Save() of another test writes every setting it never read as an
+        ' empty value; the clearing routines need the connection wait ("WAIT nnn").
+        If Val(Right(MySettings.Default.ConnectionWait, 3)) = 0 Then
+            MySettings.Default.ConnectionWait = CStr(MySettings.Default.Properties("ConnectionWait").DefaultValue)
+        End If
+        If Array.IndexOf(Behandler, CByte(2), 0, 7) < 0 Then
+            vBehandlerAlt = CType(Behandler.Clone(), Byte())
+            Behandler(1) = 2
+        End If
+        Dim rechte(20) As Boolean
+        rechte(0) = True : rechte(2) = True : rechte(4) = True
+        UserLevelAktiv = rechte
+        MyProject.Forms.Kalenderblatt.Form1NeuAufbauen()
+        MyProject.Forms.Kalenderblatt.Timer_Aktualisieren.Stop()
     End Sub
 
     Private Shared Sub Sql(pSql As String, ParamArray pWerte() As Object)
-        Using c As New MySqlConnection(Verbindungstext())
-            c.Open()
-            Using cmd As New MySqlCommand(pSql, c)
-                For i As Integer = 0 To pWerte.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i.ToString, pWerte(i))
-                Next
-                cmd.ExecuteNonQuery()
-            End Using
+        Using c = TerminUi.Verbindung(), cmd As New MySqlCommand(pSql, c)
+            For i As Integer = 0 To pWerte.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i.ToString, pWerte(i))
+            Next
+            cmd.ExecuteNonQuery()
         End Using
     End Sub
 
     Private Shared Function Wert(pSql As String, ParamArray pWerte() As Object) As Object
-        Using c As New MySqlConnection(Verbindungstext())
-            c.Open()
-            Using cmd As New MySqlCommand(pSql, c)
-                For i As Integer = 0 To pWerte.Length - 1
-                    cmd.Parameters.AddWithValue("@p" & i.ToString, pWerte(i))
-                Next
-                Dim w As Object = cmd.ExecuteScalar()
-                Return If(w Is DBNull.Value, Nothing, w)
-            End Using
+        Using c = TerminUi.Verbindung(), cmd As New MySqlCommand(pSql, c)
+            For i As Integer = 0 To pWerte.Length - 1
+                cmd.Parameters.AddWithValue("@p" & i.ToString, pWerte(i))
+            Next
+            Dim w As Object = cmd.ExecuteScalar()
+            Return If(w Is DBNull.Value, Nothing, w)
         End Using
     End Function
 
@@ -111,41 +117,43 @@ Public Class WAZTests
         Sql("DELETE FROM flexkc WHERE BEHANDLER=@p0 AND DATUM>=@p1 AND DATUM<=@p2", Schluessel(pNr), pVon, pBis)
     End Sub
 
-    Private Shared Function Mittwoch(pAb As Date) As Date
-        Dim d As Date = pAb.Date
-        While d.DayOfWeek <> DayOfWeek.Wednesday
-            d = d.AddDays(1)
-        End While
-        Return d
-    End Function
-
     ''' <summary>
-    ''' Transfers the template of therapist 02 (column 1) for the weekdays pTage (0 Monday .. 6 Sunday)
-    ''' into pVon..pBis through Form_WAZuebertragen and returns the report of Form_WAZprotokoll ("" when
+    ''' Transfers the template of therapist 02 for the weekdays pTage (0 Monday .. 6 Sunday) into
+    ''' pVon..pBis through Form_WAZuebertragen and returns the report of Form_WAZprotokoll ("" when
     ''' everything was booked).
     ''' </summary>
     Private Shared Function Uebertragen(pVon As Date, pBis As Date, pFeiertage As Boolean, ParamArray pTage() As Integer) As String
-        Return UI.Ausfuehren(
+        Dim protokoll As String = ""
+        TerminUi.Ausfuehren(
             Async Function()
                 ProgrammVorbereiten()
-                Dim f As Form_WAZuebertragen = WAZDialog
+                Dim f As Form_WAZuebertragen = MyProject.Forms.Form_WAZuebertragen
+                Dim spalte As Integer = Array.IndexOf(Behandler, CByte(2), 0, 7)
+                Assert.True(spalte >= 0, "Behandler 02 ist keine Spalte")
                 Await WochenarbeitszeitLesen()
                 f.WAZauswahlAufbauen()
                 For r As Integer = 0 To f.DataGridView1.Rows.Count - 1
                     For d As Integer = 0 To 6
-                        f.DataGridView1.Rows(r).Cells(d).Value = (f.wazBehandlerIndex(r) = 1 AndAlso pTage.Contains(d))
+                        f.DataGridView1.Rows(r).Cells(d).Value = (f.wazBehandlerIndex(r) = spalte AndAlso pTage.Contains(d))
                     Next
                 Next
-                Dim protokoll As String = ""
                 Using w As New Dialogwaechter(Sub(dlg)
                                                   If TypeOf dlg Is Form_WAZprotokoll Then protokoll = DirectCast(dlg, Form_WAZprotokoll).TextBox1.Text
                                                   dlg.DialogResult = DialogResult.OK
                                               End Sub)
                     Assert.True(Await f.WAZuebertragen(pVon, pBis, pFeiertage), String.Join(" | ", w.Gesehen))
                 End Using
-                Return protokoll
             End Function)
+        Return protokoll
     End Function
+
+    ''' <summary>Marks only therapist pNr in Form_BehandlerAuswahl and confirms with its OK button.</summary>
+    Private Shared Sub BehandlerWaehlen(pDialog As Form_BehandlerAuswahl, pNr As Integer)
+        For i As Integer = 0 To pDialog.CheckedListBox1.Items.Count - 1
+            pDialog.CheckedListBox1.SetItemChecked(i, pDialog.CheckedListBox1.Items(i).ToString.EndsWith(" (" & pNr.ToString & ")"))
+        Next
+        pDialog.Button_OK.PerformClick()
+    End Sub
 
 #End Region
 
@@ -154,7 +162,7 @@ Public Class WAZTests
     <Fact>
     Public Sub WAZuebertragen_schreibtFreienTagUndMeldetKollisionMitGebuchtemTermin()
         ' Therapist 02's Wednesday template holds "Schmidt, Anna\3" at 08:00-08:30 (seed).
-        Dim frei As Date = Mittwoch(New Date(2039, 6, 1))
+        Dim frei As Date = Testwoche(0).AddDays(2)
         Dim belegt As Date = frei.AddDays(7)
         Try
             TagAnlegen(2, frei)
@@ -173,15 +181,15 @@ Public Class WAZTests
 
     <Fact>
     Public Sub TerminkalenderLeeren_machtDieTageDesBehandlersFrei()
-        Dim tag As Date = New Date(2039, 7, 5)
+        Dim tag As Date = Testwoche(2)
         Try
             TagAnlegen(2, tag, "Test, Leeren")
             TagAnlegen(3, tag, "Test, Bleibt")
 
-            UI.Ausfuehren(Async Function()
-                              ProgrammVorbereiten()
-                              Return Await SQL_TerminkalenderLeeren(tag, tag, 2)
-                          End Function)
+            TerminUi.Ausfuehren(Async Function()
+                                    ProgrammVorbereiten()
+                                    Assert.True(Await SQL_TerminkalenderLeeren(tag, tag, 2))
+                                End Function)
 
             Assert.Equal("1", Feld(2, tag, "BELEGT").ToString)
             Assert.Equal("@FREI", Feld(2, tag, "N1"))
@@ -198,32 +206,37 @@ Public Class WAZTests
         Try
             For art As Integer = 1 To 2
                 Sql("INSERT INTO masken (BEHANDLER, ART, BELEGT, T1, N1, TS1, TD1, TE1, T2, N2, TS2, TD2, TE2) VALUES " &
-                    "(@p0, @p1, 2, 'Team', '', '07:00:00', '60', '08:00:00', '', '@FREI', '08:00:00', '840', '22:00:00')", Schluessel(9), art)
+                    "(@p0, @p1, 2, 'Team', '', '07:00:00', '60', '08:00:00', '', '@FREI', '08:00:00', '840', '22:00:00')", Schluessel(vTestBehandler), art)
             Next
 
-            UI.Ausfuehren(Async Function()
-                              ProgrammVorbereiten()
-                              Return Await SQL_WAZLeeren(True, False, False, False, False, False, False, 9)
-                          End Function)
+            TerminUi.Ausfuehren(Async Function()
+                                    ProgrammVorbereiten()
+                                    Assert.True(Await SQL_WAZLeeren(True, False, False, False, False, False, False, vTestBehandler))
+                                End Function)
 
-            Assert.Equal("1", Wert("SELECT BELEGT FROM masken WHERE BEHANDLER=@p0 AND ART=1", Schluessel(9)).ToString)
-            Assert.Equal("@FREI", Wert("SELECT N1 FROM masken WHERE BEHANDLER=@p0 AND ART=1", Schluessel(9)))
-            Assert.Null(Wert("SELECT TS2 FROM masken WHERE BEHANDLER=@p0 AND ART=1", Schluessel(9)))
-            Assert.Equal("Team", Wert("SELECT T1 FROM masken WHERE BEHANDLER=@p0 AND ART=2", Schluessel(9)))
+            Assert.Equal("1", Wert("SELECT BELEGT FROM masken WHERE BEHANDLER=@p0 AND ART=1", Schluessel(vTestBehandler)).ToString)
+            Assert.Equal("@FREI", Wert("SELECT N1 FROM masken WHERE BEHANDLER=@p0 AND ART=1", Schluessel(vTestBehandler)))
+            Assert.Null(Wert("SELECT TS2 FROM masken WHERE BEHANDLER=@p0 AND ART=1", Schluessel(vTestBehandler)))
+            Assert.Equal("Team", Wert("SELECT T1 FROM masken WHERE BEHANDLER=@p0 AND ART=2", Schluessel(vTestBehandler)))
         Finally
-            Sql("DELETE FROM masken WHERE BEHANDLER=@p0", Schluessel(9))
+            Sql("DELETE FROM masken WHERE BEHANDLER=@p0", Schluessel(vTestBehandler))
         End Try
     End Sub
 
     <Fact>
     Public Sub NeuesKalenderjahr_legtFuerDenGewaehltenBehandlerJedenTagFreiAn()
+        Dim meldungen As New List(Of String)
+        Dim matchcodeAlt As String = Matchcode(vTestBehandler)
+        Dim aktivAlt As Boolean = MatchcodeAktiv(vTestBehandler)
         Try
-            Dim meldungen As List(Of String) = UI.Ausfuehren(
+            TerminUi.Ausfuehren(
                 Async Function()
                     ProgrammVorbereiten()
+                    Matchcode(vTestBehandler) = "Test" & vTestBehandler.ToString
+                    MatchcodeAktiv(vTestBehandler) = True
                     Using w As New Dialogwaechter(Sub(dlg)
                                                       If TypeOf dlg Is Form_BehandlerAuswahl Then
-                                                          BehandlerWaehlen(DirectCast(dlg, Form_BehandlerAuswahl), 9)
+                                                          BehandlerWaehlen(DirectCast(dlg, Form_BehandlerAuswahl), vTestBehandler)
                                                           Return
                                                       End If
                                                       ' the InputBox asks for the year
@@ -231,36 +244,39 @@ Public Class WAZTests
                                                       If jahr IsNot Nothing Then jahr.Text = "2040"
                                                       dlg.DialogResult = DialogResult.OK
                                                   End Sub)
-                        KB.NeuesLeeresKalenderjahrAnlegenToolStripMenuItem.PerformClick()
-                        ' neuesKalenderjahrAnlegen runs on its own; it ends with its message.
+                        MyProject.Forms.Kalenderblatt.NeuesLeeresKalenderjahrAnlegenToolStripMenuItem.PerformClick()
+                        ' neuesKalenderjahrAnlegen runs on by itself and ends with its message.
                         Dim warten As Integer = 0
                         While Not w.Gesehen.Any(Function(m) m.Contains("2040 wurde angelegt")) AndAlso warten < 1200
                             Await Task.Delay(100)
                             warten += 1
                         End While
-                        Return w.Gesehen.ToList()
+                        meldungen.AddRange(w.Gesehen)
                     End Using
                 End Function)
 
             Assert.Contains(meldungen, Function(m) m.Contains("2040 wurde angelegt"))
-            Assert.Equal(366L, Convert.ToInt64(Wert("SELECT COUNT(*) FROM flexkc WHERE BEHANDLER=@p0 AND YEAR(DATUM)=2040 AND N1='@FREI' AND BELEGT=1", Schluessel(9))))
-            Assert.Equal("7", Feld(9, New Date(2040, 1, 1), "ART").ToString)
+            Assert.Equal(366L, Convert.ToInt64(Wert("SELECT COUNT(*) FROM flexkc WHERE BEHANDLER=@p0 AND YEAR(DATUM)=2040 AND N1='@FREI' AND BELEGT=1", Schluessel(vTestBehandler))))
+            Assert.Equal("7", Feld(vTestBehandler, New Date(2040, 1, 1), "ART").ToString)
             Assert.Equal(0L, Convert.ToInt64(Wert("SELECT COUNT(*) FROM flexkc WHERE BEHANDLER=@p0 AND YEAR(DATUM)=2040", Schluessel(2))))
         Finally
-            TageLoeschen(9, New Date(2040, 1, 1), New Date(2040, 12, 31))
+            Matchcode(vTestBehandler) = matchcodeAlt
+            MatchcodeAktiv(vTestBehandler) = aktivAlt
+            TageLoeschen(vTestBehandler, New Date(2040, 1, 1), New Date(2040, 12, 31))
         End Try
     End Sub
 
     <Fact>
     Public Sub Buchungsliste_listetEineBuchung()
-        Dim zeile As Object() = UI.Ausfuehren(
-            Function()
+        Dim zeile As Object() = Nothing
+        TerminUi.Ausfuehren(
+            Async Function()
                 Dim liste = frm_Buchungsliste
                 Dim vorher As Integer = liste.DataGridView1.Rows.Count
                 liste.WriteBuchung("Termin neu anlegen", "Bert", New Date(2039, 6, 1), "08:00:00", "30", "Schmidt, Anna\3", "KG1002")
                 Assert.Equal(vorher + 1, liste.DataGridView1.Rows.Count)
-                Dim r = liste.DataGridView1.Rows(liste.DataGridView1.Rows.Count - 1)
-                Return Task.FromResult(r.Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value).ToArray())
+                zeile = liste.DataGridView1.Rows(vorher).Cells.Cast(Of DataGridViewCell).Select(Function(c) c.Value).ToArray()
+                Await Task.Delay(1)
             End Function)
 
         Assert.Equal(New Object() {"Termin neu anlegen", "Bert", "01.06.2039", "08:00:00", "30", "Schmidt, Anna\3", "KG1002"}, zeile.Skip(1).ToArray())
@@ -268,18 +284,18 @@ Public Class WAZTests
     End Sub
 
     <Fact>
-    Public Sub SperrenFreigeben_laesstKeineSperreDieserStationZurueck()
+    Public Sub ProgrammBeenden_SperrenFreigeben_laesstKeineSperreDieserStationZurueck()
         Dim pid As String = Process.GetCurrentProcess().Id.ToString
         Try
-            Dim gesperrt As Boolean = UI.Ausfuehren(
-                Function()
-                    ProgrammVorbereiten()
-                    Return Task.FromResult(CBool(dbLock("1", "02.06.2039", -1)))
-                End Function)
-            Assert.True(gesperrt)
-            Assert.Equal(1L, Convert.ToInt64(Wert("SELECT COUNT(*) FROM flexlock WHERE sperrid=@p0", pid)))
-
-            UI.Ausfuehren(Function() Task.FromResult(dbLock("", "", 0)))
+            TerminUi.Ausfuehren(Async Function()
+                                    ProgrammVorbereiten()
+                                    Dim spalte As Integer = Array.IndexOf(Behandler, CByte(2), 0, 7)
+                                    Assert.True(CBool(dbLock(spalte.ToString, Testwoche(5).ToString("dd.MM.yyyy"), -1)))
+                                    Assert.Equal(1L, Convert.ToInt64(Wert("SELECT COUNT(*) FROM flexlock WHERE sperrid=@p0", pid)))
+                                    ' what ProgrammBeenden does before the program ends
+                                    dbLock("", "", 0)
+                                    Await Task.Delay(1)
+                                End Function)
 
             Assert.Equal(0L, Convert.ToInt64(Wert("SELECT COUNT(*) FROM flexlock WHERE sperrid=@p0", pid)))
         Finally
@@ -293,13 +309,17 @@ Public Class WAZTests
 
     <Fact>
     Public Sub WAZuebertragen_laesstFeiertagUnveraendert()
-        Dim feiertag As New Date(2039, 10, 3) ' Monday, Tag der Deutschen Einheit
+        ' the first public holiday on a workday from the run's weeks on whose next week's day is none
+        Dim feiertag As Date = Testwoche(6)
+        While Not (checkFeiertag(feiertag) AndAlso feiertag.DayOfWeek <> DayOfWeek.Saturday AndAlso feiertag.DayOfWeek <> DayOfWeek.Sunday AndAlso Not checkFeiertag(feiertag.AddDays(7)))
+            feiertag = feiertag.AddDays(1)
+        End While
         Dim werktag As Date = feiertag.AddDays(7)
         Try
             TagAnlegen(2, feiertag)
             TagAnlegen(2, werktag)
 
-            Uebertragen(feiertag, werktag, True, 0)
+            Uebertragen(feiertag, werktag, True, (feiertag.DayOfWeek + 6) Mod 7)
 
             Assert.Equal("1", Feld(2, feiertag, "BELEGT").ToString)
             Assert.Equal("19", Feld(2, werktag, "BELEGT").ToString)
@@ -310,7 +330,7 @@ Public Class WAZTests
 
     <Fact>
     Public Sub WAZuebertragen_laesstNichtGewaehltenWochentagUnveraendert()
-        Dim gewaehlt As Date = Mittwoch(New Date(2039, 8, 1))
+        Dim gewaehlt As Date = Testwoche(3).AddDays(2)
         Dim donnerstag As Date = gewaehlt.AddDays(1)
         Try
             TagAnlegen(2, gewaehlt)
@@ -327,7 +347,7 @@ Public Class WAZTests
 
     <Fact>
     Public Sub WAZuebertragen_meldetVonAndererStationGesperrtenTagUndLaesstIhnStehen()
-        Dim tag As Date = Mittwoch(New Date(2039, 9, 1))
+        Dim tag As Date = Testwoche(4).AddDays(2)
         Dim sperre As String = "02BEHANDLER" & tag.ToString("dd.MM.yyyy")
         Try
             TagAnlegen(2, tag)
@@ -346,19 +366,21 @@ Public Class WAZTests
 
     <Fact>
     Public Sub SperreintraegeLoeschen_abgebrochenBleibtAllesStehen()
-        Dim sperre As String = "02BEHANDLER01.01.2039"
+        Dim sperre As String = "02BEHANDLER" & Testwoche(5).AddDays(1).ToString("dd.MM.yyyy")
+        Dim zustand As Object() = Nothing
         Try
             Sql("INSERT INTO flexlock (sperre, maschine, zeit, sperrid) VALUES (@p0, '10.0.0.99/ANDERERPC', 0, '1')", sperre)
 
-            Dim zustand As Object() = UI.Ausfuehren(
-                Function()
-                    ProgrammVorbereiten()
-                    WAZaktiv = True
-                    Using w As New Dialogwaechter(Sub(dlg) dlg.DialogResult = DialogResult.Cancel)
-                        KB.SperreintägeVollständigLöschenALLEUndNeuStartenToolStripMenuItem.PerformClick()
-                        Return Task.FromResult(New Object() {WAZaktiv, w.Gesehen.Count, Global.Wochenplan.My.MySettings.Default.Restart})
-                    End Using
-                End Function)
+            TerminUi.Ausfuehren(Async Function()
+                                    ProgrammVorbereiten()
+                                    WAZaktiv = True
+                                    Using w As New Dialogwaechter(Sub(dlg) dlg.DialogResult = DialogResult.Cancel)
+                                        MyProject.Forms.Kalenderblatt.SperreintägeVollständigLöschenALLEUndNeuStartenToolStripMenuItem.PerformClick()
+                                        zustand = {WAZaktiv, w.Gesehen.Count, MySettings.Default.Restart}
+                                    End Using
+                                    WAZaktiv = False
+                                    Await Task.Delay(1)
+                                End Function)
 
             Assert.Equal(New Object() {True, 1, False}, zustand)
             Assert.Equal(1L, Convert.ToInt64(Wert("SELECT COUNT(*) FROM flexlock WHERE sperre=@p0", sperre)))
@@ -369,14 +391,15 @@ Public Class WAZTests
 
     <Fact>
     Public Sub SperrenFreigeben_laesstSperrenAndererStationenStehen()
-        Dim sperre As String = "03BEHANDLER01.01.2039"
+        Dim sperre As String = "03BEHANDLER" & Testwoche(5).AddDays(2).ToString("dd.MM.yyyy")
         Try
             Sql("INSERT INTO flexlock (sperre, maschine, zeit, sperrid) VALUES (@p0, '10.0.0.99/ANDERERPC', 0, '1')", sperre)
 
-            UI.Ausfuehren(Function()
-                              ProgrammVorbereiten()
-                              Return Task.FromResult(dbLock("", "", 0))
-                          End Function)
+            TerminUi.Ausfuehren(Async Function()
+                                    ProgrammVorbereiten()
+                                    dbLock("", "", 0)
+                                    Await Task.Delay(1)
+                                End Function)
 
             Assert.Equal(1L, Convert.ToInt64(Wert("SELECT COUNT(*) FROM flexlock WHERE sperre=@p0", sperre)))
         Finally
@@ -386,38 +409,81 @@ Public Class WAZTests
 
     <Fact>
     Public Sub WAZAnsicht_zeigtVorlagewocheUndZurueckDenTerminkalender()
-        Dim ergebnis As Object() = UI.Ausfuehren(
+        Dim waz As Object() = Nothing
+        Dim kalender As Object() = Nothing
+        TerminUi.Ausfuehren(
             Async Function()
                 ProgrammVorbereiten()
+                Dim kb = MyProject.Forms.Kalenderblatt
+                Dim spalte As Integer = Array.IndexOf(Behandler, CByte(2), 0, 7)
                 Using w As New Dialogwaechter(Sub(dlg) dlg.DialogResult = DialogResult.OK)
-                    KB.WochenarbeitszeitDauertermineToolStripMenuItem.PerformClick()
+                    kb.WochenarbeitszeitDauertermineToolStripMenuItem.PerformClick()
                     Dim warten As Integer = 0
-                    While Not KB.WochenarbeitszeitDauertermineToolStripMenuItem.Checked AndAlso warten < 300
+                    While Not kb.WochenarbeitszeitDauertermineToolStripMenuItem.Checked AndAlso warten < 300
                         Await Task.Delay(100)
                         warten += 1
                     End While
-                    Dim waz As Object() = {WAZaktiv, datenTabelle, datenMaxTermine, monDatum.DayOfWeek, KalenderWAZ(2, 1, 1, 0),
-                                           KB.TerminkalenderToolStripMenuItem.Checked}
-                    KB.TerminkalenderToolStripMenuItem.PerformClick()
-                    Return waz.Concat({WAZaktiv, datenTabelle, datenMaxTermine, KB.TerminkalenderToolStripMenuItem.Checked,
-                                       KB.WochenarbeitszeitDauertermineToolStripMenuItem.Checked}).ToArray()
+                    waz = {WAZaktiv, datenTabelle, datenMaxTermine, monDatum.DayOfWeek, KalenderWAZ(2, spalte, 1, 0), kb.TerminkalenderToolStripMenuItem.Checked}
+                    kb.TerminkalenderToolStripMenuItem.PerformClick()
+                    kalender = {WAZaktiv, datenTabelle, datenMaxTermine, kb.TerminkalenderToolStripMenuItem.Checked, kb.WochenarbeitszeitDauertermineToolStripMenuItem.Checked}
+                    Await Task.Delay(500)
                 End Using
+                kb.Timer_Aktualisieren.Stop()
             End Function)
 
-        Assert.Equal(New Object() {True, "masken", 45, DayOfWeek.Monday, "Schmidt, Anna\3", False,
-                                   False, "flexkc", 60, True, False}, ergebnis)
+        Assert.Equal(New Object() {True, "masken", 45, DayOfWeek.Monday, "Schmidt, Anna\3", False}, waz)
+        Assert.Equal(New Object() {False, "flexkc", 60, True, False}, kalender)
+    End Sub
+
+    <Fact>
+    Public Sub WAZAnsicht_neuerEintragLandetInDerVorlagewoche()
+        ' Saturday (ART 6) of therapist 02 is blocked 07:00-22:00 in the seed, the transfer tests do
+        ' not use it, and "WAZ leeren" puts it back exactly.
+        Dim treffer As String = String.Join(" OR ", Enumerable.Range(1, 45).Select(Function(i) "(T" & i & "='Team' AND TS" & i & "='09:00:00' AND TE" & i & "='10:00:00')"))
+        Try
+            TerminUi.Ausfuehren(
+                Async Function()
+                    ProgrammVorbereiten()
+                    Dim kb = MyProject.Forms.Kalenderblatt
+                    Using w As New Dialogwaechter(Sub(dlg) dlg.DialogResult = DialogResult.OK)
+                        kb.WochenarbeitszeitDauertermineToolStripMenuItem.PerformClick()
+                        Dim warten As Integer = 0
+                        While Not kb.WochenarbeitszeitDauertermineToolStripMenuItem.Checked AndAlso warten < 300
+                            Await Task.Delay(100)
+                            warten += 1
+                        End While
+                        Dim samstag As Date = monDatum.AddDays(5)
+                        EditierfelderSetzen(Nothing, Nothing, 0, Nothing, Nothing, 0, Nothing, "Team", "", CByte(2), samstag,
+                                            samstag.AddHours(9), CShort(60), samstag.AddHours(10), True)
+                        Assert.True(Await Termin_neuAnlegen("Termin neu anlegen", False, False), String.Join(" | ", w.Gesehen))
+                        kb.TerminkalenderToolStripMenuItem.PerformClick()
+                        Await Task.Delay(500)
+                    End Using
+                    kb.Timer_Aktualisieren.Stop()
+                End Function)
+
+            Assert.Equal(1L, Convert.ToInt64(Wert("SELECT COUNT(*) FROM masken WHERE BEHANDLER='02BEHANDLER' AND ART=6 AND (" & treffer & ")")))
+            Assert.Equal(0L, Convert.ToInt64(Wert("SELECT COUNT(*) FROM flexkc WHERE BEHANDLER='02BEHANDLER' AND (" & treffer & ")")))
+        Finally
+            TerminUi.Ausfuehren(Async Function()
+                                    ProgrammVorbereiten()
+                                    Assert.True(Await SQL_WAZLeeren(False, False, False, False, False, True, False, 2))
+                                End Function)
+        End Try
     End Sub
 
     <Fact>
     Public Sub Buchungsliste_schliessenVerstecktNurUndBehaeltDieBuchungen()
-        Dim ergebnis As Object() = UI.Ausfuehren(
-            Function()
+        Dim ergebnis As Object() = Nothing
+        TerminUi.Ausfuehren(
+            Async Function()
                 Dim liste = frm_Buchungsliste
                 liste.WriteBuchung("Freizeit", "Anna", New Date(2039, 6, 2), "07:00:00", "900", "", " | NEU: @FREI")
                 Dim anzahl As Integer = liste.DataGridView1.Rows.Count
                 liste.Show()
                 liste.Close()
-                Return Task.FromResult(New Object() {liste.IsDisposed, liste.Visible, frm_Buchungsliste Is liste, frm_Buchungsliste.DataGridView1.Rows.Count = anzahl})
+                ergebnis = {liste.IsDisposed, liste.Visible, frm_Buchungsliste Is liste, frm_Buchungsliste.DataGridView1.Rows.Count = anzahl}
+                Await Task.Delay(1)
             End Function)
 
         Assert.Equal(New Object() {False, False, True, True}, ergebnis)
@@ -425,30 +491,12 @@ Public Class WAZTests
 
 #End Region
 
-#Region "Hilfen für Fenster"
-
-    ''' <summary>Marks only therapist pNr in Form_BehandlerAuswahl and confirms with its OK button.</summary>
-    Private Shared Sub BehandlerWaehlen(pDialog As Form_BehandlerAuswahl, pNr As Integer)
-        Dim l As CheckedListBox = AlleSteuerelemente(pDialog).OfType(Of CheckedListBox).First()
-        For i As Integer = 0 To l.Items.Count - 1
-            l.SetItemChecked(i, l.Items(i).ToString.EndsWith(" (" & pNr.ToString & ")"))
-        Next
-        pDialog.Button_OK.PerformClick()
-    End Sub
-
-    Friend Shared Function AlleSteuerelemente(pWurzel As Control) As IEnumerable(Of Control)
-        Dim liste As New List(Of Control)
-        For Each c As Control In pWurzel.Controls
-            liste.Add(c)
-            liste.AddRange(AlleSteuerelemente(c))
-        Next
-        Return liste
-    End Function
+#Region "Modale Fenster beantworten"
 
     ''' <summary>
     ''' Answers the modal windows the code under test opens (message boxes, dialogs): every tick it
-    ''' hands each shown modal window to pAntwort, which sets its DialogResult or closes it. Gesehen
-    ''' lists each window as "type: text" (the message text for message boxes).
+    ''' hands each newly shown modal window to pAntwort, which sets its DialogResult or closes it.
+    ''' Gesehen lists each window as "type: text" (the message text for message boxes).
     ''' </summary>
     Friend NotInheritable Class Dialogwaechter
         Implements IDisposable
@@ -467,8 +515,8 @@ Public Class WAZTests
             For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
                 If f.Visible AndAlso f.Modal AndAlso Not vBehandelt.Contains(f) Then
                     vBehandelt.Add(f)
-                    Dim feld = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                    Gesehen.Add(f.GetType.Name & ": " & If(feld IsNot Nothing, CStr(feld.GetValue(f)), f.Text))
+                    Dim text = f.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                    Gesehen.Add(f.GetType.Name & ": " & If(text IsNot Nothing, CStr(text.GetValue(f)), f.Text))
                     vAntwort(f)
                 End If
             Next
@@ -478,55 +526,6 @@ Public Class WAZTests
             vTimer.Stop()
             vTimer.Dispose()
         End Sub
-    End Class
-
-    ''' <summary>
-    ''' One long-lived STA thread with a Windows Forms message loop: the program's forms, default
-    ''' instances and Async routines run on it as in the program; the test thread waits for the result.
-    ''' </summary>
-    Friend NotInheritable Class UI
-        Private Shared ReadOnly vSperre As New Object
-        Private Shared vKontext As SynchronizationContext
-
-        Private Shared Sub Starten()
-            SyncLock vSperre
-                If vKontext IsNot Nothing Then Return
-                Dim bereit As New ManualResetEventSlim(False)
-                Dim t As New Thread(Sub()
-                                        Dim ctx As New WindowsFormsSynchronizationContext()
-                                        SynchronizationContext.SetSynchronizationContext(ctx)
-                                        vKontext = ctx
-                                        bereit.Set()
-                                        Application.Run()
-                                    End Sub)
-                t.SetApartmentState(ApartmentState.STA)
-                t.IsBackground = True
-                t.Start()
-                bereit.Wait()
-            End SyncLock
-        End Sub
-
-        Friend Shared Function Ausfuehren(Of T)(pArbeit As Func(Of Task(Of T))) As T
-            Starten()
-            Dim ergebnis As New TaskCompletionSource(Of T)
-            vKontext.Post(Sub(zustand)
-                              Try
-                                  pArbeit().ContinueWith(Sub(a)
-                                                             If a.IsFaulted Then
-                                                                 ergebnis.SetException(a.Exception.InnerExceptions)
-                                                             ElseIf a.IsCanceled Then
-                                                                 ergebnis.SetCanceled()
-                                                             Else
-                                                                 ergebnis.SetResult(a.Result)
-                                                             End If
-                                                         End Sub)
-                              Catch ex As Exception
-                                  ergebnis.SetException(ex)
-                              End Try
-                          End Sub, Nothing)
-            If Not ergebnis.Task.Wait(TimeSpan.FromMinutes(3)) Then Throw New TimeoutException("Die Arbeit im Fenster-Thread endete nicht.")
-            Return ergebnis.Task.GetAwaiter().GetResult()
-        End Function
     End Class
 
 #End Region

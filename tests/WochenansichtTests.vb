@@ -1,10 +1,24 @@
+Imports MySqlConnector
 Imports Wochenplan.Module_Allgemein
+Imports Wochenplan.My
 
 ' Tests of the week view's rules (Module_Allgemein.2.vb): reading the week query into the calendar
 ' arrays, grid row to slot, the status of a grid row and the weekday index. They set the globals
-' Behandler, vDummyRows, Takt and vTerminstatusString, so they run in one collection.
-<Collection("Module_Allgemein")>
+' Behandler, vDummyRows, Takt and vTerminstatusString and put them back afterwards.
 Public Class WochenansichtTests
+    Implements IDisposable
+
+    Private ReadOnly vBehandler As Byte() = CType(Behandler.Clone(), Byte())
+    Private ReadOnly vTakt As Integer() = CType(Takt.Clone(), Integer())
+    Private ReadOnly vStatusTexte As String() = CType(vTerminstatusString.Clone(), String())
+    Private ReadOnly vZusatzzeilen As Integer(,,) = CType(vDummyRows.Clone(), Integer(,,))
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Array.Copy(vBehandler, Behandler, Behandler.Length)
+        Array.Copy(vTakt, Takt, Takt.Length)
+        Array.Copy(vStatusTexte, vTerminstatusString, vTerminstatusString.Length)
+        Array.Copy(vZusatzzeilen, vDummyRows, vDummyRows.Length)
+    End Sub
 
     ' ---------------------------------------------------------------- helpers
 
@@ -231,6 +245,206 @@ Public Class WochenansichtTests
 
         Assert.Equal({"", "1", "22:00"}, {s(0), s(1), s(15)})
         Assert.Equal("0", s(4))
+    End Sub
+
+End Class
+
+' The week view against the stub database (stubs/env.sh), on the test UI thread of TerminTests
+' (TerminUi). Each test resets the calendar day it changes from the therapist's template week.
+Public Class WochenansichtDatenbankTests
+
+    ''' <summary>
+    ''' What the program finds on a German workstation with its default settings: German dates
+    ''' ("dd.MM.yyyy" of the recurring appointments) and the settings it reads while booking.
+    ''' </summary>
+    Private Shared Sub Arbeitsplatz()
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        MySettings.Default.ConnectionWait = "WAIT 020"
+        MySettings.Default.Kalender_AutoansichtAnfuegend = False
+    End Sub
+
+    Private Shared Sub Aendern(pDatum As Date, pNummer As Integer, pSql As String)
+        Using vConn = TerminUi.Verbindung(), vCmd As New MySqlCommand("UPDATE flexkc SET " & pSql & " WHERE BEHANDLER=@beh AND DATUM=@datum", vConn)
+            vCmd.Parameters.AddWithValue("@beh", pNummer.ToString("00") & "BEHANDLER")
+            vCmd.Parameters.AddWithValue("@datum", pDatum.Date)
+            vCmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    ''' <summary>Marks the first grid row of slot pSlot of the day pDatum in the column of therapist pNummer.</summary>
+    Private Shared Sub Markieren(pDatum As Date, pNummer As Integer, pSlot As Integer)
+        Dim vTag As Integer = CInt((pDatum.Date - monDatum.Date).TotalDays)
+        Dim vSpalte As Integer = TerminUi.Spalte(pNummer)
+        markierterTermin = {vTag, vSpalte, KalenderZeileErmitteln(vTag, vSpalte, pSlot)}
+    End Sub
+
+    <Fact>
+    Public Sub DatumAnzeigen_zeigt_die_Montagswoche_des_Datums_mit_ihren_Terminen()
+        Dim vMittwoch As Date = TerminUi.Werktag(3, 2)
+        TerminUi.Ausfuehren(
+            Async Function()
+                Arbeitsplatz()
+                TerminUi.TagZuruecksetzen(vMittwoch, 1)
+                Try
+                    Assert.True(Await TerminUi.Buchen(vMittwoch, TerminUi.Spalte(1), "Test, Anzeige", "KG77", "10:00", "10:30"))
+                    MyProject.Forms.Kalenderblatt.vTagesversatz = 0
+                    monDatum = TerminUi.Werktag(3, 4).AddHours(15)
+
+                    Assert.True(Await DatumAnzeigen())
+
+                    Assert.Equal(TerminUi.Werktag(3, 0), monDatum)
+                    Dim vSpalte As Integer = TerminUi.Spalte(1)
+                    Assert.Equal({"Test, Anzeige", "KG77", "10:00:00", "30", "10:30:00"},
+                                 {Kalender(2, vSpalte, 5, 0), Kalender(2, vSpalte, 5, 1), Kalender(2, vSpalte, 5, 2), Kalender(2, vSpalte, 5, 3), Kalender(2, vSpalte, 5, 4)})
+                    Assert.Equal(19, BelegteTermine(2, vSpalte))
+                Finally
+                    MyProject.Forms.Kalenderblatt.Timer_Aktualisieren.Stop()
+                    TerminUi.TagZuruecksetzen(vMittwoch, 1)
+                End Try
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub Periodisches_Neulesen_zeigt_die_Aenderung_eines_anderen_Platzes()
+        Dim vTag As Date = TerminUi.Werktag(3, 1)
+        TerminUi.Ausfuehren(
+            Async Function()
+                Arbeitsplatz()
+                TerminUi.TagZuruecksetzen(vTag, 1)
+                Try
+                    Await TerminUi.WocheAnzeigen(vTag)
+                    Aendern(vTag, 1, "T4='Extern, Anderer Platz', N4='KG88'")
+                    Dim vForm = MyProject.Forms.Kalenderblatt
+
+                    vForm.bgw_WocheLesen.RunWorkerAsync()
+                    Dim vWarten As Integer = 0
+                    While vForm.bgw_WocheLesen.IsBusy AndAlso vWarten < 200
+                        Await Task.Delay(50)
+                        vWarten += 1
+                    End While
+                    Await Task.Delay(200)
+
+                    Dim vSpalte As Integer = TerminUi.Spalte(1)
+                    Assert.Equal("Extern, Anderer Platz", Kalender(1, vSpalte, 3, 0))
+                    Dim vZeile As Integer = KalenderZeileErmitteln(1, vSpalte, 3)
+                    Assert.StartsWith("09:00 Extern, Anderer Platz", CStr(vForm.BehandlerTagHolen(1, vSpalte).DataGridView1.Rows(vZeile).Cells(0).Value))
+                Finally
+                    TerminUi.TagZuruecksetzen(vTag, 1)
+                End Try
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub Termin_nachUntenSchiebenTauschen_tauscht_mit_dem_naechsten_Eintrag()
+        Dim vTag As Date = TerminUi.Werktag(2, 0)
+        TerminUi.Ausfuehren(
+            Async Function()
+                Arbeitsplatz()
+                TerminUi.TagZuruecksetzen(vTag, 1)
+                Try
+                    Assert.True(Await TerminUi.Buchen(vTag, TerminUi.Spalte(1), "Test, Unten", "KG1", "08:30", "09:00"))
+                    Assert.True(Await TerminUi.Buchen(vTag, TerminUi.Spalte(1), "Test, Danach", "KG2", "09:00", "09:30"))
+                    Await TerminUi.WocheAnzeigen(vTag)
+                    Markieren(vTag, 1, 2)
+
+                    Termin_nachUntenSchiebenTauschen()
+
+                    Dim vListe = TerminUi.Tag(vTag, 1)
+                    Assert.Equal("Test, Danach|KG2|08:30|09:00", vListe(2))
+                    Assert.Equal("Test, Unten|KG1|09:00|09:30", vListe(3))
+                    Assert.Equal(1, MeinReturnInt)
+                Finally
+                    TerminUi.TagZuruecksetzen(vTag, 1)
+                End Try
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub Termin_nachObenSchieben_rueckt_in_die_verfuegbare_Zeit_davor()
+        Dim vTag As Date = TerminUi.Werktag(2, 1)
+        TerminUi.Ausfuehren(
+            Async Function()
+                Arbeitsplatz()
+                TerminUi.TagZuruecksetzen(vTag, 1)
+                Try
+                    Assert.True(Await TerminUi.Buchen(vTag, TerminUi.Spalte(1), "Test, Oben", "KG3", "09:00", "09:30"))
+                    Await TerminUi.WocheAnzeigen(vTag)
+                    Markieren(vTag, 1, 3)
+
+                    Termin_nachObenSchieben()
+
+                    Dim vListe = TerminUi.Tag(vTag, 1)
+                    Assert.Equal("Test, Oben|KG3|08:30|09:00", vListe(2))
+                    Assert.Equal("||09:00|09:30", vListe(3))
+                Finally
+                    TerminUi.TagZuruecksetzen(vTag, 1)
+                End Try
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub Termin_nachUntenSchiebenTauschen_schreibt_nichts_wenn_der_Tag_anderswo_geaendert_wurde()
+        Dim vTag As Date = TerminUi.Werktag(2, 2)
+        TerminUi.Ausfuehren(
+            Async Function()
+                Arbeitsplatz()
+                TerminUi.TagZuruecksetzen(vTag, 1)
+                Try
+                    Assert.True(Await TerminUi.Buchen(vTag, TerminUi.Spalte(1), "Test, Konflikt", "KG4", "08:30", "09:00"))
+                    Await TerminUi.WocheAnzeigen(vTag)
+                    Aendern(vTag, 1, "T5='Extern, Zwischendurch'")
+                    Markieren(vTag, 1, 2)
+
+                    Termin_nachUntenSchiebenTauschen()
+
+                    Dim vListe = TerminUi.Tag(vTag, 1)
+                    Assert.Equal("Test, Konflikt|KG4|08:30|09:00", vListe(2))
+                    Assert.Equal("||09:00|09:30", vListe(3))
+                    Assert.Equal(0, MeinReturnInt)
+                Finally
+                    TerminUi.TagZuruecksetzen(vTag, 1)
+                End Try
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub TerminDialog_FAHRT_legt_die_Fahrt_im_gewaehlten_Zeitraum_an()
+        Dim vTag As Date = TerminUi.Werktag(2, 3)
+        TerminUi.Ausfuehren(
+            Async Function()
+                Arbeitsplatz()
+                TerminUi.TagZuruecksetzen(vTag, 1)
+                Try
+                    Await TerminUi.WocheAnzeigen(vTag)
+                    Dim vSpalte As Integer = TerminUi.Spalte(1)
+                    Dim vDialog = MyProject.Forms.Form_ZeitbereichTextFestlegen
+                    Dim vErwartet As String = "Fahrt|@FAHRT|09:00|09:15"
+                    Using vOK As New System.Windows.Forms.Timer With {.Interval = 200}
+                        AddHandler vOK.Tick, Sub()
+                                                 If vDialog.Visible Then
+                                                     vOK.Stop()
+                                                     vDialog.Button_OK.PerformClick()
+                                                 End If
+                                             End Sub
+                        vOK.Start()
+
+                        TerminDialog_FAHRT(3, vSpalte, KalenderZeileErmitteln(3, vSpalte, 3), "09:00", "09:15", "08:00", "12:00")
+
+                        Dim vWarten As Integer = 0
+                        While TerminUi.Tag(vTag, 1)(3) <> vErwartet AndAlso vWarten < 100
+                            Await Task.Delay(100)
+                            vWarten += 1
+                        End While
+                    End Using
+                    ' The progress window closes two seconds after the write.
+                    Await Task.Delay(2500)
+
+                    Assert.Equal(vErwartet, TerminUi.Tag(vTag, 1)(3))
+                    Assert.Equal("||09:15|09:30", TerminUi.Tag(vTag, 1)(4))
+                Finally
+                    TerminUi.TagZuruecksetzen(vTag, 1)
+                End Try
+            End Function)
     End Sub
 
 End Class

@@ -4,12 +4,17 @@
 set -u
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
+# The tests' own stand-ins, apart from a running start.sh environment (and from a system MariaDB).
+export RUN="${RUN:-/tmp/wochenplan-test}" WP_DB_PORT="${WP_DB_PORT:-3316}"
+export WP_PRINTER_PORT="${WP_PRINTER_PORT:-9116}" WP_HOST_SOCKET_PORT="${WP_HOST_SOCKET_PORT:-6116}"
 dotnet build tests/Wochenplan.Tests.vbproj -nologo -v q -clp:ErrorsOnly || exit 1
 bash stubs/env.sh start >/dev/null || { echo "stand-ins did not start"; exit 1; }
 RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net4*/xunit.console.exe | tail -1)
 OUT=tests/bin/Debug/net48
 rm -f "$OUT/ergebnis.xml"
-xvfb-run -a -s "-screen 0 1920x1080x24" mono "$RUNNER" "$OUT/Wochenplan.Tests.dll" -noshadow -parallel none -xml "$OUT/ergebnis.xml" "$@"
+mkdir -p "$RUN/home"
+# A home of their own keeps the tests' saved settings and logs apart from the user's.
+HOME="$RUN/home" timeout 1800 xvfb-run -a -s "-screen 0 1920x1080x24" mono "$RUNNER" "$OUT/Wochenplan.Tests.dll" -noshadow -parallel none -xml "$OUT/ergebnis.xml" "$@"
 rc=$?
 if [ -f "$OUT/ergebnis.xml" ]; then
     python3 - "$OUT/ergebnis.xml" <<'PY'

@@ -1,0 +1,37 @@
+' Test helper for the whole test assembly: before each test it makes sure that every modal dialog
+' (a MessageBox or a form shown with ShowDialog) that the code under test opens is answered after a
+' moment, so that no run waits for a person. Tests read what was answered in Beantwortet and may set
+' Antwort before they act (it is reset to OK before each test).
+<Assembly: Dialogautomatik()>
+
+<AttributeUsage(AttributeTargets.Assembly Or AttributeTargets.Class Or AttributeTargets.Method)>
+Public NotInheritable Class DialogautomatikAttribute
+    Inherits Xunit.Sdk.BeforeAfterTestAttribute
+
+    <ThreadStatic> Private Shared vTimer As Timer
+    Public Shared Property Antwort As DialogResult = DialogResult.OK
+    Public Shared ReadOnly Beantwortet As New List(Of String)
+
+    Public Overrides Sub Before(methodUnderTest As Reflection.MethodInfo)
+        Antwort = DialogResult.OK
+        SyncLock Beantwortet
+            Beantwortet.Clear()
+        End SyncLock
+        If vTimer Is Nothing Then
+            vTimer = New Timer With {.Interval = 300}
+            AddHandler vTimer.Tick, AddressOf DialogeBeantworten
+            vTimer.Start()
+        End If
+    End Sub
+
+    Private Shared Sub DialogeBeantworten(sender As Object, e As EventArgs)
+        For Each vForm As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            If vForm.Modal Then
+                SyncLock Beantwortet
+                    Beantwortet.Add(vForm.Text)
+                End SyncLock
+                vForm.DialogResult = Antwort
+            End If
+        Next
+    End Sub
+End Class
