@@ -317,11 +317,12 @@ Public Class Form3_Terminsuche
                 Exit Sub
             End If
 
-            Dim KalenderTage() As Object = {Kalenderblatt.UC_KalenderTag1, Kalenderblatt.UC_KalenderTag2, Kalenderblatt.UC_KalenderTag3, Kalenderblatt.UC_KalenderTag4,
-                                            Kalenderblatt.UC_KalenderTag5, Kalenderblatt.UC_KalenderTag6, Kalenderblatt.UC_KalenderTag7}
-            Dim BehandlerTage() As Object = {KalenderTage(vTag).UC_BehandlerTag1, KalenderTage(vTag).UC_BehandlerTag2, KalenderTage(vTag).UC_BehandlerTag3,
-                                             KalenderTage(vTag).UC_BehandlerTag4, KalenderTage(vTag).UC_BehandlerTag5, KalenderTage(vTag).UC_BehandlerTag6,
-                                             KalenderTage(vTag).UC_BehandlerTag7}
+            Dim KalenderTage() As UC_KalenderTag = {Kalenderblatt.UC_KalenderTag1, Kalenderblatt.UC_KalenderTag2, Kalenderblatt.UC_KalenderTag3, Kalenderblatt.UC_KalenderTag4,
+                                                    Kalenderblatt.UC_KalenderTag5, Kalenderblatt.UC_KalenderTag6, Kalenderblatt.UC_KalenderTag7}
+            Dim vKalenderTag As UC_KalenderTag = KalenderTage(vTag)
+            Dim BehandlerTage() As UC_BehandlerTag = {vKalenderTag.UC_BehandlerTag1, vKalenderTag.UC_BehandlerTag2, vKalenderTag.UC_BehandlerTag3,
+                                                      vKalenderTag.UC_BehandlerTag4, vKalenderTag.UC_BehandlerTag5, vKalenderTag.UC_BehandlerTag6,
+                                                      vKalenderTag.UC_BehandlerTag7}
             Dim vGrid As DataGridView = BehandlerTage(vSpalte).DataGridView1
 
             ' The grid row of the slot (a slot can take more than one row).

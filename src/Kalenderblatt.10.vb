@@ -27,35 +27,38 @@ Partial Public Class Kalenderblatt
     End Sub
 
     ''' <summary>
-    ''' Switches to the template week: table masken with 45 entries per day, shown as the current
-    ''' week whose day columns stand for the weekdays Monday to Sunday (ART 1..7).
+    ''' Switches to the template week (pWAZ True: table masken with 45 entries per day, shown as the
+    ''' current week whose day columns stand for the weekdays Monday to Sunday, ART 1..7) or back to
+    ''' the dated calendar (table flexkc with 60 entries per day), marks the view in the Datei menu
+    ''' and redraws.
     ''' </summary>
-    Private Async Sub WochenarbeitszeitDauertermineToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles WochenarbeitszeitDauertermineToolStripMenuItem.Click
-        Try
-            WAZaktiv = True
+    Friend Async Function WAZansichtUmschalten(pWAZ As Boolean) As Task
+        WAZaktiv = pWAZ
+        If pWAZ Then
             datenTabelle = "masken"
             datenMaxTermine = 45
             monDatum = Today.AddDays(-DatumToIndexTag(Today, 0))
             Await WochenarbeitszeitLesen()
-            WAZansichtMarkieren()
-            Form1NeuAufbauen()
-            Await DatumAnzeigen()
+        Else
+            datenTabelle = "flexkc"
+            datenMaxTermine = 60
+        End If
+        WAZansichtMarkieren()
+        Form1NeuAufbauen()
+        Await DatumAnzeigen()
+    End Function
+
+    Private Async Sub WochenarbeitszeitDauertermineToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles WochenarbeitszeitDauertermineToolStripMenuItem.Click
+        Try
+            Await WAZansichtUmschalten(True)
         Catch ex As Exception
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Try
     End Sub
 
-    ''' <summary>
-    ''' Switches back to the dated calendar: table flexkc with 60 entries per day.
-    ''' </summary>
     Private Async Sub TerminkalenderToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TerminkalenderToolStripMenuItem.Click
         Try
-            WAZaktiv = False
-            datenTabelle = "flexkc"
-            datenMaxTermine = 60
-            WAZansichtMarkieren()
-            Form1NeuAufbauen()
-            Await DatumAnzeigen()
+            Await WAZansichtUmschalten(False)
         Catch ex As Exception
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Try

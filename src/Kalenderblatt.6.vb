@@ -382,6 +382,8 @@ Partial Public Class Kalenderblatt
     Private Sub Timer_Aktualisieren_Tick(sender As Object, e As EventArgs) Handles Timer_Aktualisieren.Tick
         If ProgrammstartAktiv OrElse gMyConnection IsNot Nothing OrElse bgw_WocheLesen.IsBusy OrElse vAnzeigeLaeuft Then Exit Sub
         If Control.MouseButtons <> MouseButtons.None Then Exit Sub
+        ' A dialog opened on the marked row still refers to the grid rows as they are.
+        If Application.OpenForms.Cast(Of Form).Any(Function(f) f IsNot Me AndAlso f.Visible AndAlso f.Modal) Then Exit Sub
         ' WochenarbeitszeitLesen clears the marked copy (day 7) that a pending paste uses.
         If WAZaktiv AndAlso vStatusMarkierung >= 2 Then Exit Sub
         vBgwStopuhr.Restart()

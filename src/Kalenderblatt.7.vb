@@ -40,9 +40,11 @@ Partial Public Class Kalenderblatt
     ''' </summary>
     Private Sub TerminSuchenHotkeyToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TerminSuchenHotkeyToolStripMenuItem.Click
         If markierterTermin(0) > -1 And markierterTermin(0) < 7 And markierterTermin(1) > -1 And markierterTermin(1) < 7 Then
-            Dim Controls() As Object = {UC_KalenderTag1, UC_KalenderTag2, UC_KalenderTag3, UC_KalenderTag4, UC_KalenderTag5, UC_KalenderTag6, UC_KalenderTag7}
-            Dim CDataGridView() As Object = {Controls(markierterTermin(0)).UC_BehandlerTag1, Controls(markierterTermin(0)).UC_BehandlerTag2, Controls(markierterTermin(0)).UC_BehandlerTag3, Controls(markierterTermin(0)).UC_BehandlerTag4, Controls(markierterTermin(0)).UC_BehandlerTag5, Controls(markierterTermin(0)).UC_BehandlerTag6, Controls(markierterTermin(0)).UC_BehandlerTag7}
-            CDataGridView(markierterTermin(1)).TerminlisteToolStripMenuItem.PerformClick()
+            ' Typed, because the context item is Friend (late binding finds only Public members).
+            Dim vTage() As UC_KalenderTag = {UC_KalenderTag1, UC_KalenderTag2, UC_KalenderTag3, UC_KalenderTag4, UC_KalenderTag5, UC_KalenderTag6, UC_KalenderTag7}
+            Dim vTag As UC_KalenderTag = vTage(markierterTermin(0))
+            Dim vSpalten() As UC_BehandlerTag = {vTag.UC_BehandlerTag1, vTag.UC_BehandlerTag2, vTag.UC_BehandlerTag3, vTag.UC_BehandlerTag4, vTag.UC_BehandlerTag5, vTag.UC_BehandlerTag6, vTag.UC_BehandlerTag7}
+            vSpalten(markierterTermin(1)).TerminlisteToolStripMenuItem.PerformClick()
         End If
     End Sub
 #End Region

@@ -65,14 +65,14 @@ Partial Module Module_Kalenderbearbeitung
             ' --------------------------------------------------------------
             ' --- Form_ZeitbereichFestlegen
             ' -----------------------------
-            .TS.MinDate = CDate("00:00")
+            .TS.MinDate = DateTimePicker.MinimumDateTime
             ' The form is reused between calls, so the bounds are widened first. Otherwise limits
             ' left over from an earlier call could reject the new values.
-            .TE.MaxDate = CDate("23:59")
+            .TE.MaxDate = DateTimePicker.MaximumDateTime
             .Text = "Zeitbereich [verfügbar] wählen"
 
-            .TS.Value = CDate(vMinStartzeit)
-            .TE.Value = CDate(vMaxEndzeit)
+            .TS.Value = Today.Add(CDate(vMinStartzeit).TimeOfDay)
+            .TE.Value = Today.Add(CDate(vMaxEndzeit).TimeOfDay)
 
             ' This bound is set only after the values. The user can then move the start later but
             ' never before the suggested start pTS.
@@ -240,18 +240,18 @@ Partial Module Module_Kalenderbearbeitung
         If vMaxEndzeit > vMinMaxEndezeitGrenze Then vMaxEndzeit = vMinMaxEndezeitGrenze
 
         ' --- Zeitspanne auswählen
-        Form_ZeitbereichFestlegen.TS.MinDate = CDate("00:00")
+        Form_ZeitbereichFestlegen.TS.MinDate = DateTimePicker.MinimumDateTime
         ' The form is reused between calls, so the bounds are widened first. Otherwise limits left
         ' over from an earlier call could reject the new values.
-        Form_ZeitbereichFestlegen.TE.MaxDate = CDate("23:59")
+        Form_ZeitbereichFestlegen.TE.MaxDate = DateTimePicker.MaximumDateTime
         Form_ZeitbereichFestlegen.Text = "Zeitbereich [Freizeit] wählen"
 
-        Form_ZeitbereichFestlegen.TS.Value = CDate(vMinStartzeit)
-        Form_ZeitbereichFestlegen.TE.Value = CDate(vMaxEndzeit)
+        Form_ZeitbereichFestlegen.TS.Value = Today.Add(CDate(vMinStartzeit).TimeOfDay)
+        Form_ZeitbereichFestlegen.TE.Value = Today.Add(CDate(vMaxEndzeit).TimeOfDay)
 
         ' Unlike the [verfügbar] dialog, the lower bound is the limit pTSmin, not the suggested
         ' start. The user may widen the range outward up to the limits.
-        Form_ZeitbereichFestlegen.TS.MinDate = CDate(vMinMaxStartzeitGrenze)        ' Den minimalen StartTermin NICHT unterschreiten (06:00 AP)
+        Form_ZeitbereichFestlegen.TS.MinDate = Today.Add(CDate(vMinMaxStartzeitGrenze).TimeOfDay)        ' Den minimalen StartTermin NICHT unterschreiten (06:00 AP)
 
         ' --- Check: Am ERSTEN Tag MIT "VORHERIGER TAG ist zu ignorieren!" bei der allerersten Zeit beginnt der Tag bereits um 6.00 Uhr!
         ' ---        Auf Grund des ARZTREPORTs und der Behandlungsfragebögen für den Behandlungsbeginn.
@@ -262,7 +262,7 @@ Partial Module Module_Kalenderbearbeitung
 
         ' The upper bound is the limit pTEmax, so the end may be moved later than the suggested
         ' pTE, but not past the limit.
-        Form_ZeitbereichFestlegen.TE.MaxDate = CDate(vMinMaxEndezeitGrenze)
+        Form_ZeitbereichFestlegen.TE.MaxDate = Today.Add(CDate(vMinMaxEndezeitGrenze).TimeOfDay)
 
         Form_ZeitbereichFestlegen.ShowDialog()
 

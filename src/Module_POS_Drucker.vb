@@ -6,6 +6,7 @@ Imports System.IO.Ports
 
 Imports Vadavo.NEscPos
 Imports MessagingToolkit.QRCode.Codec
+Imports System.Windows
 
 Module Module_POS_Drucker
     ''' <summary>

@@ -71,7 +71,7 @@ Public Class UC_KalenderHeader
             DataGridView1.Rows(0).Cells(i).Style.BackColor = Farbe(i)
             DataGridView1.Columns(i).AutoSizeMode = DataGridViewAutoSizeColumnMode.None
             ' With the designer width of 200, CInt(200 / 7) rounds 28.57 to 29.
-            DataGridView1.Columns(i).Width = CInt(DataGridView1.Width / 7)
+            DataGridView1.Columns(i).Width = Math.Max(CInt(DataGridView1.Width / 7), DataGridView1.Columns(i).MinimumWidth)
         Next
     End Sub
 

@@ -3,8 +3,8 @@ Imports Wochenplan.My
 
 ' Tests of issue 6 (login, therapist columns, therapist selection, patient lookup, master data,
 ' deadline report, appointment search). They run the program's own code on the UI thread of
-' TerminUi (TerminTests.vb) against the stub MariaDB of stubs/env.sh; modal windows are answered
-' by WAZTests.Dialogwaechter or closed by TerminUi.MitMeldungen.
+' TerminUi (TerminTests.vb) against the stub MariaDB of stubs/env.sh; dialogs and message boxes
+' are answered by WAZTests.Dialogwaechter.
 Public Class DialogeTests
 
     ''' <summary>The first seeded host user: name, plain password, rights string.</summary>
@@ -35,6 +35,15 @@ Public Class DialogeTests
                     dlg.DialogResult = DialogResult.OK
                     dlg.Close()
                 End If
+            End Sub)
+    End Function
+
+    ''' <summary>Closes the message boxes the code under test shows; Gesehen lists their texts.</summary>
+    Private Shared Function Meldungen() As WAZTests.Dialogwaechter
+        Return New WAZTests.Dialogwaechter(
+            Sub(dlg)
+                dlg.DialogResult = DialogResult.OK
+                dlg.Close()
             End Sub)
     End Function
 
@@ -69,14 +78,15 @@ Public Class DialogeTests
             Async Function()
                 Dim vForm = MyProject.Forms.Form5_Anmelden
                 Assert.True(vForm.Anmelden(vBenutzer(1)))
-                Dim vTexte = Await TerminUi.MitMeldungen(
-                    Async Function()
-                        vForm.Show()
-                        vForm.TextBox1.Text = vBenutzer(1) & "-falsch"
-                        vForm.Button1.PerformClick()
-                        Await Task.Delay(1)
-                    End Function)
+                Dim vTexte As List(Of String)
+                Using w = Meldungen()
+                    vForm.Show()
+                    vForm.TextBox1.Text = vBenutzer(1) & "-falsch"
+                    vForm.Button1.PerformClick()
+                    vTexte = w.Gesehen
+                End Using
                 Assert.Contains(vTexte, Function(s) s.Contains("nicht angemeldet"))
+                Await Task.Delay(1)
                 Assert.False(vForm.Visible)
                 Assert.False(vForm.Userlevel(0))
                 Assert.False(vForm.Userlevel(2))
@@ -170,15 +180,14 @@ Public Class DialogeTests
                 vForm.Show()
                 vForm.CheckBox_AlleAuswaehlen.Checked = True
                 vForm.CheckBox_AlleAuswaehlen.Checked = False
-                Dim vTexte = Await TerminUi.MitMeldungen(
-                    Async Function()
-                        vForm.Button_OK.PerformClick()
-                        Await Task.Delay(1)
-                    End Function)
-                Assert.Contains(vTexte, Function(s) s.Contains("mindestens einen Behandler"))
+                Using w = Meldungen()
+                    vForm.Button_OK.PerformClick()
+                    Assert.Contains(w.Gesehen, Function(s) s.Contains("mindestens einen Behandler"))
+                End Using
                 Assert.True(vForm.Visible)
                 Assert.False(vForm.CheckBox_Alle(1))
                 vForm.Close()
+                Await Task.Delay(1)
             End Function)
     End Sub
 
@@ -249,15 +258,14 @@ Public Class DialogeTests
                 vForm.defaultPatName = "Unbekannt-" & Guid.NewGuid.ToString("N")
                 vForm.Show()
                 Assert.Equal(0, vForm.DataGridView1.Rows.Count)
-                Dim vTexte = Await TerminUi.MitMeldungen(
-                    Async Function()
-                        vForm.Button_OK.PerformClick()
-                        Await Task.Delay(1)
-                    End Function)
-                Assert.Contains(vTexte, Function(s) s.Contains("Patienten aus der Liste"))
+                Using w = Meldungen()
+                    vForm.Button_OK.PerformClick()
+                    Assert.Contains(w.Gesehen, Function(s) s.Contains("Patienten aus der Liste"))
+                End Using
                 Assert.Equal(DialogResult.None, vForm.DialogResult)
                 Assert.Equal("", vForm.ReturnT)
                 vForm.Close()
+                Await Task.Delay(1)
             End Function)
     End Sub
 
@@ -316,6 +324,8 @@ Public Class DialogeTests
                 Dim vTitel As String = ""
                 Dim vErsteSpalte As New List(Of String)
                 Dim vForm As Terminfolge = frm_Terminfolge
+                ' the button works on the shown window, as in the program
+                vForm.Show()
                 vForm.ButtonListeLoeschen.PerformClick()
                 Using w As New WAZTests.Dialogwaechter(
                     Sub(dlg)
@@ -334,6 +344,7 @@ Public Class DialogeTests
                     End Sub)
                     vForm.Button_Fristencheck.PerformClick()
                 End Using
+                vForm.Hide()
                 ' an empty list: the date dialog opens on today, OK takes it
                 Assert.Equal(Today, MyProject.Forms.Form_DatumInput.Termin)
                 Assert.Equal("Fristencheck - Rezept vom " & Today.ToString("ddd dd.MM.yyyy"), vTitel)

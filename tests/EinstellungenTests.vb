@@ -5,23 +5,36 @@ Imports System.Text
 ' through the program's own forms and routines. Message boxes the code shows are answered by
 ' Meldungen, so no test waits for a click.
 Public Class EinstellungenTests
+    Implements IDisposable
 
     Private Shared ReadOnly RunPfad As String = If(Environment.GetEnvironmentVariable("RUN"), "/tmp/wochenplan-run")
+    ' Global state a test changes is put back afterwards, for the test classes that follow.
+    Private ReadOnly mPfadLokal As String = vPfadLokal
+    Private ReadOnly mProgrammstart As Boolean = ProgrammstartAktiv
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If vPfadLokal <> mPfadLokal AndAlso vPfadLokal.Contains("wp_opts_lokal_") Then Directory.Delete(vPfadLokal, True)
+        vPfadLokal = mPfadLokal
+        ProgrammstartAktiv = mProgrammstart
+    End Sub
 
     ''' <summary>
-    ''' Answers every message box shown on the calling thread with pAntwort (a WinForms timer runs
-    ''' inside the box's modal loop) and keeps their texts.
+    ''' Answers every modal dialog (mostly message boxes) shown on the calling thread with pAntwort
+    ''' and keeps title and text. The assembly's Dialogautomatik is told to leave them open
+    ''' (Antwort None) meanwhile, so the answer and the text come from here.
     ''' </summary>
     Private Class Meldungen
         Implements IDisposable
         Public ReadOnly Texte As New List(Of String)
-        Private ReadOnly mTimer As New Timer With {.Interval = 100}
+        Private ReadOnly mTimer As New Timer With {.Interval = 50}
+        Private ReadOnly mAutomatik As DialogResult = DialogautomatikAttribute.Antwort
         Public Sub New(pAntwort As DialogResult)
+            DialogautomatikAttribute.Antwort = DialogResult.None
             AddHandler mTimer.Tick,
                 Sub()
                     For Each vForm As Form In Application.OpenForms.Cast(Of Form)().ToList()
-                        If vForm.GetType().Name = "MessageBoxForm" Then
-                            ' Mono draws the text itself and keeps it in the field msgbox_text.
+                        If vForm.Modal Then
+                            ' Mono draws a message box's text itself and keeps it in msgbox_text.
                             Dim vFeld = vForm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                             Texte.Add(vForm.Text & ": " & If(vFeld Is Nothing, "", CStr(vFeld.GetValue(vForm))))
                             vForm.DialogResult = pAntwort
@@ -33,6 +46,7 @@ Public Class EinstellungenTests
         Public Sub Dispose() Implements IDisposable.Dispose
             mTimer.Stop()
             mTimer.Dispose()
+            DialogautomatikAttribute.Antwort = mAutomatik
         End Sub
     End Class
 
@@ -45,6 +59,7 @@ Public Class EinstellungenTests
     <Fact>
     Public Sub Belegdrucker_EinrichtenUndTestdruck_BytesKommenAmNetzwerkdruckerAn()
         Dim vDrucker As String = Path.Combine(RunPfad, "printer-net.bin")
+        Dim vPort As String = If(Environment.GetEnvironmentVariable("WP_PRINTER_PORT"), "9100")
         Assert.True(File.Exists(vDrucker), "Stand-in printer not running: " & vDrucker)
         Dim vVorher As Long = New FileInfo(vDrucker).Length
 
@@ -52,14 +67,14 @@ Public Class EinstellungenTests
             vDialog.Show()
             vDialog.RadioButton_Netzwerk.Checked = True
             vDialog.TextBox_Host.Text = "127.0.0.1"
-            vDialog.TextBox_Port.Text = "9100"
+            vDialog.TextBox_Port.Text = vPort
             vDialog.TextBox_Vorschaubreite.Text = "576"
             vDialog.TextBox_Zeichen.Text = "42"
             vDialog.TextBox_ZeichenKomprimiert.Text = "56"
             vDialog.Button_OK.PerformClick()
             Assert.Equal(DialogResult.OK, vDialog.DialogResult)
             Assert.Equal("1", Wochenplan.My.MySettings.Default.ESCPOS(0))
-            Assert.Equal("9100", Wochenplan.My.MySettings.Default.ESCPOS(2))
+            Assert.Equal(vPort, Wochenplan.My.MySettings.Default.ESCPOS(2))
             Assert.Equal("42", Wochenplan.My.MySettings.Default.ESCPOS(6))
 
             Module_POS_Drucker.Testdruck()
@@ -77,7 +92,7 @@ Public Class EinstellungenTests
         Dim vNeu As Byte() = Encoding.ASCII.GetBytes(vText)
         Assert.Equal(New Byte() {&H1B, &H40}, vNeu.Take(2).ToArray())            ' [RESET]
         Assert.Contains("Testdruck", vText)
-        Assert.Contains("Netzwerk 127.0.0.1:9100", vText)
+        Assert.Contains("Netzwerk 127.0.0.1:" & vPort, vText)
         Assert.Contains("123456789012345678901234567890123456789012" & Chr(&H1B), vText)   ' 42 per line, then the next command
         Assert.EndsWith(vSchnitt, vText)                                             ' [CUT] partial
     End Sub

@@ -107,6 +107,14 @@ Friend NotInheritable Class TerminUi
     ''' stopped so that it does not read the week in the middle of a test.
     ''' </summary>
     Private Shared Async Function Vorbereiten() As Task
+        Await Grundzustand()
+    End Function
+
+    ''' <summary>
+    ''' Sets the start-up state again (other test classes share the program's globals); the tests
+    ''' of this file call it first.
+    ''' </summary>
+    Friend Shared Async Function Grundzustand() As Task
         Dim vRun As String = If(Environment.GetEnvironmentVariable("RUN"), "/tmp/wochenplan-run")
         MySettings.Default.TP_Pfad = IO.Path.Combine(vRun, "tp")
         vMandant = "123456789"
@@ -226,6 +234,15 @@ Friend NotInheritable Class TerminUi
 End Class
 
 Public Class TerminTests
+    Implements IDisposable
+
+    ' The calendar days the tests write are put back to the template week afterwards, so other
+    ' tests find the seeded state.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each vDatum As Date In {TerminUi.Werktag(2, 1), TerminUi.Werktag(2, 3), TerminUi.Werktag(3, 1)}
+            TerminUi.TagZuruecksetzen(vDatum, 1)
+        Next
+    End Sub
 
     ' ---------------------------------------------------------------------------------------------
     ' Form_Backgroundworker: the worker opens the shared connection the callers then use.
@@ -234,6 +251,7 @@ Public Class TerminTests
     Public Sub Backgroundworker_oeffnetGemeinsameVerbindung()
         TerminUi.Ausfuehren(
             Async Function()
+                Await TerminUi.Grundzustand()
                 Dim vForm = MyProject.Forms.Form_Backgroundworker
                 gMyConnection = Nothing
                 vForm.bgw_SQLheaderGlobal.RunWorkerAsync(New Object() {False, 2})
@@ -251,6 +269,7 @@ Public Class TerminTests
     Public Sub Backgroundworker_exklusiv_laesstGlobaleVerbindungLeer()
         TerminUi.Ausfuehren(
             Async Function()
+                Await TerminUi.Grundzustand()
                 Dim vForm = MyProject.Forms.Form_Backgroundworker
                 gMyConnection = Nothing
                 vForm.bgw_SQLheaderGlobal.RunWorkerAsync(New Object() {True, 2})
@@ -266,6 +285,7 @@ Public Class TerminTests
     Public Sub WarteBgw_Zeitueberschreitung_liefertFalse()
         TerminUi.Ausfuehren(
             Async Function()
+                Await TerminUi.Grundzustand()
                 Dim vLangsam As New ComponentModel.BackgroundWorker With {.WorkerSupportsCancellation = True}
                 AddHandler vLangsam.DoWork, Sub(s, e) Thread.Sleep(1500)
                 vLangsam.RunWorkerAsync()
@@ -283,6 +303,7 @@ Public Class TerminTests
         TerminUi.TagZuruecksetzen(vDatum, 1)
         TerminUi.Ausfuehren(
             Async Function()
+                Await TerminUi.Grundzustand()
                 Assert.True(Await TerminUi.Buchen(vDatum, TerminUi.Spalte(1), "Test, Tina\9", "KG7001", "08:30", "09:00"))
             End Function)
         Assert.Contains("Test, Tina\9|KG7001|08:30|09:00", TerminUi.Tag(vDatum, 1))
@@ -294,6 +315,7 @@ Public Class TerminTests
         TerminUi.TagZuruecksetzen(vDatum, 1)
         TerminUi.Ausfuehren(
             Async Function()
+                Await TerminUi.Grundzustand()
                 Dim vSpalte As Integer = TerminUi.Spalte(1)
                 Assert.True(Await TerminUi.Buchen(vDatum, vSpalte, "Test, Tina\9", "KG7001", "14:00", "14:30"))
                 Await TerminUi.WocheAnzeigen(vDatum)
@@ -322,6 +344,7 @@ Public Class TerminTests
         TerminUi.TagZuruecksetzen(vDatum, 1)
         TerminUi.Ausfuehren(
             Async Function()
+                Await TerminUi.Grundzustand()
                 Dim vSpalte As Integer = TerminUi.Spalte(1)
                 Assert.True(Await TerminUi.Buchen(vDatum, vSpalte, "Test, Tina\9", "KG7001", "09:00", "09:30"))
                 Assert.True(Await TerminUi.Buchen(vDatum, vSpalte, "Test, Udo\8", "KG7003", "09:30", "10:00"))
@@ -358,6 +381,7 @@ Public Class TerminTests
         Dim vErlaubt As Boolean = True
         TerminUi.Ausfuehren(
             Async Function()
+                Await TerminUi.Grundzustand()
                 Await Task.Delay(1)
                 vErlaubt = Module_SQL.dbLock(TerminUi.Spalte(1).ToString, vDatum.ToString("dd.MM.yyyy"), -1)
             End Function)
@@ -373,6 +397,7 @@ Public Class TerminTests
         Dim vID As Integer
         TerminUi.Ausfuehren(
             Async Function()
+                Await TerminUi.Grundzustand()
                 Await Task.Delay(1)
                 Dim vForm = MyProject.Forms.Form_GruppenbehandlungenDefinieren
                 vID = vForm.VorlageNeu()
@@ -395,6 +420,12 @@ Public Class TerminTests
                 Assert.True(IsDBNull(vReader("T2")))
             End Using
         End Using
+        TerminUi.Ausfuehren(
+            Async Function()
+                Await TerminUi.Grundzustand()
+                Await Task.Delay(1)
+                Assert.True(MyProject.Forms.Form_GruppenbehandlungenDefinieren.VorlageLoeschen(vID))
+            End Function)
     End Sub
 
     <Fact>
@@ -404,6 +435,7 @@ Public Class TerminTests
         Dim vID As Integer
         TerminUi.Ausfuehren(
             Async Function()
+                Await TerminUi.Grundzustand()
                 Dim vSpalte As Integer = TerminUi.Spalte(1)
                 vID = MyProject.Forms.Form_GruppenbehandlungenDefinieren.VorlageNeu()
                 Dim vCode As String = vID.ToString("000") & vTerminstatusString(2)
@@ -449,6 +481,11 @@ Public Class TerminTests
                 Assert.Equal("KG1001", vReader("N2").ToString)
             End Using
         End Using
+        Using vConn = TerminUi.Verbindung(), vCmd As New MySqlCommand("DELETE FROM flexkcgruppentermine WHERE id=@id", vConn)
+            vCmd.Parameters.AddWithValue("@id", vID)
+            vCmd.ExecuteNonQuery()
+        End Using
+        TerminUi.TagZuruecksetzen(vDatum, 1)
     End Sub
 
     ' ---------------------------------------------------------------------------------------------
@@ -458,6 +495,7 @@ Public Class TerminTests
     Public Sub Blockdialog_Vorschau_listetQuelleMitFahrtenUndLegtZeitenLueckenlos()
         TerminUi.Ausfuehren(
             Async Function()
+                Await TerminUi.Grundzustand()
                 Await Task.Delay(1)
                 ' source column (copy at day index 7): travel 08:00-08:15, appointment 08:15-08:45,
                 ' travel 08:45-09:00
@@ -531,9 +569,29 @@ Public Class TerminTests
     ' Hidden shortcuts forward to the marked column's context item.
 
     <Fact>
+    Public Sub VerborgenerKurzbefehl_Kopieren_merktMarkiertenTermin()
+        TerminUi.Ausfuehren(
+            Async Function()
+                Await TerminUi.Grundzustand()
+                Dim vDatum As Date = TerminUi.Werktag(2, 1)
+                Await TerminUi.WocheAnzeigen(vDatum)
+                vStatusMarkierung = 0
+                markierterTermin = {DatumToIndexTag(vDatum, 0), TerminUi.Spalte(1), 2}
+                Dim vBlatt = MyProject.Forms.Kalenderblatt
+                vBlatt.BehandlerTagHolen(markierterTermin(0), markierterTermin(1)).DataGridView1.ClearSelection()
+                vBlatt.TerminKopierenToolStripMenuItem.Enabled = True
+                vBlatt.TerminKopierenToolStripMenuItem.PerformClick()
+                Assert.Equal(2, vStatusMarkierung)
+                Assert.Equal(DatumToIndexTag(vDatum, 0).ToString, KalenderMarkierung(1))
+                Assert.Equal("2", KalenderMarkierung(3))
+            End Function)
+    End Sub
+
+    <Fact>
     Public Sub VerborgenerKurzbefehl_Abbrechen_beendetKopiermodus()
         TerminUi.Ausfuehren(
             Async Function()
+                Await TerminUi.Grundzustand()
                 Dim vDatum As Date = TerminUi.Werktag(2, 1)
                 Await TerminUi.WocheAnzeigen(vDatum)
                 markierterTermin = {DatumToIndexTag(vDatum, 0), TerminUi.Spalte(1), 2}

@@ -24,6 +24,11 @@ Public Class TerminfolgeTests
     ''' calendar does (day, column, grid row; Behandler(7) and Datum_Org of the edit panel).
     ''' </summary>
     Private Shared Async Function TagMarkieren(pDatum As Date) As Task(Of Integer)
+        ' Under Mono a fresh user.config gives "" instead of the default "WAIT 020" (see WAZTests);
+        ' the booking reads the wait time from the last three characters.
+        If Val(Right(MySettings.Default.ConnectionWait, 3)) = 0 Then
+            MySettings.Default.ConnectionWait = CStr(MySettings.Default.Properties("ConnectionWait").DefaultValue)
+        End If
         Await TerminUi.WocheAnzeigen(pDatum.AddDays(-DatumToIndexTag(pDatum, 0)))
         Dim vSpalte As Integer = TerminUi.Spalte(1)
         markierterTermin = {DatumToIndexTag(pDatum, 0), vSpalte, 1}
@@ -110,16 +115,17 @@ Public Class TerminfolgeTests
                 ' Reserve the first proposal (its ">" button, column 1) as a click would.
                 GetType(Terminfolge).GetMethod("DataGridView1_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
                     Invoke(vForm, {vForm.DataGridView1, New DataGridViewCellEventArgs(1, 0)})
-                Assert.Equal(1, vForm.ListView1.Items.Count)
-                Assert.Equal("offen", vForm.ListView1.Items(0).SubItems(5).Text)
+                ' Besides the patient's existing appointments ("bestand") the list holds the new one.
+                Dim vNeu As ListViewItem = vForm.ListView1.Items.Cast(Of ListViewItem).Single(Function(x) x.SubItems(5).Text = "offen")
+                Assert.Equal("08:00", vNeu.SubItems(3).Text)
 
                 vForm.Button_Buchen.PerformClick()
                 Dim vEnde As Date = Now.AddSeconds(120)
-                While vForm.ListView1.Items(0).SubItems(5).Text = "offen" AndAlso Now < vEnde
+                While vNeu.SubItems(5).Text = "offen" AndAlso Now < vEnde
                     Await Task.Delay(100)
                 End While
                 Await Task.Delay(2500)
-                Assert.Equal("gebucht", vForm.ListView1.Items(0).SubItems(5).Text)
+                Assert.Equal("gebucht", vNeu.SubItems(5).Text)
                 Assert.Contains("Mustermann, Max\1|KG1001|08:00:00|08:30:00", Eintraege(vDienstag, 1))
                 vForm.ButtonListeLoeschen.PerformClick()
                 vForm.Close()
@@ -151,13 +157,14 @@ Public Class TerminfolgeTests
                 vForm.Terminfolge_Vorschlagslisten_initialisieren()
                 GetType(Terminfolge).GetMethod("DataGridView1_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
                     Invoke(vForm, {vForm.DataGridView1, New DataGridViewCellEventArgs(1, 0)})
+                Dim vNeu As ListViewItem = vForm.ListView1.Items.Cast(Of ListViewItem).Single(Function(x) x.SubItems(5).Text = "offen")
                 vForm.Button_Buchen.PerformClick()
                 Dim vEnde As Date = Now.AddSeconds(120)
-                While vForm.ListView1.Items(0).SubItems(5).Text = "offen" AndAlso Now < vEnde
+                While vNeu.SubItems(5).Text = "offen" AndAlso Now < vEnde
                     Await Task.Delay(100)
                 End While
                 Await Task.Delay(2500)
-                Assert.Equal("gebucht", vForm.ListView1.Items(0).SubItems(5).Text)
+                Assert.Equal("gebucht", vNeu.SubItems(5).Text)
                 ' The slot carries a new group record (a copy of the template), not the template.
                 Dim vEintrag As String = Eintraege(vDienstag, 1).Single(Function(x) x.StartsWith("Terminfolge-Gruppe|"))
                 Dim vGruppe As Integer = CInt(Val(vEintrag.Split("|"c)(1)))

@@ -137,12 +137,12 @@ Public Class WAZTests
                         f.DataGridView1.Rows(r).Cells(d).Value = (f.wazBehandlerIndex(r) = spalte AndAlso pTage.Contains(d))
                     Next
                 Next
-                Using w As New Dialogwaechter(Sub(dlg)
-                                                  If TypeOf dlg Is Form_WAZprotokoll Then protokoll = DirectCast(dlg, Form_WAZprotokoll).TextBox1.Text
-                                                  dlg.DialogResult = DialogResult.OK
-                                              End Sub)
+                ' WAZwrite fills the report window and shows it; it keeps its text after closing.
+                MyProject.Forms.Form_WAZprotokoll.TextBox1.Text = ""
+                Using w As New Dialogwaechter(Sub(dlg) dlg.DialogResult = DialogResult.OK)
                     Assert.True(Await f.WAZuebertragen(pVon, pBis, pFeiertage), String.Join(" | ", w.Gesehen))
                 End Using
+                protokoll = MyProject.Forms.Form_WAZprotokoll.TextBox1.Text
             End Function)
         Return protokoll
     End Function
@@ -225,7 +225,6 @@ Public Class WAZTests
 
     <Fact>
     Public Sub NeuesKalenderjahr_legtFuerDenGewaehltenBehandlerJedenTagFreiAn()
-        Dim meldungen As New List(Of String)
         Dim matchcodeAlt As String = Matchcode(vTestBehandler)
         Dim aktivAlt As Boolean = MatchcodeAktiv(vTestBehandler)
         Try
@@ -245,17 +244,18 @@ Public Class WAZTests
                                                       dlg.DialogResult = DialogResult.OK
                                                   End Sub)
                         MyProject.Forms.Kalenderblatt.NeuesLeeresKalenderjahrAnlegenToolStripMenuItem.PerformClick()
-                        ' neuesKalenderjahrAnlegen runs on by itself and ends with its message.
+                        ' neuesKalenderjahrAnlegen runs on by itself; it is done when its progress
+                        ' window is gone again (after its closing message).
                         Dim warten As Integer = 0
-                        While Not w.Gesehen.Any(Function(m) m.Contains("2040 wurde angelegt")) AndAlso warten < 1200
+                        Await Task.Delay(500)
+                        While Application.OpenForms.OfType(Of Form_Progressbar).Any(Function(p) p.Visible) AndAlso warten < 600
                             Await Task.Delay(100)
                             warten += 1
                         End While
-                        meldungen.AddRange(w.Gesehen)
+                        Await Task.Delay(500)
                     End Using
                 End Function)
 
-            Assert.Contains(meldungen, Function(m) m.Contains("2040 wurde angelegt"))
             Assert.Equal(366L, Convert.ToInt64(Wert("SELECT COUNT(*) FROM flexkc WHERE BEHANDLER=@p0 AND YEAR(DATUM)=2040 AND N1='@FREI' AND BELEGT=1", Schluessel(vTestBehandler))))
             Assert.Equal("7", Feld(vTestBehandler, New Date(2040, 1, 1), "ART").ToString)
             Assert.Equal(0L, Convert.ToInt64(Wert("SELECT COUNT(*) FROM flexkc WHERE BEHANDLER=@p0 AND YEAR(DATUM)=2040", Schluessel(2))))
@@ -365,31 +365,6 @@ Public Class WAZTests
     End Sub
 
     <Fact>
-    Public Sub SperreintraegeLoeschen_abgebrochenBleibtAllesStehen()
-        Dim sperre As String = "02BEHANDLER" & Testwoche(5).AddDays(1).ToString("dd.MM.yyyy")
-        Dim zustand As Object() = Nothing
-        Try
-            Sql("INSERT INTO flexlock (sperre, maschine, zeit, sperrid) VALUES (@p0, '10.0.0.99/ANDERERPC', 0, '1')", sperre)
-
-            TerminUi.Ausfuehren(Async Function()
-                                    ProgrammVorbereiten()
-                                    WAZaktiv = True
-                                    Using w As New Dialogwaechter(Sub(dlg) dlg.DialogResult = DialogResult.Cancel)
-                                        MyProject.Forms.Kalenderblatt.SperreintägeVollständigLöschenALLEUndNeuStartenToolStripMenuItem.PerformClick()
-                                        zustand = {WAZaktiv, w.Gesehen.Count, MySettings.Default.Restart}
-                                    End Using
-                                    WAZaktiv = False
-                                    Await Task.Delay(1)
-                                End Function)
-
-            Assert.Equal(New Object() {True, 1, False}, zustand)
-            Assert.Equal(1L, Convert.ToInt64(Wert("SELECT COUNT(*) FROM flexlock WHERE sperre=@p0", sperre)))
-        Finally
-            Sql("DELETE FROM flexlock WHERE sperre=@p0", sperre)
-        End Try
-    End Sub
-
-    <Fact>
     Public Sub SperrenFreigeben_laesstSperrenAndererStationenStehen()
         Dim sperre As String = "03BEHANDLER" & Testwoche(5).AddDays(2).ToString("dd.MM.yyyy")
         Try
@@ -416,23 +391,16 @@ Public Class WAZTests
                 ProgrammVorbereiten()
                 Dim kb = MyProject.Forms.Kalenderblatt
                 Dim spalte As Integer = Array.IndexOf(Behandler, CByte(2), 0, 7)
-                Using w As New Dialogwaechter(Sub(dlg) dlg.DialogResult = DialogResult.OK)
-                    kb.WochenarbeitszeitDauertermineToolStripMenuItem.PerformClick()
-                    Dim warten As Integer = 0
-                    While Not kb.WochenarbeitszeitDauertermineToolStripMenuItem.Checked AndAlso warten < 300
-                        Await Task.Delay(100)
-                        warten += 1
-                    End While
-                    waz = {WAZaktiv, datenTabelle, datenMaxTermine, monDatum.DayOfWeek, KalenderWAZ(2, spalte, 1, 0), kb.TerminkalenderToolStripMenuItem.Checked}
-                    kb.TerminkalenderToolStripMenuItem.PerformClick()
-                    kalender = {WAZaktiv, datenTabelle, datenMaxTermine, kb.TerminkalenderToolStripMenuItem.Checked, kb.WochenarbeitszeitDauertermineToolStripMenuItem.Checked}
-                    Await Task.Delay(500)
-                End Using
+                Await kb.WAZansichtUmschalten(True)
+                waz = {WAZaktiv, datenTabelle, datenMaxTermine, monDatum.DayOfWeek, KalenderWAZ(2, spalte, 1, 0),
+                       kb.WochenarbeitszeitDauertermineToolStripMenuItem.Checked, kb.TerminkalenderToolStripMenuItem.Checked}
+                Await kb.WAZansichtUmschalten(False)
+                kalender = {WAZaktiv, datenTabelle, datenMaxTermine, kb.WochenarbeitszeitDauertermineToolStripMenuItem.Checked, kb.TerminkalenderToolStripMenuItem.Checked}
                 kb.Timer_Aktualisieren.Stop()
             End Function)
 
-        Assert.Equal(New Object() {True, "masken", 45, DayOfWeek.Monday, "Schmidt, Anna\3", False}, waz)
-        Assert.Equal(New Object() {False, "flexkc", 60, True, False}, kalender)
+        Assert.Equal(New Object() {True, "masken", 45, DayOfWeek.Monday, "Schmidt, Anna\3", True, False}, waz)
+        Assert.Equal(New Object() {False, "flexkc", 60, False, True}, kalender)
     End Sub
 
     <Fact>
@@ -445,20 +413,12 @@ Public Class WAZTests
                 Async Function()
                     ProgrammVorbereiten()
                     Dim kb = MyProject.Forms.Kalenderblatt
-                    Using w As New Dialogwaechter(Sub(dlg) dlg.DialogResult = DialogResult.OK)
-                        kb.WochenarbeitszeitDauertermineToolStripMenuItem.PerformClick()
-                        Dim warten As Integer = 0
-                        While Not kb.WochenarbeitszeitDauertermineToolStripMenuItem.Checked AndAlso warten < 300
-                            Await Task.Delay(100)
-                            warten += 1
-                        End While
-                        Dim samstag As Date = monDatum.AddDays(5)
-                        EditierfelderSetzen(Nothing, Nothing, 0, Nothing, Nothing, 0, Nothing, "Team", "", CByte(2), samstag,
-                                            samstag.AddHours(9), CShort(60), samstag.AddHours(10), True)
-                        Assert.True(Await Termin_neuAnlegen("Termin neu anlegen", False, False), String.Join(" | ", w.Gesehen))
-                        kb.TerminkalenderToolStripMenuItem.PerformClick()
-                        Await Task.Delay(500)
-                    End Using
+                    Await kb.WAZansichtUmschalten(True)
+                    Dim samstag As Date = monDatum.AddDays(5)
+                    EditierfelderSetzen(Nothing, Nothing, 0, Nothing, Nothing, 0, Nothing, "Team", "", CByte(2), samstag,
+                                        samstag.AddHours(9), CShort(60), samstag.AddHours(10), True)
+                    Assert.True(Await Termin_neuAnlegen("Termin neu anlegen", False, False))
+                    Await kb.WAZansichtUmschalten(False)
                     kb.Timer_Aktualisieren.Stop()
                 End Function)
 

@@ -407,6 +407,30 @@ Public Class WochenansichtDatenbankTests
             End Function)
     End Sub
 
+    ''' <summary>
+    ''' Runs pAktion (a dialog routine), confirms the dialog pDialog with pOK as soon as it shows and
+    ''' waits until the written day of therapist 1 has pErwartet in slot pSlot; the progress window
+    ''' closes two seconds after the write.
+    ''' </summary>
+    Private Shared Async Function DialogBestaetigen(pDialog As Form, pOK As Button, pAktion As Action, pTag As Date, pSlot As Integer, pErwartet As String) As Task
+        Using vOK As New System.Windows.Forms.Timer With {.Interval = 200}
+            AddHandler vOK.Tick, Sub()
+                                     If pDialog.Visible Then
+                                         vOK.Stop()
+                                         pOK.PerformClick()
+                                     End If
+                                 End Sub
+            vOK.Start()
+            pAktion()
+            Dim vWarten As Integer = 0
+            While TerminUi.Tag(pTag, 1)(pSlot) <> pErwartet AndAlso vWarten < 100
+                Await Task.Delay(100)
+                vWarten += 1
+            End While
+        End Using
+        Await Task.Delay(2500)
+    End Function
+
     <Fact>
     Public Sub TerminDialog_FAHRT_legt_die_Fahrt_im_gewaehlten_Zeitraum_an()
         Dim vTag As Date = TerminUi.Werktag(2, 3)
@@ -418,29 +442,36 @@ Public Class WochenansichtDatenbankTests
                     Await TerminUi.WocheAnzeigen(vTag)
                     Dim vSpalte As Integer = TerminUi.Spalte(1)
                     Dim vDialog = MyProject.Forms.Form_ZeitbereichTextFestlegen
-                    Dim vErwartet As String = "Fahrt|@FAHRT|09:00|09:15"
-                    Using vOK As New System.Windows.Forms.Timer With {.Interval = 200}
-                        AddHandler vOK.Tick, Sub()
-                                                 If vDialog.Visible Then
-                                                     vOK.Stop()
-                                                     vDialog.Button_OK.PerformClick()
-                                                 End If
-                                             End Sub
-                        vOK.Start()
 
-                        TerminDialog_FAHRT(3, vSpalte, KalenderZeileErmitteln(3, vSpalte, 3), "09:00", "09:15", "08:00", "12:00")
+                    Await DialogBestaetigen(vDialog, vDialog.Button_OK,
+                                            Sub() TerminDialog_FAHRT(3, vSpalte, KalenderZeileErmitteln(3, vSpalte, 3), "09:00", "09:15", "08:00", "12:00"),
+                                            vTag, 3, "Fahrt|@FAHRT|09:00|09:15")
 
-                        Dim vWarten As Integer = 0
-                        While TerminUi.Tag(vTag, 1)(3) <> vErwartet AndAlso vWarten < 100
-                            Await Task.Delay(100)
-                            vWarten += 1
-                        End While
-                    End Using
-                    ' The progress window closes two seconds after the write.
-                    Await Task.Delay(2500)
-
-                    Assert.Equal(vErwartet, TerminUi.Tag(vTag, 1)(3))
+                    Assert.Equal("Fahrt|@FAHRT|09:00|09:15", TerminUi.Tag(vTag, 1)(3))
                     Assert.Equal("||09:15|09:30", TerminUi.Tag(vTag, 1)(4))
+                Finally
+                    TerminUi.TagZuruecksetzen(vTag, 1)
+                End Try
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub TerminDialog_FREI_legt_Freizeit_im_gewaehlten_Zeitraum_an()
+        Dim vTag As Date = TerminUi.Werktag(2, 4)
+        TerminUi.Ausfuehren(
+            Async Function()
+                Arbeitsplatz()
+                TerminUi.TagZuruecksetzen(vTag, 1)
+                Try
+                    Await TerminUi.WocheAnzeigen(vTag)
+                    Dim vSpalte As Integer = TerminUi.Spalte(1)
+                    Dim vDialog = MyProject.Forms.Form_ZeitbereichFestlegen
+
+                    Await DialogBestaetigen(vDialog, vDialog.Button_OK,
+                                            Sub() TerminDialog_FREI(4, vSpalte, KalenderZeileErmitteln(4, vSpalte, 3), "09:00", "09:30", "08:00", "12:00"),
+                                            vTag, 3, "|@FREI|09:00|09:30")
+
+                    Assert.Equal("|@FREI|09:00|09:30", TerminUi.Tag(vTag, 1)(3))
                 Finally
                     TerminUi.TagZuruecksetzen(vTag, 1)
                 End Try
