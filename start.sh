@@ -18,11 +18,11 @@ d = os.path.expanduser('~/.local/share/Wochenplan/Wochenplan.exe_Url_' + hashlib
 p = os.path.join(d, 'user.config')
 os.makedirs(d, exist_ok=True)
 s = open(p, encoding='utf-8').read() if os.path.exists(p) else ''
-if '<section name="Wochenplan.My.MySettings"' not in s:
-    s = ('<?xml version="1.0" encoding="utf-8"?>\n<configuration>\n  <configSections>\n'
-         '    <sectionGroup name="userSettings" type="System.Configuration.UserSettingsGroup, System, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089">\n'
-         '      <section name="Wochenplan.My.MySettings" type="System.Configuration.ClientSettingsSection, System, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089" requirePermission="false" />\n'
-         '    </sectionGroup>\n  </configSections>\n  <userSettings><Wochenplan.My.MySettings>\n</Wochenplan.My.MySettings></userSettings>\n</configuration>\n')
+# The section is declared in the exe.config; a user.config that declares it again can't be saved.
+s = re.sub(r'\s*<configSections>.*?</configSections>', '', s, flags=re.S)
+if '<Wochenplan.My.MySettings>' not in s:
+    s = ('<?xml version="1.0" encoding="utf-8"?>\n<configuration>\n'
+         '  <userSettings><Wochenplan.My.MySettings>\n</Wochenplan.My.MySettings></userSettings>\n</configuration>\n')
 entry = '  <setting name="TP_Pfad" serializeAs="String">\n    <value>%s</value>\n  </setting>\n' % tp
 if '<setting name="TP_Pfad"' in s:
     s = re.sub(r'  <setting name="TP_Pfad".*?</setting>\n', lambda m: entry, s, flags=re.S)

@@ -61,7 +61,8 @@ Public Class Form5_Anmelden
 
     ''' <summary>
     ''' Logs in with the password in TextBox1. Works the same when the window is only shown (start
-    ''' argument -U:): the window then hides itself, so that the login dialog can still be opened.
+    ''' argument -U:): the window then closes itself, so that the login dialog can still be opened
+    ''' (the login is kept in UserLevelAktiv and the shared fields, not in the window).
     ''' </summary>
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
         Try
@@ -71,11 +72,11 @@ Public Class Form5_Anmelden
                 If Me.Modal Then
                     DialogResult = DialogResult.OK
                 Else
-                    Me.Hide()
+                    Me.Close()
                 End If
             Else
                 StatusAnzeigen()
-                If Not Me.Modal Then Me.Hide()
+                If Not Me.Modal Then Me.Close()
                 MessageBox.Show("Das Kennwort ist nicht bekannt. Sie sind nicht angemeldet.", "Anmelden", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
         Catch ex As Exception
@@ -86,7 +87,7 @@ Public Class Form5_Anmelden
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click
         Abmelden()
         StatusAnzeigen()
-        If Me.Modal Then DialogResult = DialogResult.OK Else Me.Hide()
+        If Me.Modal Then DialogResult = DialogResult.OK Else Me.Close()
     End Sub
 
     ''' <summary>

@@ -102,6 +102,13 @@ Public Class Form6_Behandler_bearbeiten
 
     Private Sub Button_OK_Click(sender As Object, e As EventArgs) Handles Button_OK.Click
         Try
+            ' The calendar finds a therapist's column by the first match, so a second column of the
+            ' same therapist would stay empty.
+            Dim vDoppelt As String = DoppelterBehandler()
+            If vDoppelt > "" Then
+                MessageBox.Show(vDoppelt & " ist mehreren Spalten zugeordnet. Bitte jeden Behandler nur einmal wählen.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Exit Sub
+            End If
             If BehandlerSpeichern(ComboBox_Set.SelectedIndex) Then
                 DialogResult = DialogResult.OK
             Else
@@ -112,6 +119,19 @@ Public Class Form6_Behandler_bearbeiten
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Try
     End Sub
+
+    ''' <summary>Matchcode of a therapist chosen for more than one column, or "".</summary>
+    Friend Function DoppelterBehandler() As String
+        Dim vGesehen As New List(Of Integer)
+        For Each vSpalte As ComboBox In Spalten()
+            Dim vIndex As Integer = vSpalte.SelectedIndex
+            If vIndex > 0 And vIndex < vNummern.Count Then
+                If vGesehen.Contains(vNummern(vIndex)) Then Return Matchcode(vNummern(vIndex))
+                vGesehen.Add(vNummern(vIndex))
+            End If
+        Next
+        Return ""
+    End Function
 
     ''' <summary>
     ''' Writes Set and Behandler1..7 (the columns as chosen, also for a group, so that a later

@@ -107,8 +107,6 @@ Public Class Form_TerminblockVerschiebenDialogA
                 End If
             End If
         End If
-        dgv1.ClearSelection()
-
         GroupBox_Quelle.Text = "Quelle: " & KalenderMarkierung(0) & ", " & Matchcode(Behandler(vBehandlerQuelle))
 
         ' ---------------------------------------------------------------------------------------
@@ -166,8 +164,9 @@ Public Class Form_TerminblockVerschiebenDialogA
             vGekuerzt(2) = True
         End If
 
-        For Each vDgv As DataGridView In {dgv2, dgv3, dgv4}
+        For Each vDgv As DataGridView In {dgv1, dgv2, dgv3, dgv4}
             vDgv.ClearSelection()
+            vDgv.CurrentCell = Nothing
         Next
 
         ' Proposed layout from the caller (newBlock(14)).

@@ -38,6 +38,9 @@ Partial Public Class Kalenderblatt
             datenTabelle = "masken"
             datenMaxTermine = 45
             monDatum = Today.AddDays(-DatumToIndexTag(Today, 0))
+            ' No dated day is edited any more: in the template view dbLock releases this station's
+            ' locks and sets the edit buttons by the user's rights (the template takes no locks).
+            dbLock("", "", 0)
             Await WochenarbeitszeitLesen()
         Else
             datenTabelle = "flexkc"

@@ -147,6 +147,26 @@ Public Class DialogeTests
             End Function)
     End Sub
 
+    <Fact>
+    Public Sub Behandlerspalten_doppelterBehandler_wirdAbgewiesen()
+        TerminUi.Ausfuehren(
+            Async Function()
+                Dim vVorher As String = iniLesen("wochenplan_lokal.ini", "BEHANDLER", "Behandler7", False, "")
+                Dim vForm As New Form6_Behandler_bearbeiten
+                vForm.Show()
+                vForm.ComboBox_Set.SelectedIndex = 0
+                vForm.ComboBox7.SelectedItem = Matchcode(Behandler(0)) & " (" & Behandler(0).ToString & ")"
+                Using w = Meldungen()
+                    vForm.Button_OK.PerformClick()
+                    Assert.Contains(w.Gesehen, Function(s) s.Contains("mehreren Spalten"))
+                End Using
+                Assert.True(vForm.Visible)
+                Assert.Equal(vVorher, iniLesen("wochenplan_lokal.ini", "BEHANDLER", "Behandler7", False, ""))
+                vForm.Close()
+                Await Task.Delay(1)
+            End Function)
+    End Sub
+
     ' ---------------------------------------------------------------------------------------------
     ' Form_BehandlerAuswahl
 

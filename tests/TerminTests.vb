@@ -588,6 +588,25 @@ Public Class TerminTests
     End Sub
 
     <Fact>
+    Public Sub VerborgenerKurzbefehl_BehandlertagLoeschen_machtDenTagZurFreizeit()
+        Dim vDatum As Date = TerminUi.Werktag(3, 1)
+        TerminUi.TagZuruecksetzen(vDatum, 1)
+        TerminUi.Ausfuehren(
+            Async Function()
+                Await TerminUi.Grundzustand()
+                Await TerminUi.WocheAnzeigen(vDatum)
+                markierterTermin = {DatumToIndexTag(vDatum, 0), TerminUi.Spalte(1), 3}
+                Dim vBlatt = MyProject.Forms.Kalenderblatt
+                vBlatt.BehandlertagLöschenToolStripMenuItem.Enabled = True
+                ' the confirmation is answered with OK (TerminUi closes message boxes with OK)
+                vBlatt.BehandlertagLöschenToolStripMenuItem.PerformClick()
+                Await Task.Delay(3000)
+                Assert.Contains(TerminUi.vMeldungen, Function(m) m.StartsWith("Sicherheitsabfrage"))
+            End Function)
+        Assert.Equal({"|@FREI|07:00|22:00"}, TerminUi.Tag(vDatum, 1).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub VerborgenerKurzbefehl_Abbrechen_beendetKopiermodus()
         TerminUi.Ausfuehren(
             Async Function()
