@@ -32,7 +32,7 @@ open(p, 'w', encoding='utf-8').write(s)
 PY
 export MONO_IOMAP=all
 # The program works with German dates and numbers, as on the practice's machines.
-export LANG=de_DE.UTF-8 LC_ALL=de_DE.UTF-8
+unset LC_ALL; export LANG=de_DE.UTF-8
 if [ -n "${DISPLAY:-}" ]; then
     exec mono "$EXE" "$@"
 else

@@ -45,7 +45,8 @@ Public Class Form_Stammdatenansicht
                 Exit Sub
             End If
 
-            Dim vStamm() As Object = PatStammdatenLesen(vPatID)
+            ' 26 fields, or {-1} when reading failed.
+            Dim vStamm As Object = PatStammdatenLesen(vPatID)
             If vStamm.Length < 26 OrElse vStamm(0) & "" = "-1" Then
                 DataGridView1.Rows.Add("Patient", "Patient Nr. " & vPatID.ToString & " wurde nicht gefunden.")
                 Exit Sub

@@ -24,13 +24,15 @@ Public Class DialogeTests
 
     ''' <summary>
     ''' Answers the dialog of type T with pAktion; any other modal window (an error message of the
-    ''' code under test) is closed, so that no test waits on it.
+    ''' code under test) and a dialog the action left open are closed, so that no test waits on it.
     ''' </summary>
     Private Shared Function Waechter(Of T As Form)(pAktion As Action(Of T)) As WAZTests.Dialogwaechter
         Return New WAZTests.Dialogwaechter(
             Sub(dlg)
                 If TypeOf dlg Is T Then
                     pAktion(CType(dlg, T))
+                    ' a dialog the action left open ends the wait (the asserts then tell why)
+                    If dlg.Visible AndAlso dlg.DialogResult = DialogResult.None Then dlg.DialogResult = DialogResult.Abort
                 Else
                     dlg.DialogResult = DialogResult.OK
                     dlg.Close()
@@ -106,11 +108,14 @@ Public Class DialogeTests
                 Array.Copy(Behandler, vAlt, 7)
                 Dim vSetAlt As String = iniLesen("wochenplan_lokal.ini", "BEHANDLER", "Set", False, "1")
                 Try
-                    Dim vNeu As Byte = If(Behandler(6) = 3, CByte(2), CByte(3))
+                    ' the therapist of column 3 moves to column 7
+                    Dim vNeu As Byte = vAlt(2)
+                    Assert.True(vNeu > 0)
                     Dim vErgebnis As DialogResult
                     Using w = Waechter(Of Form6_Behandler_bearbeiten)(
                         Sub(f)
                             f.ComboBox_Set.SelectedIndex = 0
+                            f.ComboBox3.SelectedIndex = 0
                             f.ComboBox7.SelectedItem = Matchcode(vNeu) & " (" & vNeu.ToString & ")"
                             f.Button_OK.PerformClick()
                         End Sub)
@@ -118,9 +123,11 @@ Public Class DialogeTests
                     End Using
                     Assert.Equal(DialogResult.OK, vErgebnis)
                     Assert.Equal("0", iniLesen("wochenplan_lokal.ini", "BEHANDLER", "Set", False, "1"))
+                    Assert.Equal("0", iniLesen("wochenplan_lokal.ini", "BEHANDLER", "Behandler3", False, ""))
                     Assert.Equal(vNeu.ToString, iniLesen("wochenplan_lokal.ini", "BEHANDLER", "Behandler7", False, ""))
                     GlobaleVariablenLesen(Nothing)
                     Assert.Equal(vNeu, Behandler(6))
+                    Assert.Equal(CByte(0), Behandler(2))
                     Assert.Equal(vAlt(0), Behandler(0))
                 Finally
                     iniSchreiben("wochenplan_lokal.ini", "BEHANDLER", "Set", vSetAlt)

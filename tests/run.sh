@@ -5,7 +5,7 @@ set -u
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
 # The program works with German dates and numbers, as on the practice's machines.
-export LANG=de_DE.UTF-8 LC_ALL=de_DE.UTF-8
+unset LC_ALL; export LANG=de_DE.UTF-8
 # The tests' own stand-ins, apart from a running start.sh environment (and from a system MariaDB).
 export RUN="${RUN:-/tmp/wochenplan-test}" WP_DB_PORT="${WP_DB_PORT:-3316}"
 export WP_PRINTER_PORT="${WP_PRINTER_PORT:-9116}" WP_HOST_SOCKET_PORT="${WP_HOST_SOCKET_PORT:-6116}"
