@@ -13,6 +13,8 @@ Public Class AllgemeinTests
     Private ReadOnly altTP As String
     Private ReadOnly altLokal As String
     Private ReadOnly altMandant As String
+    Private ReadOnly altVorlagen As String
+    Private ReadOnly altIK As String
     Private ReadOnly altLogDatei As String
     Private ReadOnly altLogLevel As SourceLevels
 
@@ -25,6 +27,8 @@ Public Class AllgemeinTests
         altTP = Wochenplan.My.MySettings.Default.TP_Pfad
         altLokal = Module_Allgemein.vPfadLokal
         altMandant = Module_Allgemein.vMandant
+        altVorlagen = Module_Allgemein.vPfadVorlagen
+        altIK = Module_Allgemein.vIKbezeichnung
         altLogDatei = Module_Allgemein.vLogDatei
         altLogLevel = Module_Allgemein.vLogLevel
         Wochenplan.My.MySettings.Default.TP_Pfad = tp
@@ -38,6 +42,8 @@ Public Class AllgemeinTests
         Wochenplan.My.MySettings.Default.TP_Pfad = altTP
         Module_Allgemein.vPfadLokal = altLokal
         Module_Allgemein.vMandant = altMandant
+        Module_Allgemein.vPfadVorlagen = altVorlagen
+        Module_Allgemein.vIKbezeichnung = altIK
         Module_Allgemein.vLogDatei = altLogDatei
         Module_Allgemein.vLogLevel = altLogLevel
         Try
