@@ -54,13 +54,13 @@ Partial Public Class UC_BehandlerTag
 
             ' Anything but OK jumps to hell, skipping cutting and creating; vTastensperre is still
             ' set.
-            If MessageBox.Show(CStr("Folgende Kalendereinträge werden zu einem Termin zusammengefasst:" & vbNewLine & vbNewLine &
+            If MessageBox.Show("Folgende Kalendereinträge werden zu einem Termin zusammengefasst:" & vbNewLine & vbNewLine &
                                "Datum: " & MeinTermin(2) & vbNewLine &
                                "Zeit: " & MeinTermin(0) & vbNewLine &
                                "Spalte: " & MeinTermin(4) & vbNewLine &
                                "Eintrag: " & Kalender(markierterTermin(0), markierterTermin(1), KalenderIndexErmitteln(markierterTermin(0), markierterTermin(1), Val(MeinTermin(5))), 0) & "   /   " & Kalender(markierterTermin(0), markierterTermin(1), KalenderIndexErmitteln(markierterTermin(0), markierterTermin(1), Val(MeinTermin(5))), 1) & vbNewLine &
                                vbNewLine &
-                               "Sind Sie sicher?"),
+                               "Sind Sie sicher?",
                                "Sicherheitsabfrage - Termin zusammenfassen",
                                MessageBoxButtons.OKCancel,
                                MessageBoxIcon.Warning) <> System.Windows.Forms.DialogResult.OK Then GoTo hell
