@@ -138,28 +138,15 @@ Partial Public Class Kalenderblatt
 #End Region
 
 #Region "Schriftarten und Farbe"
-    Private Async Sub SchriftartTermineToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SchriftartTermineToolStripMenuItem.Click
+    ''' <summary>Fonts of the appointments (Schriftart) and of the lists and headers (Schriftart_Merkliste).</summary>
+    Private Async Sub SchriftartTermineListen_Click(sender As Object, e As EventArgs) Handles SchriftartTermineToolStripMenuItem.Click, SchriftartListenToolStripMenuItem.Click
         Try
-            FontDialog1.Font = My.Settings.Schriftart
+            Dim vTermine As Boolean = sender Is SchriftartTermineToolStripMenuItem
+            FontDialog1.Font = If(vTermine, My.Settings.Schriftart, My.Settings.Schriftart_Merkliste)
             If FontDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
-            My.Settings.Schriftart = FontDialog1.Font
+            If vTermine Then My.Settings.Schriftart = FontDialog1.Font Else My.Settings.Schriftart_Merkliste = FontDialog1.Font
             My.Settings.Save()
-            SchriftartTermineToolStripMenuItem.Font = My.Settings.Schriftart
-            SchriftartenZuweisen(Me)
-            Form1NeuAufbauen()
-            Await KalenderAnzeigen(-100, True, False)
-        Catch ex As Exception
-            ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Hand)
-        End Try
-    End Sub
-
-    Private Async Sub SchriftartListenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles SchriftartListenToolStripMenuItem.Click
-        Try
-            FontDialog1.Font = My.Settings.Schriftart_Merkliste
-            If FontDialog1.ShowDialog() <> DialogResult.OK Then Exit Sub
-            My.Settings.Schriftart_Merkliste = FontDialog1.Font
-            My.Settings.Save()
-            SchriftartListenToolStripMenuItem.Font = My.Settings.Schriftart_Merkliste
+            CType(sender, ToolStripMenuItem).Font = FontDialog1.Font
             SchriftartenZuweisen(Me)
             Form1NeuAufbauen()
             Await KalenderAnzeigen(-100, True, False)

@@ -23,55 +23,28 @@ Partial Public Class Kalenderblatt
         Return vSpalte
     End Function
 
-    Private Sub TerminKopierenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TerminKopierenToolStripMenuItem.Click
+    ''' <summary>
+    ''' The hidden shortcuts of the marked column: each clicks the column's context item of the
+    ''' same name.
+    ''' </summary>
+    Private Sub VerborgeneKurzbefehle_Click(sender As Object, e As EventArgs) Handles TerminKopierenToolStripMenuItem.Click, TerminVerschiebenToolStripMenuItem.Click,
+            AbbrechenToolStripMenuItem.Click, BehandlertagLöschenToolStripMenuItem.Click, TerminOKdialogToolStripMenuItem.Click, TerminOKdirektToolStripMenuItem.Click
         Try
             Dim vSpalte As UC_BehandlerTag = MarkierteTerminspalte()
-            If vSpalte IsNot Nothing Then vSpalte.ContextMenu_TerminKopieren.PerformClick()
-        Catch ex As Exception
-            ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
-        End Try
-    End Sub
-
-    Private Sub TerminVerschiebenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TerminVerschiebenToolStripMenuItem.Click
-        Try
-            Dim vSpalte As UC_BehandlerTag = MarkierteTerminspalte()
-            If vSpalte IsNot Nothing Then vSpalte.ContextMenu_TerminVerschieben.PerformClick()
-        Catch ex As Exception
-            ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
-        End Try
-    End Sub
-
-    Private Sub AbbrechenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AbbrechenToolStripMenuItem.Click
-        Try
-            Dim vSpalte As UC_BehandlerTag = MarkierteTerminspalte()
-            If vSpalte IsNot Nothing Then vSpalte.ContextMenu2_Abbrechen.PerformClick()
-        Catch ex As Exception
-            ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
-        End Try
-    End Sub
-
-    Private Sub BehandlertagLöschenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BehandlertagLöschenToolStripMenuItem.Click
-        Try
-            Dim vSpalte As UC_BehandlerTag = MarkierteTerminspalte()
-            If vSpalte IsNot Nothing Then vSpalte.GesamtenTagLöschenWirdFreizeitToolStripMenuItem.PerformClick()
-        Catch ex As Exception
-            ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
-        End Try
-    End Sub
-
-    Private Sub TerminOKdialogToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TerminOKdialogToolStripMenuItem.Click
-        Try
-            Dim vSpalte As UC_BehandlerTag = MarkierteTerminspalte()
-            If vSpalte IsNot Nothing Then vSpalte.ToolStripMenuItem_BehandeltDialog.PerformClick()
-        Catch ex As Exception
-            ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
-        End Try
-    End Sub
-
-    Private Sub TerminOKdirektToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles TerminOKdirektToolStripMenuItem.Click
-        Try
-            Dim vSpalte As UC_BehandlerTag = MarkierteTerminspalte()
-            If vSpalte IsNot Nothing Then vSpalte.ToolStripMenuItem_BehandlungDirekt.PerformClick()
+            If vSpalte Is Nothing Then Exit Sub
+            If sender Is TerminKopierenToolStripMenuItem Then
+                vSpalte.ContextMenu_TerminKopieren.PerformClick()
+            ElseIf sender Is TerminVerschiebenToolStripMenuItem Then
+                vSpalte.ContextMenu_TerminVerschieben.PerformClick()
+            ElseIf sender Is AbbrechenToolStripMenuItem Then
+                vSpalte.ContextMenu2_Abbrechen.PerformClick()
+            ElseIf sender Is BehandlertagLöschenToolStripMenuItem Then
+                vSpalte.GesamtenTagLöschenWirdFreizeitToolStripMenuItem.PerformClick()
+            ElseIf sender Is TerminOKdialogToolStripMenuItem Then
+                vSpalte.ToolStripMenuItem_BehandeltDialog.PerformClick()
+            ElseIf sender Is TerminOKdirektToolStripMenuItem Then
+                vSpalte.ToolStripMenuItem_BehandlungDirekt.PerformClick()
+            End If
         Catch ex As Exception
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
