@@ -32,6 +32,9 @@ Partial Public Class UC_BehandlerTag
             If vBis < vVon Then vBis = vVon
             Dim vDatum As Date = monDatum.AddDays(NI).Date
             Dim vDatumText As String = If(WAZaktiv, vDatum.ToString("dddd"), vDatum.ToString("ddd dd.MM.yyyy"))
+            ' Marking a slot takes the lock of its therapist day; the context menu and the edit
+            ' panel read the result (vSperreRechteAktiv, "neu anlegen").
+            dbLock(MI.ToString, vDatum.ToString("dd.MM.yyyy"), -1)
 
             Kalenderblatt.lblStatus1.Text = MinutenZuZeit(vVon, False) & " - " & MinutenZuZeit(vBis, False) & " / " &
                                             (vBis - vVon).ToString & " Minuten / " &
