@@ -104,6 +104,12 @@ Public Class DialogeTests
     Public Sub Behandlerspalten_gewaehlterBehandlerStehtInDerIniUndInDerSpalte()
         TerminUi.Ausfuehren(
             Async Function()
+                ' The seeded columns (other tests may have changed them): therapists 1, 2, 3.
+                iniSchreiben("wochenplan_lokal.ini", "BEHANDLER", "Set", "0")
+                For i As Integer = 0 To 6
+                    iniSchreiben("wochenplan_lokal.ini", "BEHANDLER", "Behandler" & (i + 1).ToString, If(i < 3, (i + 1).ToString, "0"))
+                Next
+                GlobaleVariablenLesen(Nothing)
                 Dim vAlt(6) As Byte
                 Array.Copy(Behandler, vAlt, 7)
                 Dim vSetAlt As String = iniLesen("wochenplan_lokal.ini", "BEHANDLER", "Set", False, "1")
