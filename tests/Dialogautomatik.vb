@@ -1,7 +1,8 @@
 ' Test helper for the whole test assembly: before each test it makes sure that every modal dialog
-' (a MessageBox or a form shown with ShowDialog) that the code under test opens is answered after a
-' moment, so that no run waits for a person. Tests read what was answered in Beantwortet and may set
-' Antwort before they act (it is reset to OK before each test).
+' (a MessageBox or a form shown with ShowDialog) that the code under test opens is answered once it
+' has stayed open for three seconds, so that no run waits for a person; a test's own dialog handling
+' comes first. Tests read what was answered in Beantwortet and may set Antwort before they act (it is
+' reset to OK before each test).
 <Assembly: Dialogautomatik()>
 
 <AttributeUsage(AttributeTargets.Assembly Or AttributeTargets.Class Or AttributeTargets.Method)>
@@ -11,6 +12,7 @@ Public NotInheritable Class DialogautomatikAttribute
     <ThreadStatic> Private Shared vTimer As Timer
     Public Shared Property Antwort As DialogResult = DialogResult.OK
     Public Shared ReadOnly Beantwortet As New List(Of String)
+    Private Shared ReadOnly vOffenSeit As New Dictionary(Of Form, Date)
 
     Public Overrides Sub Before(methodUnderTest As Reflection.MethodInfo)
         Antwort = DialogResult.OK
@@ -25,13 +27,23 @@ Public NotInheritable Class DialogautomatikAttribute
     End Sub
 
     Private Shared Sub DialogeBeantworten(sender As Object, e As EventArgs)
+        ' A dialog closed in the meantime starts its three seconds anew when it opens again.
+        SyncLock vOffenSeit
+            For Each vForm As Form In vOffenSeit.Keys.ToList()
+                If vForm.IsDisposed OrElse Not (vForm.Visible AndAlso vForm.Modal) Then vOffenSeit.Remove(vForm)
+            Next
+        End SyncLock
         For Each vForm As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If vForm.Modal Then
-                SyncLock Beantwortet
-                    Beantwortet.Add(vForm.Text)
-                End SyncLock
-                vForm.DialogResult = Antwort
-            End If
+            If Not vForm.Modal Then Continue For
+            SyncLock vOffenSeit
+                If Not vOffenSeit.ContainsKey(vForm) Then vOffenSeit(vForm) = Now
+                If (Now - vOffenSeit(vForm)).TotalSeconds < 3 Then Continue For
+                vOffenSeit.Remove(vForm)
+            End SyncLock
+            SyncLock Beantwortet
+                Beantwortet.Add(vForm.Text)
+            End SyncLock
+            vForm.DialogResult = Antwort
         Next
     End Sub
 End Class
