@@ -261,6 +261,8 @@ Public Class WochenansichtDatenbankTests
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
         MySettings.Default.ConnectionWait = "WAIT 020"
         MySettings.Default.Kalender_AutoansichtAnfuegend = False
+        ' The seeded therapist columns (other test classes change them).
+        Array.Copy(New Byte() {1, 2, 3, 0, 0, 0, 0}, Behandler, 7)
     End Sub
 
     Private Shared Sub Aendern(pDatum As Date, pNummer As Integer, pSql As String)
