@@ -7,6 +7,11 @@ Imports Wochenplan.My
 ' are answered by WAZTests.Dialogwaechter.
 Public Class DialogeTests
 
+    ''' <summary>Every test starts from the seeded therapist columns (other test classes change them).</summary>
+    Public Sub New()
+        Array.Copy(New Byte() {1, 2, 3, 0, 0, 0, 0}, Behandler, 7)
+    End Sub
+
     ''' <summary>The first seeded host user: name, plain password, rights string.</summary>
     Private Shared Function GespeicherterBenutzer() As String()
         Using vConn = TerminUi.Verbindung(), vCmd As New MySqlCommand("SELECT name, passwort, rechte FROM benutzer ORDER BY name LIMIT 1", vConn)
