@@ -19,6 +19,11 @@ Public Class TerminfolgeTests
         Globalization.CultureInfo.DefaultThreadCurrentUICulture = New Globalization.CultureInfo("de-DE")
     End Sub
 
+    ''' <summary>Every test starts from the seeded therapist columns (other test classes change them).</summary>
+    Public Sub New()
+        Array.Copy(New Byte() {1, 2, 3, 0, 0, 0, 0}, Behandler, 7)
+    End Sub
+
     ''' <summary>
     ''' Shows the week of pDatum and marks the day and therapist 01 the way a click into the
     ''' calendar does (day, column, grid row; Behandler(7) and Datum_Org of the edit panel).

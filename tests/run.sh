@@ -14,18 +14,31 @@ dotnet build tests/Wochenplan.Tests.vbproj -nologo -v q -clp:ErrorsOnly || exit 
 bash stubs/env.sh reset >/dev/null || { echo "stand-ins did not start"; exit 1; }
 RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net4*/xunit.console.exe | tail -1)
 OUT=tests/bin/Debug/net48
-rm -f "$OUT/ergebnis.xml"
+rm -f "$OUT/ergebnis.xml" "$OUT/ablauf.txt"
 mkdir -p "$RUN/home"
-# A home of their own keeps the tests' saved settings and logs apart from the user's.
-HOME="$RUN/home" timeout 1800 xvfb-run -a -s "-screen 0 1920x1080x24" mono "$RUNNER" "$OUT/Wochenplan.Tests.dll" -noshadow -parallel none -xml "$OUT/ergebnis.xml" "$@"
-rc=$?
-if [ -f "$OUT/ergebnis.xml" ]; then
-    python3 - "$OUT/ergebnis.xml" <<'PY'
-import sys, xml.etree.ElementTree as ET
-a = ET.parse(sys.argv[1]).getroot().find('assembly')
-print(f"{int(a.get('passed'))} passed, {int(a.get('failed')) + int(a.get('errors', 0))} failed")
+# A home of their own keeps the tests' saved settings and logs apart from the user's. The TeamCity
+# lines report each test as it ends, so the count holds even when Mono breaks down while it tears
+# the test domain down after the last test (it then writes no XML).
+HOME="$RUN/home" timeout 1800 xvfb-run -a -s "-screen 0 1920x1080x24" mono "$RUNNER" "$OUT/Wochenplan.Tests.dll" -noshadow -parallel none -teamcity -xml "$OUT/ergebnis.xml" "$@" | tee "$OUT/ablauf.txt"
+rc=${PIPESTATUS[0]}
+python3 - "$OUT/ergebnis.xml" "$OUT/ablauf.txt" "$rc" <<'PY'
+import os, re, sys
+xml, ablauf, rc = sys.argv[1], sys.argv[2], int(sys.argv[3])
+if os.path.exists(xml):
+    import xml.etree.ElementTree as ET
+    a = ET.parse(xml).getroot().find('assembly')
+    passed, failed = int(a.get('passed')), int(a.get('failed')) + int(a.get('errors', 0))
+    ok = rc == 0
+else:
+    text = open(ablauf, encoding='utf-8', errors='replace').read()
+    started = len(re.findall(r"^##teamcity\[testStarted ", text, re.M))
+    finished = len(re.findall(r"^##teamcity\[testFinished ", text, re.M))
+    failed = len(re.findall(r"^##teamcity\[testFailed ", text, re.M)) + (started - finished)
+    passed = finished - len(re.findall(r"^##teamcity\[testFailed ", text, re.M))
+    done = started > 0 and started == finished and re.search(r"^##teamcity\[testSuiteFinished ", text, re.M)
+    ok = bool(done) and failed == 0
+    if not done:
+        failed = max(failed, 1)
+print(f"{passed} passed, {failed} failed")
+sys.exit(0 if ok and failed == 0 else 1)
 PY
-else
-    echo "0 passed, 1 failed"; rc=1
-fi
-exit $rc
