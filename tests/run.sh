@@ -35,7 +35,7 @@ else:
     finished = len(re.findall(r"^##teamcity\[testFinished ", text, re.M))
     failed = len(re.findall(r"^##teamcity\[testFailed ", text, re.M)) + (started - finished)
     passed = finished - len(re.findall(r"^##teamcity\[testFailed ", text, re.M))
-    done = started > 0 and started == finished and re.search(r"^##teamcity\[testSuiteFinished ", text, re.M)
+    done = started > 0 and started == finished and re.search(r"^##teamcity\[testSuiteFinished .*name='[^']*Wochenplan\.Tests\.dll'\]", text, re.M)
     ok = bool(done) and failed == 0
     if not done:
         failed = max(failed, 1)
