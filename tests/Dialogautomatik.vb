@@ -26,6 +26,10 @@ Public NotInheritable Class DialogautomatikAttribute
         End If
     End Sub
 
+    Public Overrides Sub After(methodUnderTest As Reflection.MethodInfo)
+        TerminUi.FinalizerAusfuehren()
+    End Sub
+
     Private Shared Sub DialogeBeantworten(sender As Object, e As EventArgs)
         ' A dialog closed in the meantime starts its three seconds anew when it opens again.
         SyncLock vOffenSeit

@@ -98,6 +98,23 @@ Friend NotInheritable Class TerminUi
         End Try
     End Sub
 
+    ''' <summary>
+    ''' Runs the finalizers of controls that were never disposed while neither UI thread draws: under
+    ''' Mono they free their X drawables from the finalizer thread, which can crash a drawing thread.
+    ''' </summary>
+    Friend Shared Sub FinalizerAusfuehren()
+        If vThread Is Nothing OrElse Not vVorbereitet Then
+            GC.Collect()
+            GC.WaitForPendingFinalizers()
+        Else
+            Ausfuehren(Function()
+                           GC.Collect()
+                           GC.WaitForPendingFinalizers()
+                           Return Task.CompletedTask
+                       End Function)
+        End If
+    End Sub
+
     ''' <summary>Texts of the message boxes the program showed during the last Ausfuehren.</summary>
     Friend Shared ReadOnly vMeldungen As New List(Of String)
 

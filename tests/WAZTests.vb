@@ -26,6 +26,15 @@ Public Class WAZTests
         Return New Date(2030, 1, 7).AddDays(7 * (vLauf * 6 + pNr))
     End Function
 
+    ''' <summary>The first Wednesday from pAb on that is no public holiday (the transfer leaves those alone).</summary>
+    Private Shared Function Mittwoch(pAb As Date) As Date
+        Dim tag As Date = pAb.AddDays((10 - pAb.DayOfWeek) Mod 7)
+        While checkFeiertag(tag)
+            tag = tag.AddDays(7)
+        End While
+        Return tag
+    End Function
+
     ''' <summary>The program's start-up (TerminUi) is done before the first test writes its data.</summary>
     Public Sub New()
         TerminUi.Ausfuehren(Function() Task.CompletedTask)
@@ -162,8 +171,8 @@ Public Class WAZTests
     <Fact>
     Public Sub WAZuebertragen_schreibtFreienTagUndMeldetKollisionMitGebuchtemTermin()
         ' Therapist 02's Wednesday template holds "Schmidt, Anna\3" at 08:00-08:30 (seed).
-        Dim frei As Date = Testwoche(0).AddDays(2)
-        Dim belegt As Date = frei.AddDays(7)
+        Dim frei As Date = Mittwoch(Testwoche(0))
+        Dim belegt As Date = Mittwoch(frei.AddDays(1))
         Try
             TagAnlegen(2, frei)
             TagAnlegen(2, belegt, "Test, Kollision")
@@ -330,7 +339,7 @@ Public Class WAZTests
 
     <Fact>
     Public Sub WAZuebertragen_laesstNichtGewaehltenWochentagUnveraendert()
-        Dim gewaehlt As Date = Testwoche(3).AddDays(2)
+        Dim gewaehlt As Date = Mittwoch(Testwoche(3))
         Dim donnerstag As Date = gewaehlt.AddDays(1)
         Try
             TagAnlegen(2, gewaehlt)
@@ -347,7 +356,7 @@ Public Class WAZTests
 
     <Fact>
     Public Sub WAZuebertragen_meldetVonAndererStationGesperrtenTagUndLaesstIhnStehen()
-        Dim tag As Date = Testwoche(4).AddDays(2)
+        Dim tag As Date = Mittwoch(Testwoche(4))
         Dim sperre As String = "02BEHANDLER" & tag.ToString("dd.MM.yyyy")
         Try
             TagAnlegen(2, tag)

@@ -14,31 +14,27 @@ dotnet build tests/Wochenplan.Tests.vbproj -nologo -v q -clp:ErrorsOnly || exit 
 bash stubs/env.sh reset >/dev/null || { echo "stand-ins did not start"; exit 1; }
 RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net4*/xunit.console.exe | tail -1)
 OUT=tests/bin/Debug/net48
-rm -f "$OUT/ergebnis.xml" "$OUT/ablauf.txt"
+rm -f "$OUT/ablauf.txt"
 mkdir -p "$RUN/home"
-# A home of their own keeps the tests' saved settings and logs apart from the user's. The TeamCity
-# lines report each test as it ends, so the count holds even when Mono breaks down while it tears
-# the test domain down after the last test (it then writes no XML).
-HOME="$RUN/home" timeout 1800 xvfb-run -a -s "-screen 0 1920x1080x24" mono "$RUNNER" "$OUT/Wochenplan.Tests.dll" -noshadow -parallel none -teamcity -xml "$OUT/ergebnis.xml" "$@" | tee "$OUT/ablauf.txt"
-rc=${PIPESTATUS[0]}
-python3 - "$OUT/ergebnis.xml" "$OUT/ablauf.txt" "$rc" <<'PY'
-import os, re, sys
-xml, ablauf, rc = sys.argv[1], sys.argv[2], int(sys.argv[3])
-if os.path.exists(xml):
-    import xml.etree.ElementTree as ET
-    a = ET.parse(xml).getroot().find('assembly')
-    passed, failed = int(a.get('passed')), int(a.get('failed')) + int(a.get('errors', 0))
-    ok = rc == 0
-else:
-    text = open(ablauf, encoding='utf-8', errors='replace').read()
-    started = len(re.findall(r"^##teamcity\[testStarted ", text, re.M))
-    finished = len(re.findall(r"^##teamcity\[testFinished ", text, re.M))
-    failed = len(re.findall(r"^##teamcity\[testFailed ", text, re.M)) + (started - finished)
-    passed = finished - len(re.findall(r"^##teamcity\[testFailed ", text, re.M))
-    done = started > 0 and started == finished and re.search(r"^##teamcity\[testSuiteFinished .*name='[^']*Wochenplan\.Tests\.dll'\]", text, re.M)
-    ok = bool(done) and failed == 0
-    if not done:
-        failed = max(failed, 1)
+# A home of their own keeps the tests' saved settings and logs apart from the user's. The count
+# comes from the TeamCity lines, written as each test ends: it holds even when Mono breaks down
+# while it tears the test domain down after the last test (its XML report then stays empty).
+HOME="$RUN/home" timeout 1800 xvfb-run -a -s "-screen 0 1920x1080x24" mono "$RUNNER" "$OUT/Wochenplan.Tests.dll" -noshadow -parallel none -teamcity "$@" | tee "$OUT/ablauf.txt"
+python3 - "$OUT/ablauf.txt" <<'PY'
+import re, sys
+text = open(sys.argv[1], encoding='utf-8', errors='replace').read()
+started = re.findall(r"^##teamcity\[testStarted .*name='([^']*)'", text, re.M)
+finished = len(re.findall(r"^##teamcity\[testFinished ", text, re.M))
+failures = re.findall(r"^##teamcity\[testFailed .*", text, re.M)
+passed, failed = finished - len(failures), len(failures) + len(started) - finished
+done = started and len(started) == finished and re.search(r"^##teamcity\[testSuiteFinished .*name='[^']*Wochenplan\.Tests\.dll'\]", text, re.M)
+if not done:
+    failed = max(failed, 1)
+    print("Mono broke off in", started[-1] if started else "the start")
+# The failures once more at the end, where a shortened CI log still shows them.
+for line in failures:
+    name, details = re.search(r" name='([^']*)'", line), re.search(r" details='([^']{0,300})", line)
+    print("FAILED", name and name.group(1), "-", details and details.group(1).replace("|n", " "))
 print(f"{passed} passed, {failed} failed")
-sys.exit(0 if ok and failed == 0 else 1)
+sys.exit(0 if done and failed == 0 else 1)
 PY
