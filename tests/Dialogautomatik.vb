@@ -47,7 +47,9 @@ Public NotInheritable Class DialogautomatikAttribute
             SyncLock Beantwortet
                 Beantwortet.Add(vForm.Text)
             End SyncLock
-            vForm.DialogResult = Antwort
+            ' The tests have two UI threads; the dialog is closed on its own one.
+            Dim vAntwort As DialogResult = Antwort
+            vForm.BeginInvoke(Sub() vForm.DialogResult = vAntwort)
         Next
     End Sub
 End Class
