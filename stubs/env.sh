@@ -53,7 +53,7 @@ start_db() {
     if [ ! -d "$DATADIR/mysql" ]; then
         mkdir -p "$DATADIR"
         mariadb-install-db --no-defaults --user="$ME" --datadir="$DATADIR" --skip-test-db \
-            >"$RUN/mariadb-install-db.log" 2>&1
+            >"$RUN/mariadb-install-db.log" 2>&1 || { cat "$RUN/mariadb-install-db.log" >&2; exit 1; }
     fi
     if ! running mariadb; then
         start_bg mariadb mariadbd --no-defaults --user="$ME" --datadir="$DATADIR" \
