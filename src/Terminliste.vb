@@ -241,7 +241,8 @@ Public Class Terminliste
     ''' <summary>
     ''' Fills the placeholders of the receipt templates into HTML: "xx" stands for the appointment
     ''' pTermin, two digits for a fixed appointment (e.g. <!--DATUM02-->); QRa gives the QR code
-    ''' of the appointment's calendar entry, PRAXISn line n of the practice file.
+    ''' of the appointment's calendar entry, PRAXISn line n of the practice file ([TERMIN_DRUCK], else
+    ''' [TERMIN_ESCPOS]).
     ''' </summary>
     Private Function FeldvariablenErsetzen(pText As String, pTermin As Integer) As String
         Dim vText As String = pText
@@ -250,7 +251,11 @@ Public Class Terminliste
         vText = vText.Replace("<!--TEXT3-->", Web.HttpUtility.HtmlEncode(TextBox3.Text))
         vText = vText.Replace("<!--HEUTE-->", Now.ToString("dd.MM.yyyy"))
         For x As Integer = 1 To 9
-            If vText.Contains("<!--PRAXIS" & x.ToString & "-->") Then
+            If vText.Contains("<!--PRAXIS" & x.ToString & "-->") AndAlso vTerminvorlage_Druck(1, 0) > "" Then
+                ' The page practice file ([TERMIN_DRUCK] FilePraxis) holds HTML code: line n as it is.
+                Dim vZeilen() As String = Split(File.ReadAllText(VorlagenPfad(vTerminvorlage_Druck(1, 0))), vbCrLf)
+                vText = vText.Replace("<!--PRAXIS" & x.ToString & "-->", If(x <= vZeilen.Length, vZeilen(x - 1), ""))
+            ElseIf vText.Contains("<!--PRAXIS" & x.ToString & "-->") Then
                 vText = vText.Replace("<!--PRAXIS" & x.ToString & "-->", Web.HttpUtility.HtmlEncode(escpos_PRAXIS(True, Nothing, "[PRAXIS]" & x.ToString, True)))
             End If
         Next

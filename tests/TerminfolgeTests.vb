@@ -278,6 +278,26 @@ Public Class TerminfolgeTests
             End Function)
     End Sub
 
+    <Fact>
+    Public Sub Terminzettel_seitenvorlageNimmtPraxiszeilenAusDerSeitenPraxisdatei()
+        TerminUi.Ausfuehren(
+            Async Function()
+                ' Issue 17: <!--PRAXISn--> of a page template is line n of [TERMIN_DRUCK] FilePraxis (HTML code).
+                Dim vOrdner As String = IO.Path.Combine(vRun, "tp", "vorlagen", vMandant)
+                IO.File.WriteAllText(IO.Path.Combine(vOrdner, "test_praxis.shtml"), "Praxis Seite" & vbCrLf & "<i>Zeile 2</i>" & vbCrLf)
+                IO.File.WriteAllText(IO.Path.Combine(vOrdner, "test_kopf.shtml"), "<p><!--PRAXIS2--></p>")
+                vTerminvorlage_Druck = New String(1, 1) {{"1", "Kopf"}, {"test_praxis.shtml", "test_kopf.shtml"}}
+                TerminlisteCount = 0
+                Dim vZettel As Terminliste = MyProject.Forms.Terminliste
+                vZettel.Show()
+                vZettel.ComboBox_Vorlage.SelectedIndex = 0
+                vZettel.Button2_Reload.PerformClick()
+                Assert.Equal("<p><i>Zeile 2</i></p>", vZettel.vHTML)
+                vZettel.Close()
+                Await Task.Delay(1)
+            End Function)
+    End Sub
+
     ' ---------------------------------------------------------------------------------------------
     ' Rules
 
