@@ -10,14 +10,17 @@
 #   * the ESC/POS serial printer: a pty whose device the program opens ($RUN/ttyWP0); every byte
 #     written to it is appended to $RUN/printer-serial.bin;
 #   * the host socket: TCP listener 127.0.0.1:$WP_HOST_SOCKET_PORT, each connection's message is
-#     appended as one line to $RUN/host-socket.log.
+#     appended as one line to $RUN/host-socket.log;
+#   * the page printer: CUPS (cupsd, started only when no scheduler runs) with the cups-pdf queue PDF
+#     as default printer; the PDFs land in cups-pdf's Out folder (/etc/cups/cups-pdf.conf, by default
+#     ${HOME}/PDF of the user who prints, HOME as in /etc/passwd, e.g. /root/PDF).
 # Usage: stubs/env.sh [start|stop|status|reseed|reset]
 #   start   (default) start what is not running, create what is missing, print the paths
 #   stop    stop everything this script started (by the ids in $RUN/pids)
 #   status  show what runs
 #   reseed  drop and reload the database (the seed is relative to the day it is loaded)
 #   reset   stop, remove $RUN, start again
-# Needs: mariadb-server (mariadbd, mariadb-install-db, mariadb client), socat.
+# Needs: mariadb-server (mariadbd, mariadb-install-db, mariadb client), socat, cups, printer-driver-cups-pdf.
 set -euo pipefail
 
 STUBS="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
@@ -102,6 +105,19 @@ start_listeners() {
     done
 }
 
+cups_running() { LC_ALL=C lpstat -r 2>/dev/null | grep -q "is running"; }
+
+start_cups() {
+    if ! cups_running; then start_bg cups cupsd -f; fi
+    local i
+    for i in $(seq 1 50); do
+        cups_running && break
+        sleep 0.1
+    done
+    lpadmin -p PDF -v cups-pdf:/ -E -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null
+    lpadmin -d PDF
+}
+
 print_paths() {
     cat <<EOF
 RUN=$RUN
@@ -110,12 +126,13 @@ MariaDB: 127.0.0.1:$WP_DB_PORT socket $SOCK  database $DB_NAME  user $DB_USER  p
 ESC/POS network printer: 127.0.0.1:$WP_PRINTER_PORT -> $RUN/printer-net.bin   (ESCPOS(0)="1", ESCPOS(1)="127.0.0.1", ESCPOS(2)="$WP_PRINTER_PORT")
 ESC/POS serial printer: $RUN/ttyWP0 -> $RUN/printer-serial.bin   (ESCPOS(0)="2", ESCPOS(3)="$RUN/ttyWP0", ESCPOS(4)="9600")
 Host socket: 127.0.0.1:$WP_HOST_SOCKET_PORT -> $RUN/host-socket.log
+Page printer: CUPS queue PDF (default printer) -> cups-pdf's Out folder, e.g. /root/PDF for root
 EOF
 }
 
 stop_all() {
     local name f pid
-    for name in host-socket printer-serial printer-net mariadb; do
+    for name in cups host-socket printer-serial printer-net mariadb; do
         f="$PIDS/$name.pid"
         [ -f "$f" ] || continue
         pid="$(cat "$f")"
@@ -129,7 +146,7 @@ stop_all() {
 
 status() {
     local name
-    for name in mariadb printer-net printer-serial host-socket; do
+    for name in mariadb printer-net printer-serial host-socket cups; do
         if running "$name"; then echo "$name: running (pid $(cat "$PIDS/$name.pid"))"; else echo "$name: stopped"; fi
     done
 }
@@ -141,6 +158,7 @@ case "$cmd" in
         start_db
         start_tp
         start_listeners
+        start_cups
         print_paths
         ;;
     stop)
