@@ -119,11 +119,15 @@ Public Class Terminliste
     Private Sub PrintDocument1_PrintPage(sender As Object, e As PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim vMassstab As Double = Math.Min(1.0, e.MarginBounds.Width / vVorschau.Width)
         Dim vSeitenhoehe As Integer = CInt(e.MarginBounds.Height / vMassstab)
-        Dim vHoehe As Integer = Math.Min(vSeitenhoehe, vVorschau.Height - vDruckPosition)
-        e.Graphics.DrawImage(vVorschau,
-                             New Rectangle(e.MarginBounds.Left, e.MarginBounds.Top, CInt(vVorschau.Width * vMassstab), CInt(vHoehe * vMassstab)),
-                             New Rectangle(0, vDruckPosition, vVorschau.Width, vHoehe), GraphicsUnit.Pixel)
-        vDruckPosition += vHoehe
+        ' The slip is drawn again onto the page, so that its text stays text (e.g. in a PDF); in points
+        ' (1/100 inch × 0.72), where Mono places text right, and afresh (Mono hands every page the same Graphics).
+        e.Graphics.ResetTransform()
+        e.Graphics.PageUnit = GraphicsUnit.Point
+        e.Graphics.ScaleTransform(0.72F, 0.72F)
+        e.Graphics.TranslateTransform(e.MarginBounds.Left, CSng(e.MarginBounds.Top - vDruckPosition * vMassstab))
+        e.Graphics.ScaleTransform(CSng(vMassstab), CSng(vMassstab))
+        VorschauZeichnen(vHTML, e.Graphics, vDruckPosition, vDruckPosition + vSeitenhoehe).Dispose()
+        vDruckPosition += vSeitenhoehe
         e.HasMorePages = vDruckPosition < vVorschau.Height
     End Sub
 
@@ -305,9 +309,10 @@ Public Class Terminliste
     ''' <summary>
     ''' Draws the slip HTML as the printer would put it on paper: text runs (bold for b, strong,
     ''' headings and table heads) and the embedded data: images (QR codes, receipt lines) in
-    ''' order, with line breaks for br and block elements. Used for the preview and the printout.
+    ''' order, with line breaks for br and block elements. Used for the preview and the printout
+    ''' (pZiel: the page, which gets the parts that begin from pVon to before pBis).
     ''' </summary>
-    Friend Function VorschauZeichnen(pHTML As String) As Bitmap
+    Friend Function VorschauZeichnen(pHTML As String, Optional pZiel As Graphics = Nothing, Optional pVon As Integer = 0, Optional pBis As Integer = Integer.MaxValue) As Bitmap
         Const cBreite As Integer = 640
         Const cRand As Integer = 16
         Dim vTeile As New List(Of VorschauTeil)
@@ -354,8 +359,9 @@ Public Class Terminliste
             End If
         Next
 
-        Using vSchrift As New Font(FontFamily.GenericSansSerif, 11, FontStyle.Regular),
-              vSchriftFett As New Font(FontFamily.GenericSansSerif, 11, FontStyle.Bold),
+        ' 11 pt at 96 dpi in drawing units, so that on the page the text scales with the slip.
+        Using vSchrift As New Font(FontFamily.GenericSansSerif, 11 * 96 / 72, FontStyle.Regular, GraphicsUnit.World),
+              vSchriftFett As New Font(FontFamily.GenericSansSerif, 11 * 96 / 72, FontStyle.Bold, GraphicsUnit.World),
               vMessbild As New Bitmap(1, 1),
               vMessen As Graphics = Graphics.FromImage(vMessbild)
             Dim vZeilenhoehe As Integer = CInt(Math.Ceiling(vSchrift.GetHeight(vMessen)))
@@ -390,11 +396,14 @@ Public Class Terminliste
                 End If
             Next
             Dim vBitmap As New Bitmap(cBreite, Math.Max(vY + vHoeheZeile + cRand, 2 * cRand))
-            Using vG As Graphics = Graphics.FromImage(vBitmap)
-                vG.Clear(Color.White)
+            Using vBitmapG As Graphics = Graphics.FromImage(vBitmap)
+                Dim vG As Graphics = If(pZiel, vBitmapG)
+                vBitmapG.Clear(Color.White)
                 vG.TextRenderingHint = Drawing.Text.TextRenderingHint.AntiAlias
                 For Each vTeil As VorschauTeil In vAusgabe
-                    If vTeil.Bild IsNot Nothing Then
+                    If vTeil.Position.Y < pVon OrElse vTeil.Position.Y >= pBis Then
+                        If vTeil.Bild IsNot Nothing Then vTeil.Bild.Dispose()
+                    ElseIf vTeil.Bild IsNot Nothing Then
                         vG.DrawImage(vTeil.Bild, New Rectangle(vTeil.Position, vTeil.Groesse))
                         vTeil.Bild.Dispose()
                     Else
