@@ -114,8 +114,9 @@ start_cups() {
         cups_running && break
         sleep 0.1
     done
-    lpadmin -p PDF -v cups-pdf:/ -E -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd 2>/dev/null
-    lpadmin -d PDF
+    # lpadmin warns on stderr that printer drivers are deprecated: the warnings go to the log.
+    { lpadmin -p PDF -v cups-pdf:/ -E -P /usr/share/ppd/cups-pdf/CUPS-PDF_opt.ppd && lpadmin -d PDF; } 2>>"$RUN/cups.out" ||
+        { echo "CUPS queue PDF could not be set up, see $RUN/cups.out" >&2; exit 1; }
 }
 
 print_paths() {
