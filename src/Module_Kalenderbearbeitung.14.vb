@@ -352,7 +352,7 @@ Partial Module Module_Kalenderbearbeitung
                 If KE_Parameter(0) = -1 And KE_EintragneuSplit(2) < KalenderEdit(2, 0, 2) Then
                     KE_Parameter(0) = 0
                     KE_Parameter(2) = 1
-                    KE_Parameter(5) = 1
+                    KE_Parameter(5) += 1
                     If KE_Parameter(1) = -1 And KE_EintragneuSplit(4) < KalenderEdit(2, 0, 2) Then
                         KE_Parameter(1) = 0
                         KE_EintragneuSplit(4) = KalenderEdit(2, 0, 2)
