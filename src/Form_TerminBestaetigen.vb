@@ -332,7 +332,7 @@ Public Class Form_TerminBestaetigen
                 ' changed since then, the update hits no row.
                 If .Item("TERMINE") Is System.DBNull.Value And vTermine = "" Then
                     If SQLstring > "UPDATE verordn SET TERMINE = '" Then SQLstring &= vbLf
-                    SQLstring &= parseSQL(pDatum.ToString("dd.MM.yyyy") & "@" & Matchcode(Behandler(pBehandlerindex)) & "@@" & vLeistung & "@" & pDatum.ToString("yyyy-MM-dd"))
+                    SQLstring &= parseSQL(pDatum.ToString("dd.MM.yyyy") & "@" & Matchcode(Behandler(pBehandlerindex)) & "@@" & vLeistung & "@" & pDatum.ToString("yyyy-MM-dd") & vbLf)
                     SQLwhere = "' AND TERMINE IS NULL"
                 Else
                     ' Appending keeps the trailing vbLf so the next entry starts on its own line.

@@ -46,4 +46,41 @@ Public Class TerminbearbeitungTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub TerminBestaetigen_zweimal_stehtAufZweiZeilen()
+        Dim vTage As Date() = {TerminUi.Werktag(3, 0), TerminUi.Werktag(3, 3)}
+        Rezepttermine(True)
+        Dim vMatchcode As String = ""
+        Try
+            TerminUi.Ausfuehren(
+                Async Function()
+                    Await TerminUi.Grundzustand()
+                    vMatchcode = Matchcode(1)
+                    For Each vTag As Date In vTage
+                        ' as the context menu item does it, for Schmidt's KG1002 (one position)
+                        With MyProject.Forms.Form_TerminBestaetigen
+                            .Rezept = "KG1002"
+                            .Behandlungsdatum = vTag
+                            .Behandlerindex = TerminUi.Spalte(1)
+                            .Patient = "Schmidt, Anna\3"
+                            .Sichtbarkeit = False
+                            Assert.Equal(DialogResult.OK, .ShowDialog())
+                        End With
+                    Next
+                End Function)
+            Assert.Equal(vTage.Select(Function(d) d.ToString("dd.MM.yyyy") & "@" & vMatchcode & "@@X0501@" & d.ToString("yyyy-MM-dd")).Concat({""}).ToArray(),
+                         Rezepttermine().Split(CChar(vbLf)))
+        Finally
+            Rezepttermine(True)
+        End Try
+    End Sub
+
+    ''' <summary>verordn.TERMINE of KG1002, as seeded (NULL) again with pLeeren.</summary>
+    Private Shared Function Rezepttermine(Optional pLeeren As Boolean = False) As String
+        Using vConn = TerminUi.Verbindung(), vCmd As New MySqlCommand("SELECT TERMINE FROM verordn WHERE REZ_NR='KG1002'", vConn)
+            If pLeeren Then vCmd.CommandText = "UPDATE verordn SET TERMINE=NULL WHERE REZ_NR='KG1002'"
+            Return vCmd.ExecuteScalar()?.ToString
+        End Using
+    End Function
+
 End Class
