@@ -785,7 +785,7 @@ Partial Public Module Module_Allgemein
             vTagesbeginn(0) = beginn = "5"
             vTagesbeginn(1) = beginn = "6"
             vTagesbeginn(2) = Not (vTagesbeginn(0) Or vTagesbeginn(1))
-            vAutoZusammenfassen = iniLesen("wochenplan_lokal.ini", "ANSICHT", "AutoZusammenfassen", False, "0") = "1"
+            vAutoZusammenfassen = iniLesen("wochenplan_lokal.ini", "ANSICHT", "AutoZusammenfassen", False, "1") = "1"
             vHandymodus = iniLesen("wochenplan_lokal.ini", "ANSICHT", "Handymodus", False, "0") = "1"
             vHandymodusBehandler = CInt(Val(iniLesen("wochenplan_lokal.ini", "ANSICHT", "HandymodusBehandler", False, "0")))
             If vHandymodusBehandler < 0 Or vHandymodusBehandler > 6 Then vHandymodusBehandler = 0

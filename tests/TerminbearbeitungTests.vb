@@ -83,4 +83,24 @@ Public Class TerminbearbeitungTests
         End Using
     End Function
 
+    <Fact>
+    Public Sub VerfuegbareTermineZusammenfassen_Spalte_fasstMitDenMitgeliefertenEinstellungenZusammen()
+        Dim vTag As Date = TerminUi.Werktag(3, 4)
+        TerminUi.TagZuruecksetzen(vTag, 2)
+        Try
+            TerminUi.Ausfuehren(
+                Async Function()
+                    Await TerminUi.Grundzustand()
+                    Assert.True(Await TerminUi.Buchen(vTag, TerminUi.Spalte(2), "Test, Tina\9", "KG7001", "09:00", "09:30"))
+                    Dim vSpalte = Await Spaltentag(vTag, 2)
+                    vSpalte.ContextMenu_ZusammenfassenSpalte.PerformClick()
+                    Await Warten(Function() TerminUi.Tag(vTag, 2).Count < 19)
+                End Function)
+            Assert.Equal({"|@FREI|07:00|08:00", "||08:00|09:00", "Test, Tina\9|KG7001|09:00|09:30", "||09:30|12:00",
+                          "|@FREI|12:00|13:00", "||13:00|17:00", "|@FREI|17:00|22:00"}, TerminUi.Tag(vTag, 2).ToArray())
+        Finally
+            TerminUi.TagZuruecksetzen(vTag, 2)
+        End Try
+    End Sub
+
 End Class

@@ -447,10 +447,11 @@ Public Class WochenansichtDatenbankTests
 
                     Await DialogBestaetigen(vDialog, vDialog.Button_OK,
                                             Sub() TerminDialog_FAHRT(3, vSpalte, KalenderZeileErmitteln(3, vSpalte, 3), "09:00", "09:15", "08:00", "12:00"),
-                                            vTag, 3, "Fahrt|@FAHRT|09:00|09:15")
+                                            vTag, 2, "Fahrt|@FAHRT|09:00|09:15")
 
-                    Assert.Equal("Fahrt|@FAHRT|09:00|09:15", TerminUi.Tag(vTag, 1)(3))
-                    Assert.Equal("||09:15|09:30", TerminUi.Tag(vTag, 1)(4))
+                    ' the shipped settings merge the available slots around it afterwards
+                    Assert.Equal("Fahrt|@FAHRT|09:00|09:15", TerminUi.Tag(vTag, 1)(2))
+                    Assert.Equal("||09:15|12:00", TerminUi.Tag(vTag, 1)(3))
                 Finally
                     TerminUi.TagZuruecksetzen(vTag, 1)
                 End Try
@@ -471,9 +472,9 @@ Public Class WochenansichtDatenbankTests
 
                     Await DialogBestaetigen(vDialog, vDialog.Button_OK,
                                             Sub() TerminDialog_FREI(4, vSpalte, KalenderZeileErmitteln(4, vSpalte, 3), "09:00", "09:30", "08:00", "12:00"),
-                                            vTag, 3, "|@FREI|09:00|09:30")
+                                            vTag, 2, "|@FREI|09:00|09:30")
 
-                    Assert.Equal("|@FREI|09:00|09:30", TerminUi.Tag(vTag, 1)(3))
+                    Assert.Equal("|@FREI|09:00|09:30", TerminUi.Tag(vTag, 1)(2))
                 Finally
                     TerminUi.TagZuruecksetzen(vTag, 1)
                 End Try
