@@ -22,7 +22,7 @@ Partial Public Class Terminfolge
                     Exit Sub
                 End If
                 '*** baue einen Lock für diesen Termin auf
-                dbLock(Format(Behandler(7), "00"), Convert.ToDateTime(Kalenderblatt.UserControl3_Editierfeld1.Datum_Org).ToString("dd.MM.yyyy"), -1)
+                dbLock(TerminStart_BehandlerIndex.Text, Convert.ToDateTime(Kalenderblatt.UserControl3_Editierfeld1.Datum_Org).ToString("dd.MM.yyyy"), -1)
                 '*** Sortierung abschalten
                 ListView1.Sorting = SortOrder.None
                 '*** Termindaten in Liste eintragen

@@ -49,9 +49,12 @@ Partial Public Class UC_BehandlerTag
             Dim vKalender As Object = If(WAZaktiv, CObj(KalenderWAZ), CObj(Kalender))
             Dim vSlot As Integer = CInt(Val(vStatusErste(1)))
             If vStatusErste(0) = "" Then Exit Sub
+            ' The series window (Terminfolge) starts from the marked therapist and day.
+            Behandler(7) = Behandler(MI)
             If vStatusErste(0) = "1" Then
                 EditierfelderSetzen(Nothing, Nothing, 0, Nothing, Nothing, 0, Nothing, "", "", Behandler(MI), vDatum,
                                     vDatum.AddMinutes(vVon), CShort(vBis - vVon), vDatum.AddMinutes(vBis), True)
+                Kalenderblatt.UserControl3_Editierfeld1.Datum_Org = vDatum.ToString("dd.MM.yyyy")
             Else
                 Dim vT As String = Trim(vKalender(NI, MI, vSlot, 0) & "")
                 Dim vN As String = Trim(vKalender(NI, MI, vSlot, 1) & "")

@@ -25,20 +25,24 @@ Public Class TerminfolgeTests
     End Sub
 
     ''' <summary>
-    ''' Shows the week of pDatum and marks the day and therapist 01 the way a click into the
-    ''' calendar does (day, column, grid row; Behandler(7) and Datum_Org of the edit panel).
+    ''' Shows the week of pDatum and marks the available 08:00 slot of therapist pNummer the way a
+    ''' left click into the calendar does: the day's grid selects the row (its SelectionChanged
+    ''' fills the edit panel), the click handler notes day, column and row.
     ''' </summary>
-    Private Shared Async Function TagMarkieren(pDatum As Date) As Task(Of Integer)
+    Private Shared Async Function TagMarkieren(pDatum As Date, Optional pNummer As Integer = 1) As Task(Of Integer)
         ' Under Mono a fresh user.config gives "" instead of the default "WAIT 020" (see WAZTests);
         ' the booking reads the wait time from the last three characters.
         If Val(Right(MySettings.Default.ConnectionWait, 3)) = 0 Then
             MySettings.Default.ConnectionWait = CStr(MySettings.Default.Properties("ConnectionWait").DefaultValue)
         End If
         Await TerminUi.WocheAnzeigen(pDatum.AddDays(-DatumToIndexTag(pDatum, 0)))
-        Dim vSpalte As Integer = TerminUi.Spalte(1)
-        markierterTermin = {DatumToIndexTag(pDatum, 0), vSpalte, 1}
-        Behandler(7) = Behandler(vSpalte)
-        MyProject.Forms.Kalenderblatt.UserControl3_Editierfeld1.Datum_Org = pDatum.ToString("dd.MM.yyyy")
+        Dim vSpalte As Integer = TerminUi.Spalte(pNummer)
+        Dim vGrid As DataGridView = MyProject.Forms.Kalenderblatt.BehandlerTagHolen(DatumToIndexTag(pDatum, 0), vSpalte).DataGridView1
+        Dim vZeile As Integer = vGrid.Rows.Cast(Of DataGridViewRow).First(Function(z) CStr(z.Cells(0).Value).StartsWith("08:00")).Index
+        vGrid.ClearSelection()
+        vGrid.CurrentCell = vGrid.Rows(vZeile).Cells(0)
+        vGrid.Rows(vZeile).Selected = True
+        markierterTermin = {DatumToIndexTag(pDatum, 0), vSpalte, vZeile}
         Return vSpalte
     End Function
 
@@ -98,6 +102,35 @@ Public Class TerminfolgeTests
                 Next
                 Assert.Equal("08:00", CStr(vForm.DataGridView1.Rows(0).Cells(0).Value))
                 Assert.Equal(Matchcode(1), vForm.TerminStart_Behandler.Text)
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub Terminfolge_vomMarkiertenFreienSlot_schlaegtBehandlerUndTagVorUndSperrtDiesen()
+        TerminUi.Ausfuehren(
+            Async Function()
+                ' Therapist 02 (the second column), not the first one.
+                Dim vDienstag As Date = TerminUi.Werktag(1, 1)
+                TerminUi.TagZuruecksetzen(vDienstag, 2)
+                Await TagMarkieren(vDienstag, 2)
+                Dim vForm As Terminfolge = frm_Terminfolge
+                vForm.ButtonListeLoeschen.PerformClick()
+                Menue("TerminfolgeAnlegenToolStripMenuItem")
+                vForm.Editierpanel_T_Neu.Text = "Musterfrau, Erika\2"
+                Assert.Empty(TerminUi.vMeldungen)
+                Assert.Equal(Matchcode(2) & vbCrLf & vDienstag.ToString("dd.MM.yyyy"), CStr(vForm.DataGridView1.TopLeftHeaderCell.Value))
+                Assert.Equal(Matchcode(2), vForm.TerminStart_Behandler.Text)
+                Assert.Equal("08:00", CStr(vForm.DataGridView1.Rows(0).Cells(0).Value))
+                GetType(Terminfolge).GetMethod("DataGridView1_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+                    Invoke(vForm, {vForm.DataGridView1, New DataGridViewCellEventArgs(1, 0)})
+                Dim vNeu As ListViewItem = vForm.ListView1.Items.Cast(Of ListViewItem).Single(Function(x) x.SubItems(5).Text = "offen")
+                Assert.Equal(vDienstag.ToString("yyyy-MM-dd") & " 08:00", vNeu.Text)
+                ' The lock of the reservation is the one of therapist 02's day.
+                Using vConn = TerminUi.Verbindung(), vCmd As New MySqlConnector.MySqlCommand("SELECT GROUP_CONCAT(sperre) FROM flexlock", vConn)
+                    Assert.Equal("02BEHANDLER" & vDienstag.ToString("dd.MM.yyyy"), CStr(vCmd.ExecuteScalar()))
+                End Using
+                vForm.ButtonListeLoeschen.PerformClick()
+                vForm.Close()
             End Function)
     End Sub
 
