@@ -3,9 +3,9 @@ Option Compare Text
 ''' <summary>
 ''' Looks up a patient (pat5) and a prescription (verordn, billed ones in faktura). After OK the
 ''' caller takes ReturnT ("Nachname, Vorname\&lt;pat5.id&gt;", at most 25 characters as the T
-''' columns of the calendar), ReturnN (the prescription number) and ReturnTD (the prescribed
-''' duration in minutes; "" = not known, and the host's prescriptions (verordn) carry no
-''' duration, so the callers keep their own).
+''' columns of the calendar), ReturnN (the prescription number) and ReturnTD (the duration in
+''' minutes of the prescription's appointments booked in the calendar; "" = not known, as the
+''' host's prescriptions (verordn) carry no duration, and the callers keep their own).
 ''' </summary>
 Public Class Form_Patientenauswahl
 
@@ -166,7 +166,31 @@ Public Class Form_Patientenauswahl
         If vName.Length + vSuffix.Length > 25 Then vName = Trim(Strings.Left(vName, 25 - vSuffix.Length))
         T_Return = vName & vSuffix
         N_Return = DataGridView1.Rows(pRow).Cells(4).Value.ToString
+        TD_Return = RezeptDauer(N_Return)
     End Sub
+
+    ''' <summary>
+    ''' Minutes of the latest appointment booked in the calendar (flexkc) for the prescription
+    ''' (N "KG1001" or "KG1001\..."); "" when none is booked.
+    ''' </summary>
+    Private Function RezeptDauer(pRezept As String) As String
+        If pRezept = "" Then Return ""
+        Dim vFall As String = ""
+        For i As Integer = 1 To 60
+            vFall &= " WHEN SUBSTRING_INDEX(N" & i.ToString & ", @bs, 1) = @rez THEN TD" & i.ToString
+        Next
+        Dim MyConnection = newSQLconnection()
+        Dim cmd = newSQLcommand()
+        cmd.Connection = MyConnection
+        cmd.CommandText = "SELECT d FROM (SELECT DATUM, CASE" & vFall & " END AS d FROM flexkc) t WHERE d > 0 ORDER BY DATUM DESC LIMIT 1"
+        cmd.Parameters.AddWithValue("@bs", "\")
+        cmd.Parameters.AddWithValue("@rez", pRezept)
+        Dim vDauer As Object = cmd.ExecuteScalar()
+        MyConnection.Close()
+        cmd.Dispose()
+        MyConnection.Dispose()
+        Return If(vDauer Is Nothing, "", CInt(Val(vDauer.ToString)).ToString)
+    End Function
 
     Private Sub TextBox_KeyDown(sender As Object, e As KeyEventArgs) Handles TextBox_Name.KeyDown, TextBox_Rezeptcode.KeyDown
         ' Enter in a search box searches instead of closing the dialog.

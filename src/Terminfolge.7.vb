@@ -64,8 +64,8 @@ Partial Public Class Terminfolge
             vIsLoaded = False
             Editierpanel_T_Neu.Text = myform.ReturnT
             Editierpanel_N_Neu.Text = myform.ReturnN
-            ' Val yields 0 for non-numeric text, so an empty duration arrives as 0.
-            NumericUpDown_TD.Value = Val(myform.ReturnTD)
+            ' Val yields 0 for non-numeric text: an unknown duration ("") keeps the window's own.
+            If Val(myform.ReturnTD) > 0 Then NumericUpDown_TD.Value = Val(myform.ReturnTD)
             vRezeptDauer = Val(myform.ReturnTD)
             vIsLoaded = True
             ' Awaiting the short delay hands control back to the message loop so the progress form

@@ -246,7 +246,8 @@ Public Class DialogeTests
                 Assert.Equal(DialogResult.OK, vErgebnis)
                 Assert.Equal("Schmidt, Anna\3", vForm.ReturnT)
                 Assert.Equal("KG1002", vForm.ReturnN)
-                Assert.Equal("", vForm.ReturnTD)
+                ' the minutes of KG1002's appointments in the calendar
+                Assert.Equal("30", vForm.ReturnTD)
                 Await Task.Delay(1)
             End Function)
     End Sub
