@@ -317,7 +317,9 @@ Partial Module Module_Allgemein
                 vLinks += vBreiten(0)
                 For d As Integer = 0 To 6
                     Dim vBreite As Integer = vBreiten(d + 1)
-                    If vBreite > 0 AndAlso vKoepfe(d).Visible Then
+                    ' A hidden parent (Panel_Kalender while booking) hides every header; then the
+                    ' width alone tells.
+                    If vBreite > 0 AndAlso (vKoepfe(d).Visible OrElse Not vKopf.Visible) Then
                         vTage(d).SetBounds(vLinks, vOben, vBreite, vHoehe)
                         vTage(d).Visible = True
                     Else

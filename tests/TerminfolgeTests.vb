@@ -187,21 +187,32 @@ Public Class TerminfolgeTests
                 Await Task.Delay(1500)
                 vForm.NumericUpDown_TD.Value = 30
                 vForm.Terminfolge_Vorschlagslisten_initialisieren()
-                ' Reserve the first proposal (its ">" button, column 1) as a click would.
-                GetType(Terminfolge).GetMethod("DataGridView1_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
-                    Invoke(vForm, {vForm.DataGridView1, New DataGridViewCellEventArgs(1, 0)})
-                ' Besides the patient's existing appointments ("bestand") the list holds the new one.
-                Dim vNeu As ListViewItem = vForm.ListView1.Items.Cast(Of ListViewItem).Single(Function(x) x.SubItems(5).Text = "offen")
-                Assert.Equal("08:00", vNeu.SubItems(3).Text)
+                ' Reserve the proposals 08:00 and 13:00 (their ">" buttons, column 1) as clicks would.
+                For Each vZeit As String In {"08:00", "13:00"}
+                    Dim vZeile As Integer = vForm.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(z) CStr(z.Cells(0).Value) = vZeit).Index
+                    GetType(Terminfolge).GetMethod("DataGridView1_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+                        Invoke(vForm, {vForm.DataGridView1, New DataGridViewCellEventArgs(1, vZeile)})
+                Next
+                ' Besides the patient's existing appointments ("bestand") the list holds the new ones.
+                Dim vNeu As List(Of ListViewItem) = vForm.ListView1.Items.Cast(Of ListViewItem).Where(Function(x) x.SubItems(5).Text = "offen").ToList()
+                Assert.Equal({"08:00", "13:00"}, vNeu.Select(Function(x) x.SubItems(3).Text).ToArray())
 
                 vForm.Button_Buchen.PerformClick()
                 Dim vEnde As Date = Now.AddSeconds(120)
-                While vNeu.SubItems(5).Text = "offen" AndAlso Now < vEnde
+                While vNeu.Any(Function(x) x.SubItems(5).Text = "offen") AndAlso Now < vEnde
                     Await Task.Delay(100)
                 End While
                 Await Task.Delay(2500)
-                Assert.Equal("gebucht", vNeu.SubItems(5).Text)
+                Assert.All(vNeu, Sub(x) Assert.Equal("gebucht", x.SubItems(5).Text))
                 Assert.Contains("Mustermann, Max\1|KG1001|08:00:00|08:30:00", Eintraege(vDienstag, 1))
+                Assert.Contains("Mustermann, Max\1|KG1001|13:00:00|13:30:00", Eintraege(vDienstag, 1))
+                ' The week is shown again at once: the seven days are not hidden (their own Visible,
+                ' which Mono keeps in is_visible; Visible also asks the main window the tests don't show).
+                Dim vSichtbar As FieldInfo = GetType(Control).GetField("is_visible", BindingFlags.NonPublic Or BindingFlags.Instance)
+                With MyProject.Forms.Kalenderblatt
+                    Assert.All({ .UC_KalenderTag1, .UC_KalenderTag2, .UC_KalenderTag3, .UC_KalenderTag4, .UC_KalenderTag5, .UC_KalenderTag6, .UC_KalenderTag7},
+                               Sub(t) Assert.True(CBool(vSichtbar.GetValue(t))))
+                End With
                 vForm.ButtonListeLoeschen.PerformClick()
                 vForm.Close()
                 TerminUi.TagZuruecksetzen(vDienstag, 1)
