@@ -19,6 +19,9 @@ Partial Public Class Terminfolge
             Dim AnAbfahrt_bearbeitet(1) As Boolean
             Dim SpaltenabstandString As String
             Dim AnzahlEinträge As Short
+            ' Travel minutes count only while their box is ticked.
+            Dim vAnfahrt As Decimal = If(CheckBox_Anfahrt.Checked, NumericUpDown_AnfahrtDauer.Value, 0)
+            Dim vAbfahrt As Decimal = If(CheckBox_Abfahrt.Checked, NumericUpDown_AbfahrtDauer.Value, 0)
 
 
 
@@ -90,7 +93,7 @@ Partial Public Class Terminfolge
                         Stammtermin_Endzeit_Der_Vorhergehenden_Zeile = workingCalTable(markierterTermin(0), markierterTermin(1), i, 2)
                         Dim Stammtermin_Anfahrtstermin_Endzeit As Date = Convert.ToDateTime(Stammtermin_Endzeit_Der_Vorhergehenden_Zeile)
 
-                        Stammtermin_Anfahrtstermin_Endzeit = Stammtermin_Anfahrtstermin_Endzeit.AddMinutes(NumericUpDown_AnfahrtDauer.Value)
+                        Stammtermin_Anfahrtstermin_Endzeit = Stammtermin_Anfahrtstermin_Endzeit.AddMinutes(vAnfahrt)
 
                         ' Only the time of day is kept, so shifts that cross midnight wrap around.
                         Stammtermin_Endzeit_Der_Vorhergehenden_Zeile = Stammtermin_Anfahrtstermin_Endzeit.ToString("HH:mm:ss")
@@ -106,11 +109,11 @@ Partial Public Class Terminfolge
                             ' Example: Anfahrt 20 and previous 15 gives −15, so the start lands 5
                             ' minutes after column 2. A previous value of 20 or more gives −20,
                             ' which cancels the shift.
-                            Anfahrtszeit_korrigiert_True = CDbl(NumericUpDown_AnfahrtDauer.Value) - Val(workingCalTable(markierterTermin(0), markierterTermin(1), i - 1, 3))
+                            Anfahrtszeit_korrigiert_True = CDbl(vAnfahrt) - Val(workingCalTable(markierterTermin(0), markierterTermin(1), i - 1, 3))
                             If Anfahrtszeit_korrigiert_True < 0 Then
-                                Anfahrtszeit_korrigiert_True = NumericUpDown_AnfahrtDauer.Value * -1       'Anfahrtszeit ist zwar geändert, der Voeheringetermin ist gelöscht
+                                Anfahrtszeit_korrigiert_True = vAnfahrt * -1       'Anfahrtszeit ist zwar geändert, der Voeheringetermin ist gelöscht
                             Else
-                                Anfahrtszeit_korrigiert_True = Anfahrtszeit_korrigiert_True - NumericUpDown_AnfahrtDauer.Value
+                                Anfahrtszeit_korrigiert_True = Anfahrtszeit_korrigiert_True - vAnfahrt
                             End If
 
                             Nachfolgetermin_Terminbeginn = Convert.ToDateTime(Stammtermin_Endzeit_Der_Vorhergehenden_Zeile).AddMinutes(Anfahrtszeit_korrigiert_True)
@@ -125,7 +128,7 @@ Partial Public Class Terminfolge
 
                         ' The usable end moves earlier by the full departure time. The check below
                         ' may partly restore it.
-                        Stammtermin_Terminende_Datum = Stammtermin_Terminende_Datum.AddMinutes(NumericUpDown_AbfahrtDauer.Value * -1)
+                        Stammtermin_Terminende_Datum = Stammtermin_Terminende_Datum.AddMinutes(vAbfahrt * -1)
 
                         Stammtermin_Terminende = Stammtermin_Terminende_Datum.ToString("HH:mm:ss")
 
@@ -146,11 +149,11 @@ Partial Public Class Terminfolge
                             ' − next row's column 3). Example: Abfahrt 20 and next 15 gives +15,
                             ' so the end lands 5 minutes before column 4. A next value of 20 or
                             ' more restores column 4 unchanged.
-                            Abfahrtszeit_korrigiert_True = CDbl(NumericUpDown_AbfahrtDauer.Value) - Val(workingCalTable(markierterTermin(0), markierterTermin(1), i + 1, 3))
+                            Abfahrtszeit_korrigiert_True = CDbl(vAbfahrt) - Val(workingCalTable(markierterTermin(0), markierterTermin(1), i + 1, 3))
                             If Abfahrtszeit_korrigiert_True < 0 Then
-                                Abfahrtszeit_korrigiert_True = NumericUpDown_AbfahrtDauer.Value
+                                Abfahrtszeit_korrigiert_True = vAbfahrt
                             Else
-                                Abfahrtszeit_korrigiert_True = NumericUpDown_AbfahrtDauer.Value - Abfahrtszeit_korrigiert_True
+                                Abfahrtszeit_korrigiert_True = vAbfahrt - Abfahrtszeit_korrigiert_True
                             End If
 
                             Dim Stammtermin_Abfahrtstermin_Endzeit As Date = Convert.ToDateTime(Stammtermin_Terminende)
@@ -191,11 +194,11 @@ Partial Public Class Terminfolge
                                 DataGridView1.Rows(DataGridView1.Rows.Count - 1).HeaderCell.Value = SpaltenabstandString
 
                                 'Jetzt kommen die Dauertermie als Farbfliese ins Bild
-                                If (DauerterminKollissionCheck(Convert.ToDateTime(einkommendeTerminuhrzeit), markierterTermin(1), Editierpanel_T_Neu.Text, DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(0).Value & ":00", NumericUpDown_TD.Value, NumericUpDown_AnfahrtDauer.Value, NumericUpDown_AbfahrtDauer.Value) = True) Then
+                                If (DauerterminKollissionCheck(Convert.ToDateTime(einkommendeTerminuhrzeit), markierterTermin(1), Editierpanel_T_Neu.Text, DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(0).Value & ":00", NumericUpDown_TD.Value, vAnfahrt, vAbfahrt) = True) Then
                                     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(0).Style.BackColor = Color.Orange
                                     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(0).ToolTipText = "Kollission mit bisher nicht eingetragenen Dauertermin"
                                 End If
-                                If (DauerterminKollissionCheck(Convert.ToDateTime(einkommendeTerminuhrzeit), markierterTermin(1), Editierpanel_T_Neu.Text, DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(2).Value & ":00", NumericUpDown_TD.Value, NumericUpDown_AnfahrtDauer.Value, NumericUpDown_AbfahrtDauer.Value) = True) Then
+                                If (DauerterminKollissionCheck(Convert.ToDateTime(einkommendeTerminuhrzeit), markierterTermin(1), Editierpanel_T_Neu.Text, DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(2).Value & ":00", NumericUpDown_TD.Value, vAnfahrt, vAbfahrt) = True) Then
                                     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(2).Style.BackColor = Color.Orange
                                     DataGridView1.Rows(DataGridView1.Rows.Count - 1).Cells(2).ToolTipText = "Kollission mit bisher nicht eingetragenen Dauertermin"
                                 End If

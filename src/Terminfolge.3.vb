@@ -50,9 +50,9 @@ Partial Public Class Terminfolge
                 '*** Behandlerindex
                 ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(TerminStart_BehandlerIndex.Text)
                 '*** Anfahrtdauer
-                ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(NumericUpDown_AnfahrtDauer.Value.ToString)
+                ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(If(CheckBox_Anfahrt.Checked, NumericUpDown_AnfahrtDauer.Value, 0).ToString)
                 '*** Abfahrtdauer
-                ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(NumericUpDown_AbfahrtDauer.Value.ToString)
+                ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(If(CheckBox_Abfahrt.Checked, NumericUpDown_AbfahrtDauer.Value, 0).ToString)
                 '*** Dauer
                 ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(NumericUpDown_TD.Value.ToString)
                 '*** zuordnenMonitorNr

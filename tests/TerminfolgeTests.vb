@@ -220,6 +220,40 @@ Public Class TerminfolgeTests
     End Sub
 
     <Fact>
+    Public Sub Terminfolge_ohneFahrtHaken_keineFahrzeitInVorschlagUndVormerkung()
+        TerminUi.Ausfuehren(
+            Async Function()
+                Dim vDienstag As Date = TerminUi.Werktag(1, 1)
+                TerminUi.TagZuruecksetzen(vDienstag, 1)
+                Await TagMarkieren(vDienstag)
+                Dim vForm As Terminfolge = frm_Terminfolge
+                vForm.Show()
+                vForm.ButtonListeLoeschen.PerformClick()
+                vForm.Editierpanel_T_Neu.Text = "Mustermann, Max\1"
+                vForm.NumericUpDown_TD.Value = 30
+                ' 30 minutes of travel before and after are entered, but not ticked.
+                vForm.CheckBox_Anfahrt.Checked = False
+                vForm.CheckBox_Abfahrt.Checked = False
+                vForm.NumericUpDown_AnfahrtDauer.Value = 30
+                vForm.NumericUpDown_AbfahrtDauer.Value = 30
+                vForm.Terminfolge_Vorschlagslisten_initialisieren()
+                Dim vBeginne As List(Of String) = vForm.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(z) CStr(z.Cells(0).Value)).ToList()
+                GetType(Terminfolge).GetMethod("DataGridView1_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+                    Invoke(vForm, {vForm.DataGridView1, New DataGridViewCellEventArgs(1, 0)})
+                vForm.NumericUpDown_AnfahrtDauer.Value = 0
+                vForm.NumericUpDown_AbfahrtDauer.Value = 0
+                Dim vNeu As ListViewItem = vForm.ListView1.Items.Cast(Of ListViewItem).Single(Function(x) x.SubItems(5).Text = "offen")
+                vForm.ButtonListeLoeschen.PerformClick()
+                vForm.Close()
+                ' The free 30-minute slots are proposed whole (travel would leave no room in them)...
+                Assert.Equal("08:00", vBeginne.First())
+                Assert.Contains("11:30", vBeginne)
+                ' ...and the reservation carries no travel minutes (Anfahrt, Abfahrt), so none is booked.
+                Assert.Equal({"0", "0"}, {vNeu.SubItems(7).Text, vNeu.SubItems(8).Text})
+            End Function)
+    End Sub
+
+    <Fact>
     Public Sub Terminfolge_buchtGruppentermin()
         TerminUi.Ausfuehren(
             Async Function()
