@@ -31,7 +31,7 @@ Public Class Form_TerminDetailsGruppe
         End Set
     End Property
 
-    Private vTSmin, vTEmax As Date
+    Private vTSmin, vTEmax, vMin, vMax As Date
     Private vTS_Org, vTE_Org As Date
     Private vT_Org, vN_Org As String
     Private vBeschreibung_Org, vVorbereitung_Org, vNachbereitung_Org As String
@@ -49,20 +49,16 @@ Public Class Form_TerminDetailsGruppe
         PickerSetzen()
     End Sub
 
+    ''' <summary>
+    ''' The allowed window goes to vMin/vMax, which OK checks; the pickers keep their full range, as
+    ''' Mono's arrow keys throw past MinDate/MaxDate.
+    ''' </summary>
     Private Sub PickerSetzen()
-        Dim vMin As Date = If(vTS_Org < vTSmin, vTS_Org, vTSmin)
-        Dim vMax As Date = If(vTE_Org > vTEmax, vTE_Org, vTEmax)
+        vMin = If(vTS_Org < vTSmin, vTS_Org, vTSmin)
+        vMax = If(vTE_Org > vTEmax, vTE_Org, vTEmax)
         If vMax < vMin Then vMax = vMin
-        For Each vPicker As DateTimePicker In {TS, TE}
-            vPicker.MinDate = DateTimePicker.MinimumDateTime
-            vPicker.MaxDate = DateTimePicker.MaximumDateTime
-        Next
         TS.Value = vTS_Org
         TE.Value = vTE_Org
-        TS.MinDate = vMin
-        TS.MaxDate = vMax
-        TE.MinDate = vMin
-        TE.MaxDate = vMax
     End Sub
 
     Private Sub Form_TerminDetailsGruppe_VisibleChanged(sender As Object, e As EventArgs) Handles Me.VisibleChanged
@@ -141,7 +137,7 @@ Public Class Form_TerminDetailsGruppe
 
     Private Async Sub Button_OK_Click(sender As Object, e As EventArgs) Handles Button_OK.Click
 
-        If TE.Value <= TS.Value OrElse TS.Value < TS.MinDate OrElse TE.Value > TE.MaxDate Then
+        If TE.Value <= TS.Value OrElse TS.Value < vMin OrElse TE.Value > vMax Then
             MessageBox.Show("Die gewählte Zeit ist ungültig!" & vbNewLine &
                             "Bitte prüfen und korrigieren Sie die Zeiten.",
                             "Zeitbereich fehlerhaft", MessageBoxButtons.OK, MessageBoxIcon.Warning)

@@ -446,6 +446,29 @@ Public Class TerminTests
     End Sub
 
     <Fact>
+    Public Sub Gruppentermin_PfeiltastenUeberDieZeitgrenzen_beendenNichtsUndOKweistZurueck()
+        TerminUi.Ausfuehren(
+            Async Function()
+                Dim vForm = MyProject.Forms.Form_TerminDetailsGruppe
+                ' start and end at the limits of the allowed window 12:00 - 13:00
+                vForm.ZeitgrenzenSetzen("12:00", "13:00", "12:00", "13:00")
+                ' the keys as the pickers get them: → selects the hour, ↓ and ↑ step past the limits
+                Dim vTaste As Reflection.MethodInfo = GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                For Each vPicker As DateTimePicker In {vForm.TS, vForm.TE}
+                    For Each vKey As Keys In {Keys.Right, Keys.Down, Keys.Down, Keys.Up, Keys.Up, Keys.Up, Keys.Up}
+                        vTaste.Invoke(vPicker, {New KeyEventArgs(vKey)})
+                    Next
+                Next
+                Assert.True(vForm.TE.Value > Today.Add(TimeSpan.Parse("13:00")))
+                ' OK rejects the time outside the window.
+                GetType(Form_TerminDetailsGruppe).GetMethod("Button_OK_Click", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                    Invoke(vForm, {vForm.Button_OK, EventArgs.Empty})
+                Await Task.Delay(1)
+                Assert.Contains(TerminUi.vMeldungen, Function(m) m.StartsWith("Zeitbereich fehlerhaft"))
+            End Function)
+    End Sub
+
+    <Fact>
     Public Sub Gruppentermin_DetailsSpeichern_schreibtGruppeUndKalender()
         Dim vDatum As Date = TerminUi.Werktag(3, 1)
         TerminUi.TagZuruecksetzen(vDatum, 1)
