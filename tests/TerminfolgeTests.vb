@@ -142,33 +142,41 @@ Public Class TerminfolgeTests
             vCmd.Parameters.AddWithValue("@rez", vRezept)
             vCmd.ExecuteNonQuery()
         End Using
-        TerminUi.Ausfuehren(
-            Async Function()
-                Await TagMarkieren(TerminUi.Werktag(1, 1))
-                Dim vForm As Terminfolge = frm_Terminfolge
-                vForm.Show()
-                vForm.ButtonListeLoeschen.PerformClick()
-                vForm.NumericUpDown_TD.Value = 45
-                For Each vWahl As String In {vRezept, "KG1001"}
-                    ' "Namen suchen": search "Muster", choose the prescription, OK.
-                    Using w As New WAZTests.Dialogwaechter(
-                        Sub(dlg)
-                            Dim vAuswahl = CType(dlg, Form_Patientenauswahl)
-                            vAuswahl.TextBox_Name.Text = "Muster"
-                            vAuswahl.TextBox_Rezeptcode.Text = ""
-                            vAuswahl.Button_Suchen.PerformClick()
-                            vAuswahl.DataGridView1.CurrentCell = vAuswahl.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(z) CStr(z.Cells(4).Value) = vWahl).Cells(1)
-                            vAuswahl.Button_OK.PerformClick()
-                        End Sub)
-                        vForm.ButtonNamenSuchen.PerformClick()
-                    End Using
-                    Assert.Equal(vWahl, vForm.Editierpanel_N_Neu.Text)
-                    Await Task.Delay(1500)
-                    ' Without a booked appointment the window keeps its duration; KG1001's are 30 minutes.
-                    Assert.Equal(If(vWahl = "KG1001", 30D, 45D), vForm.NumericUpDown_TD.Value)
-                Next
-                vForm.Close()
-            End Function)
+        ' DialogeTests lists patient 1's prescriptions, so this one is removed again at the end.
+        Try
+            TerminUi.Ausfuehren(
+                Async Function()
+                    Await TagMarkieren(TerminUi.Werktag(1, 1))
+                    Dim vForm As Terminfolge = frm_Terminfolge
+                    vForm.Show()
+                    vForm.ButtonListeLoeschen.PerformClick()
+                    vForm.NumericUpDown_TD.Value = 45
+                    For Each vWahl As String In {vRezept, "KG1001"}
+                        ' "Namen suchen": search "Muster", choose the prescription, OK.
+                        Using w As New WAZTests.Dialogwaechter(
+                            Sub(dlg)
+                                Dim vAuswahl = CType(dlg, Form_Patientenauswahl)
+                                vAuswahl.TextBox_Name.Text = "Muster"
+                                vAuswahl.TextBox_Rezeptcode.Text = ""
+                                vAuswahl.Button_Suchen.PerformClick()
+                                vAuswahl.DataGridView1.CurrentCell = vAuswahl.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(z) CStr(z.Cells(4).Value) = vWahl).Cells(1)
+                                vAuswahl.Button_OK.PerformClick()
+                            End Sub)
+                            vForm.ButtonNamenSuchen.PerformClick()
+                        End Using
+                        Assert.Equal(vWahl, vForm.Editierpanel_N_Neu.Text)
+                        Await Task.Delay(1500)
+                        ' Without a booked appointment the window keeps its duration; KG1001's are 30 minutes.
+                        Assert.Equal(If(vWahl = "KG1001", 30D, 45D), vForm.NumericUpDown_TD.Value)
+                    Next
+                    vForm.Close()
+                End Function)
+        Finally
+            Using vConn = TerminUi.Verbindung(), vCmd As New MySqlConnector.MySqlCommand("DELETE FROM verordn WHERE REZ_NR=@rez", vConn)
+                vCmd.Parameters.AddWithValue("@rez", vRezept)
+                vCmd.ExecuteNonQuery()
+            End Using
+        End Try
     End Sub
 
     <Fact>
