@@ -22,7 +22,7 @@ Partial Public Class Terminfolge
                     Exit Sub
                 End If
                 '*** baue einen Lock für diesen Termin auf
-                dbLock(Format(Behandler(7), "00"), Convert.ToDateTime(Kalenderblatt.UserControl3_Editierfeld1.Datum_Org).ToString("dd.MM.yyyy"), -1)
+                dbLock(TerminStart_BehandlerIndex.Text, Convert.ToDateTime(Kalenderblatt.UserControl3_Editierfeld1.Datum_Org).ToString("dd.MM.yyyy"), -1)
                 '*** Sortierung abschalten
                 ListView1.Sorting = SortOrder.None
                 '*** Termindaten in Liste eintragen
@@ -50,9 +50,9 @@ Partial Public Class Terminfolge
                 '*** Behandlerindex
                 ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(TerminStart_BehandlerIndex.Text)
                 '*** Anfahrtdauer
-                ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(NumericUpDown_AnfahrtDauer.Value.ToString)
+                ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(If(CheckBox_Anfahrt.Checked, NumericUpDown_AnfahrtDauer.Value, 0).ToString)
                 '*** Abfahrtdauer
-                ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(NumericUpDown_AbfahrtDauer.Value.ToString)
+                ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(If(CheckBox_Abfahrt.Checked, NumericUpDown_AbfahrtDauer.Value, 0).ToString)
                 '*** Dauer
                 ListView1.Items(ListView1.Items.Count - 1).SubItems.Add(NumericUpDown_TD.Value.ToString)
                 '*** zuordnenMonitorNr

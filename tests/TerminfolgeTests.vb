@@ -25,20 +25,24 @@ Public Class TerminfolgeTests
     End Sub
 
     ''' <summary>
-    ''' Shows the week of pDatum and marks the day and therapist 01 the way a click into the
-    ''' calendar does (day, column, grid row; Behandler(7) and Datum_Org of the edit panel).
+    ''' Shows the week of pDatum and marks the available 08:00 slot of therapist pNummer the way a
+    ''' left click into the calendar does: the day's grid selects the row (its SelectionChanged
+    ''' fills the edit panel), the click handler notes day, column and row.
     ''' </summary>
-    Private Shared Async Function TagMarkieren(pDatum As Date) As Task(Of Integer)
+    Private Shared Async Function TagMarkieren(pDatum As Date, Optional pNummer As Integer = 1) As Task(Of Integer)
         ' Under Mono a fresh user.config gives "" instead of the default "WAIT 020" (see WAZTests);
         ' the booking reads the wait time from the last three characters.
         If Val(Right(MySettings.Default.ConnectionWait, 3)) = 0 Then
             MySettings.Default.ConnectionWait = CStr(MySettings.Default.Properties("ConnectionWait").DefaultValue)
         End If
         Await TerminUi.WocheAnzeigen(pDatum.AddDays(-DatumToIndexTag(pDatum, 0)))
-        Dim vSpalte As Integer = TerminUi.Spalte(1)
-        markierterTermin = {DatumToIndexTag(pDatum, 0), vSpalte, 1}
-        Behandler(7) = Behandler(vSpalte)
-        MyProject.Forms.Kalenderblatt.UserControl3_Editierfeld1.Datum_Org = pDatum.ToString("dd.MM.yyyy")
+        Dim vSpalte As Integer = TerminUi.Spalte(pNummer)
+        Dim vGrid As DataGridView = MyProject.Forms.Kalenderblatt.BehandlerTagHolen(DatumToIndexTag(pDatum, 0), vSpalte).DataGridView1
+        Dim vZeile As Integer = vGrid.Rows.Cast(Of DataGridViewRow).First(Function(z) CStr(z.Cells(0).Value).StartsWith("08:00")).Index
+        vGrid.ClearSelection()
+        vGrid.CurrentCell = vGrid.Rows(vZeile).Cells(0)
+        vGrid.Rows(vZeile).Selected = True
+        markierterTermin = {DatumToIndexTag(pDatum, 0), vSpalte, vZeile}
         Return vSpalte
     End Function
 
@@ -102,6 +106,80 @@ Public Class TerminfolgeTests
     End Sub
 
     <Fact>
+    Public Sub Terminfolge_vomMarkiertenFreienSlot_schlaegtBehandlerUndTagVorUndSperrtDiesen()
+        TerminUi.Ausfuehren(
+            Async Function()
+                ' Therapist 02 (the second column), not the first one.
+                Dim vDienstag As Date = TerminUi.Werktag(1, 1)
+                TerminUi.TagZuruecksetzen(vDienstag, 2)
+                Await TagMarkieren(vDienstag, 2)
+                Dim vForm As Terminfolge = frm_Terminfolge
+                vForm.ButtonListeLoeschen.PerformClick()
+                Menue("TerminfolgeAnlegenToolStripMenuItem")
+                vForm.Editierpanel_T_Neu.Text = "Musterfrau, Erika\2"
+                Assert.Empty(TerminUi.vMeldungen)
+                Assert.Equal(Matchcode(2) & vbCrLf & vDienstag.ToString("dd.MM.yyyy"), CStr(vForm.DataGridView1.TopLeftHeaderCell.Value))
+                Assert.Equal(Matchcode(2), vForm.TerminStart_Behandler.Text)
+                Assert.Equal("08:00", CStr(vForm.DataGridView1.Rows(0).Cells(0).Value))
+                GetType(Terminfolge).GetMethod("DataGridView1_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+                    Invoke(vForm, {vForm.DataGridView1, New DataGridViewCellEventArgs(1, 0)})
+                Dim vNeu As ListViewItem = vForm.ListView1.Items.Cast(Of ListViewItem).Single(Function(x) x.SubItems(5).Text = "offen")
+                Assert.Equal(vDienstag.ToString("yyyy-MM-dd") & " 08:00", vNeu.Text)
+                ' The lock of the reservation is the one of therapist 02's day.
+                Using vConn = TerminUi.Verbindung(), vCmd As New MySqlConnector.MySqlCommand("SELECT GROUP_CONCAT(sperre) FROM flexlock", vConn)
+                    Assert.Equal("02BEHANDLER" & vDienstag.ToString("dd.MM.yyyy"), CStr(vCmd.ExecuteScalar()))
+                End Using
+                vForm.ButtonListeLoeschen.PerformClick()
+                vForm.Close()
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub Terminfolge_NamenSuchen_nimmtDauerDerGebuchtenTermineSonstDieEigene()
+        ' A prescription of patient 1 that has no appointment in the calendar yet.
+        Dim vRezept As String = "KG" & Guid.NewGuid.ToString("N").Substring(0, 8)
+        Using vConn = TerminUi.Verbindung(), vCmd As New MySqlConnector.MySqlCommand("INSERT INTO verordn (REZ_NR, PAT_INTERN, REZ_DATUM) VALUES (@rez, 1, CURDATE())", vConn)
+            vCmd.Parameters.AddWithValue("@rez", vRezept)
+            vCmd.ExecuteNonQuery()
+        End Using
+        ' DialogeTests lists patient 1's prescriptions, so this one is removed again at the end.
+        Try
+            TerminUi.Ausfuehren(
+                Async Function()
+                    Await TagMarkieren(TerminUi.Werktag(1, 1))
+                    Dim vForm As Terminfolge = frm_Terminfolge
+                    vForm.Show()
+                    vForm.ButtonListeLoeschen.PerformClick()
+                    vForm.NumericUpDown_TD.Value = 45
+                    For Each vWahl As String In {vRezept, "KG1001"}
+                        ' "Namen suchen": search "Muster", choose the prescription, OK.
+                        Using w As New WAZTests.Dialogwaechter(
+                            Sub(dlg)
+                                Dim vAuswahl = CType(dlg, Form_Patientenauswahl)
+                                vAuswahl.TextBox_Name.Text = "Muster"
+                                vAuswahl.TextBox_Rezeptcode.Text = ""
+                                vAuswahl.Button_Suchen.PerformClick()
+                                vAuswahl.DataGridView1.CurrentCell = vAuswahl.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(z) CStr(z.Cells(4).Value) = vWahl).Cells(1)
+                                vAuswahl.Button_OK.PerformClick()
+                            End Sub)
+                            vForm.ButtonNamenSuchen.PerformClick()
+                        End Using
+                        Assert.Equal(vWahl, vForm.Editierpanel_N_Neu.Text)
+                        Await Task.Delay(1500)
+                        ' Without a booked appointment the window keeps its duration; KG1001's are 30 minutes.
+                        Assert.Equal(If(vWahl = "KG1001", 30D, 45D), vForm.NumericUpDown_TD.Value)
+                    Next
+                    vForm.Close()
+                End Function)
+        Finally
+            Using vConn = TerminUi.Verbindung(), vCmd As New MySqlConnector.MySqlCommand("DELETE FROM verordn WHERE REZ_NR=@rez", vConn)
+                vCmd.Parameters.AddWithValue("@rez", vRezept)
+                vCmd.ExecuteNonQuery()
+            End Using
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Terminfolge_buchtVorgemerktenTerminInDenKalender()
         TerminUi.Ausfuehren(
             Async Function()
@@ -117,24 +195,69 @@ Public Class TerminfolgeTests
                 Await Task.Delay(1500)
                 vForm.NumericUpDown_TD.Value = 30
                 vForm.Terminfolge_Vorschlagslisten_initialisieren()
-                ' Reserve the first proposal (its ">" button, column 1) as a click would.
-                GetType(Terminfolge).GetMethod("DataGridView1_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
-                    Invoke(vForm, {vForm.DataGridView1, New DataGridViewCellEventArgs(1, 0)})
-                ' Besides the patient's existing appointments ("bestand") the list holds the new one.
-                Dim vNeu As ListViewItem = vForm.ListView1.Items.Cast(Of ListViewItem).Single(Function(x) x.SubItems(5).Text = "offen")
-                Assert.Equal("08:00", vNeu.SubItems(3).Text)
+                ' Reserve the proposals 08:00 and 13:00 (their ">" buttons, column 1) as clicks would.
+                For Each vZeit As String In {"08:00", "13:00"}
+                    Dim vZeile As Integer = vForm.DataGridView1.Rows.Cast(Of DataGridViewRow).First(Function(z) CStr(z.Cells(0).Value) = vZeit).Index
+                    GetType(Terminfolge).GetMethod("DataGridView1_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+                        Invoke(vForm, {vForm.DataGridView1, New DataGridViewCellEventArgs(1, vZeile)})
+                Next
+                ' Besides the patient's existing appointments ("bestand") the list holds the new ones.
+                Dim vNeu As List(Of ListViewItem) = vForm.ListView1.Items.Cast(Of ListViewItem).Where(Function(x) x.SubItems(5).Text = "offen").ToList()
+                Assert.Equal({"08:00", "13:00"}, vNeu.Select(Function(x) x.SubItems(3).Text).ToArray())
 
                 vForm.Button_Buchen.PerformClick()
                 Dim vEnde As Date = Now.AddSeconds(120)
-                While vNeu.SubItems(5).Text = "offen" AndAlso Now < vEnde
+                While vNeu.Any(Function(x) x.SubItems(5).Text = "offen") AndAlso Now < vEnde
                     Await Task.Delay(100)
                 End While
                 Await Task.Delay(2500)
-                Assert.Equal("gebucht", vNeu.SubItems(5).Text)
+                Assert.All(vNeu, Sub(x) Assert.Equal("gebucht", x.SubItems(5).Text))
                 Assert.Contains("Mustermann, Max\1|KG1001|08:00:00|08:30:00", Eintraege(vDienstag, 1))
+                Assert.Contains("Mustermann, Max\1|KG1001|13:00:00|13:30:00", Eintraege(vDienstag, 1))
+                ' The week is shown again at once: the seven days are not hidden (their own Visible,
+                ' which Mono keeps in is_visible; Visible also asks the main window the tests don't show).
+                Dim vSichtbar As FieldInfo = GetType(Control).GetField("is_visible", BindingFlags.NonPublic Or BindingFlags.Instance)
+                With MyProject.Forms.Kalenderblatt
+                    Assert.All({ .UC_KalenderTag1, .UC_KalenderTag2, .UC_KalenderTag3, .UC_KalenderTag4, .UC_KalenderTag5, .UC_KalenderTag6, .UC_KalenderTag7},
+                               Sub(t) Assert.True(CBool(vSichtbar.GetValue(t))))
+                End With
                 vForm.ButtonListeLoeschen.PerformClick()
                 vForm.Close()
                 TerminUi.TagZuruecksetzen(vDienstag, 1)
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub Terminfolge_ohneFahrtHaken_keineFahrzeitInVorschlagUndVormerkung()
+        TerminUi.Ausfuehren(
+            Async Function()
+                Dim vDienstag As Date = TerminUi.Werktag(1, 1)
+                TerminUi.TagZuruecksetzen(vDienstag, 1)
+                Await TagMarkieren(vDienstag)
+                Dim vForm As Terminfolge = frm_Terminfolge
+                vForm.Show()
+                vForm.ButtonListeLoeschen.PerformClick()
+                vForm.Editierpanel_T_Neu.Text = "Mustermann, Max\1"
+                vForm.NumericUpDown_TD.Value = 30
+                ' 30 minutes of travel before and after are entered, but not ticked.
+                vForm.CheckBox_Anfahrt.Checked = False
+                vForm.CheckBox_Abfahrt.Checked = False
+                vForm.NumericUpDown_AnfahrtDauer.Value = 30
+                vForm.NumericUpDown_AbfahrtDauer.Value = 30
+                vForm.Terminfolge_Vorschlagslisten_initialisieren()
+                Dim vBeginne As List(Of String) = vForm.DataGridView1.Rows.Cast(Of DataGridViewRow).Select(Function(z) CStr(z.Cells(0).Value)).ToList()
+                GetType(Terminfolge).GetMethod("DataGridView1_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+                    Invoke(vForm, {vForm.DataGridView1, New DataGridViewCellEventArgs(1, 0)})
+                vForm.NumericUpDown_AnfahrtDauer.Value = 0
+                vForm.NumericUpDown_AbfahrtDauer.Value = 0
+                Dim vNeu As ListViewItem = vForm.ListView1.Items.Cast(Of ListViewItem).Single(Function(x) x.SubItems(5).Text = "offen")
+                vForm.ButtonListeLoeschen.PerformClick()
+                vForm.Close()
+                ' The free 30-minute slots are proposed whole (travel would leave no room in them)...
+                Assert.Equal("08:00", vBeginne.First())
+                Assert.Contains("11:30", vBeginne)
+                ' ...and the reservation carries no travel minutes (Anfahrt, Abfahrt), so none is booked.
+                Assert.Equal({"0", "0"}, {vNeu.SubItems(7).Text, vNeu.SubItems(8).Text})
             End Function)
     End Sub
 
