@@ -480,4 +480,46 @@ Public Class WochenansichtDatenbankTests
             End Function)
     End Sub
 
+    <Fact>
+    Public Sub Zeitbereich_Pfeiltaste_ueber_die_Grenze_wird_protokolliert_und_der_Dialog_bleibt()
+        Dim vLog As String = vLogDatei
+        vLogDatei = IO.Path.Combine(IO.Path.GetTempPath(), "wp_zeitbereich_" & Guid.NewGuid().ToString("N") & ".log")
+        Try
+            TerminUi.Ausfuehren(
+                Async Function()
+                    ' The program's application object, as its start creates it.
+                    Dim vApp = MyProject.Application
+                    Dim vDialog = MyProject.Forms.Form_ZeitbereichFestlegen
+                    Using New WAZTests.Dialogwaechter(Sub(dlg) dlg.DialogResult = DialogResult.OK)
+                        ' As TerminDialog_VERFUEGBAR: the start can't go before the suggested one.
+                        vDialog.TS.MinDate = DateTimePicker.MinimumDateTime
+                        vDialog.TS.Value = Today.AddHours(12)
+                        vDialog.TS.MinDate = vDialog.TS.Value
+                        vDialog.Show()
+                        vDialog.TS.Focus()
+                        ' → selects the hour, ↓ steps it before MinDate: the keys as Mono's message loop
+                        ' delivers them (SendKeys needs an active X window, which Xvfb has none of).
+                        Dim vMsg As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.Msg")
+                        Dim vPost = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethod("PostMessage",
+                            Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static, Nothing, {GetType(IntPtr), vMsg, GetType(IntPtr), GetType(IntPtr)}, Nothing)
+                        For Each vTaste As Keys In {Keys.Right, Keys.Down}
+                            vPost.Invoke(Nothing, {vDialog.TS.Handle, [Enum].ToObject(vMsg, &H100), New IntPtr(vTaste), IntPtr.Zero})
+                        Next
+                        Dim vWarten As Integer = 0
+                        While Not (IO.File.Exists(vLogDatei) AndAlso IO.File.ReadAllText(vLogDatei).Contains("ArgumentOutOfRangeException")) AndAlso vWarten < 50
+                            Await Task.Delay(100)
+                            vWarten += 1
+                        End While
+                        Assert.False(vDialog.IsDisposed)
+                        Assert.Equal(Today.AddHours(12), vDialog.TS.Value)
+                        vDialog.Close()
+                    End Using
+                End Function)
+            Assert.Contains(IO.File.ReadAllLines(vLogDatei), Function(z) z.Contains("ArgumentOutOfRangeException"))
+        Finally
+            IO.File.Delete(vLogDatei)
+            vLogDatei = vLog
+        End Try
+    End Sub
+
 End Class
