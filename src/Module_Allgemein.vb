@@ -971,6 +971,8 @@ Partial Public Module Module_Allgemein
     ''' </summary>
     Public Sub checkUpdate(pSofort As Boolean)
         Try
+            ' At the start the mandant is not known yet: its folder holds Quelle and LetzterCheck.
+            If vMandant = "" Then MandantBestimmen(False)
             If Not pSofort Then
                 Dim zyklus As String = My.Settings.checkUpdate
                 Dim tage As Integer

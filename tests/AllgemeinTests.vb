@@ -259,6 +259,16 @@ Public Class AllgemeinTests
         Assert.Contains(LogZeilen(), Function(z) z.Contains("Updateprüfung: aktuell"))
     End Sub
 
+    <Fact>
+    Public Sub CheckUpdate_BeimStartVorDemMandanten_FindetLetztenCheck()
+        ' The start checks before MandantBestimmen: LetzterCheck is in the mandant's folder.
+        File.WriteAllText(Path.Combine(tp, "ini", "mandanten.ini"), "[TheraPiMandanten]" & vbCrLf & "AnzahlMandanten=1" & vbCrLf & "MAND-IK1=123456789" & vbCrLf)
+        File.WriteAllText(MandantDatei("wochenplan_lokal.ini"), "[UPDATE]" & vbCrLf & "LetzterCheck=" & Today.ToString("yyyy-MM-dd") & vbCrLf)
+        Module_Allgemein.vMandant = ""
+        Module_Allgemein.checkUpdate(False)
+        Assert.Contains(LogZeilen(), Function(z) z.Contains("Updateprüfung: nicht fällig"))
+    End Sub
+
     ' --- socket to the host --------------------------------------------------------------------
 
     <Fact>
