@@ -252,6 +252,7 @@ Module Module_SQL
         End If
         Try
             Dim MySQLTestConn As New MySqlConnector.MySqlConnection(MySQLString)
+            MySQLTestConn.Open()
             MySQLTestConn.Close()
             ' In dialog mode the settings are only checked. The global connection string and type
             ' stay unchanged.
@@ -262,7 +263,7 @@ Module Module_SQL
             Return 1
         Catch ex As Exception
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
-            vConnectionTyp = 0
+            If Not pDialogModus Then vConnectionTyp = 0
             Return 0
         End Try
     End Function

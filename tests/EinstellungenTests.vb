@@ -373,6 +373,27 @@ Public Class EinstellungenTests
     End Sub
 
     <Fact>
+    Public Sub Einrichtungsassistent_DatenbankNichtErreichbar_SagtEsUndLaesstDieLaufendeVerbindung()
+        Dim vKB As Kalenderblatt = Hauptfenster()
+        ' A host folder whose rehajava.ini names a port nobody listens on.
+        Dim vTP As String = Path.Combine(Path.GetTempPath(), "wp_opts_tp_" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(Path.Combine(vTP, "ini", "123456789"))
+        File.WriteAllLines(Path.Combine(vTP, "ini", "123456789", "rehajava.ini"),
+                           File.ReadAllLines(Path.Combine(RunPfad, "tp", "ini", "123456789", "rehajava.ini")).Select(Function(z) If(z.StartsWith("DBPort1="), "DBPort1=1", z)))
+        Wochenplan.My.MySettings.Default.TP_Pfad = vTP
+        Try
+            Using vMeldungen As New Meldungen(DialogResult.No)
+                vKB.EinrichtungsassistentToolStripMenuItem.PerformClick()
+                Assert.Contains(vMeldungen.Texte, Function(t) t.Contains("Schritt 1 von 3") AndAlso t.Contains("nicht erreichbar"))
+            End Using
+            Assert.Equal(1, vConnectionTyp)
+        Finally
+            Wochenplan.My.MySettings.Default.TP_Pfad = Path.Combine(RunPfad, "tp")
+            Directory.Delete(vTP, True)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Info_ZeigtNameVersionUndLizenztexte()
         Dim vKB As Kalenderblatt = Hauptfenster()
         Using vMeldungen As New Meldungen(DialogResult.OK)
