@@ -10,6 +10,8 @@ unset LC_ALL; export LANG=de_DE.UTF-8
 export RUN="${RUN:-/tmp/wochenplan-test}" WP_DB_PORT="${WP_DB_PORT:-3316}"
 export WP_PRINTER_PORT="${WP_PRINTER_PORT:-9116}" WP_HOST_SOCKET_PORT="${WP_HOST_SOCKET_PORT:-6116}"
 dotnet build tests/Wochenplan.Tests.vbproj -nologo -v q -clp:ErrorsOnly || exit 1
+# Whatever the end, the stand-ins this run starts are stopped again.
+trap 'bash stubs/env.sh stop >/dev/null 2>&1' EXIT
 # Fresh stand-ins for every run: the tests change their data and folder.
 bash stubs/env.sh reset >/dev/null || { echo "stand-ins did not start"; exit 1; }
 RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net4*/xunit.console.exe | tail -1)
