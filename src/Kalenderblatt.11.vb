@@ -164,11 +164,35 @@ Partial Public Class Kalenderblatt
     Friend Sub GrafikdateiSchreiben(pDatei As String)
         Using vBild As New Bitmap(Panel_Kalender.Width, Panel_Kalender.Height)
             Panel_Kalender.DrawToBitmap(vBild, New Rectangle(0, 0, Panel_Kalender.Width, Panel_Kalender.Height))
+            ' Mono draws the panel alone, without its child controls.
+            Using vGrafik As Graphics = Graphics.FromImage(vBild)
+                KinderZeichnen(Panel_Kalender, vGrafik, Point.Empty)
+            End Using
             Dim vFormat As Imaging.ImageFormat = Imaging.ImageFormat.Png
             If LCase(pDatei).EndsWith(".jpg") Then vFormat = Imaging.ImageFormat.Jpeg
             If LCase(pDatei).EndsWith(".bmp") Then vFormat = Imaging.ImageFormat.Bmp
             vBild.Save(pDatei, vFormat)
         End Using
+    End Sub
+
+    ''' <summary>
+    ''' Draws the visible children of pControl, whose client area lies at pUrsprung of the picture,
+    ''' each at its place and cut to that client area, the first in the z-order last; then theirs.
+    ''' </summary>
+    Private Shared Sub KinderZeichnen(pControl As Control, pGrafik As Graphics, pUrsprung As Point)
+        Dim vClip As Region = pGrafik.Clip
+        pGrafik.IntersectClip(New Rectangle(pUrsprung, pControl.ClientSize))
+        For i As Integer = pControl.Controls.Count - 1 To 0 Step -1
+            Dim vKind As Control = pControl.Controls(i)
+            If Not vKind.Visible OrElse vKind.Width < 1 OrElse vKind.Height < 1 Then Continue For
+            Dim vOrt As New Point(pUrsprung.X + vKind.Left, pUrsprung.Y + vKind.Top)
+            Using vTeil As New Bitmap(vKind.Width, vKind.Height)
+                vKind.DrawToBitmap(vTeil, New Rectangle(0, 0, vKind.Width, vKind.Height))
+                pGrafik.DrawImageUnscaled(vTeil, vOrt)
+            End Using
+            KinderZeichnen(vKind, pGrafik, vOrt)
+        Next
+        pGrafik.Clip = vClip
     End Sub
 #End Region
 

@@ -216,13 +216,35 @@ Public Class EinstellungenTests
 
     <Fact>
     Public Sub Grafikdatei_SpeichertDasKalenderblattAlsPNG()
-        Dim vKB As Kalenderblatt = Wochenplan.My.MyProject.Forms.Kalenderblatt
         Dim vDatei As String = TempDatei(".png")
+        Dim vGroesse As Size
         Try
-            vKB.GrafikdateiSchreiben(vDatei)
-            Using vBild As Image = Image.FromFile(vDatei)
+            TerminUi.Ausfuehren(
+                Async Function()
+                    ' The window as the user sees it, without the program's start (Form1_Shown).
+                    Dim vKB As Kalenderblatt = Wochenplan.My.MyProject.Forms.Kalenderblatt
+                    RemoveHandler vKB.Shown, AddressOf vKB.Form1_Shown
+                    vKB.Show()
+                    AddHandler vKB.Shown, AddressOf vKB.Form1_Shown
+                    Try
+                        Await TerminUi.WocheAnzeigen(TerminUi.Werktag(0, 0))
+                        vKB.GrafikdateiSchreiben(vDatei)
+                        vGroesse = vKB.Panel_Kalender.Size
+                    Finally
+                        vKB.Hide()
+                    End Try
+                End Function)
+            Using vBild As New Bitmap(vDatei)
                 Assert.Equal(Imaging.ImageFormat.Png.Guid, vBild.RawFormat.Guid)
-                Assert.Equal(vKB.Panel_Kalender.Size, vBild.Size)
+                Assert.Equal(vGroesse, vBild.Size)
+                ' Headers, time axes and grids, not the bare panel in one colour.
+                Dim vFarben As New HashSet(Of Integer)
+                For x As Integer = 0 To vBild.Width - 1 Step 4
+                    For y As Integer = 0 To vBild.Height - 1 Step 4
+                        vFarben.Add(vBild.GetPixel(x, y).ToArgb())
+                    Next
+                Next
+                Assert.True(vFarben.Count > 1)
             End Using
         Finally
             File.Delete(vDatei)
