@@ -90,6 +90,8 @@ Partial Public Class Kalenderblatt
                 vTage(d).InaktiveSpaltenAusblenden(vAktiv)
             Next
             MobileAnsichtToolStripMenuItem.Checked = vHandymodus
+            ' The stored number of shown days (⚙ › Fensterbreite) applies from the first build on.
+            If vSichtbareSpalten = 0 Then SichtbareSpaltenAnwenden()
 
             ' Titel
             Dim vTitel As String = Application.ProductName

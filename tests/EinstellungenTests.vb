@@ -357,6 +357,25 @@ Public Class EinstellungenTests
     End Sub
 
     <Fact>
+    Public Sub SichtbareSpalten_GeltenNachDemNeustart()
+        Dim vKB As Kalenderblatt = Hauptfenster()
+        AnsichtSpeichern("SichtbareSpalten", "4")
+        vKB.vSichtbareSpalten = 0                                               ' not read yet, as at the start
+        Try
+            vKB.Form1NeuAufbauen()
+            Assert.Equal(vSpaltenbreite(0), vKB.TableLayoutPanel1.ColumnStyles(4).Width)
+            Assert.Equal(0.0F, vKB.TableLayoutPanel1.ColumnStyles(5).Width)
+            vKB.ToolStripMenuItem1.ShowDropDown()
+            vKB.ToolStripMenuItem1.HideDropDown()
+            Assert.Equal("4 Tage", vKB.SichtbareSpalten.Text)
+        Finally
+            vKB.Timer_Aktualisieren.Stop()
+            vKB.vSichtbareSpalten = 7
+            vKB.SichtbareSpaltenAnwenden()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Tagesbeginn_GenauEineUhrzeitGiltUndBleibtErhalten()
         Dim vKB As Kalenderblatt = Hauptfenster()
         vKB.vWocheGelesen = False
