@@ -151,6 +151,8 @@ Public Class UC_KalenderHeader
     Private Sub Behandler1ToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles Behandler1ToolStripMenuItem.Click, Behandler2ToolStripMenuItem.Click, Behandler3ToolStripMenuItem.Click, Behandler4ToolStripMenuItem.Click, Behandler5ToolStripMenuItem.Click, Behandler6ToolStripMenuItem.Click, Behandler7ToolStripMenuItem.Click
         ' Tags "0" to "6" give the practitioner index directly.
         vHandymodusBehandler = Val(sender.Tag)
+        ' Kept for the next start, as the mobile-view toggle keeps it.
+        AnsichtSpeichern("HandymodusBehandler", vHandymodusBehandler.ToString)
         Kalenderblatt.AktualisierenToolStripMenuItem.PerformClick()
     End Sub
 

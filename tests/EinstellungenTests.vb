@@ -376,6 +376,21 @@ Public Class EinstellungenTests
     End Sub
 
     <Fact>
+    Public Sub MobileAnsicht_GewaehlterBehandlerBleibtErhalten()
+        Dim vKB As Kalenderblatt = Hauptfenster()
+        Dim vVorher As Integer = vHandymodusBehandler
+        Try
+            vKB.vWocheGelesen = False
+            vKB.UC_KalenderHeader1.Behandler2ToolStripMenuItem.PerformClick()   ' header menu of the mobile view
+            Warten(Function() vKB.vWocheGelesen)
+            Assert.Equal("1", iniLesen("wochenplan_lokal.ini", "ANSICHT", "HandymodusBehandler", False, ""))
+        Finally
+            vKB.Timer_Aktualisieren.Stop()
+            vHandymodusBehandler = vVorher
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Tagesbeginn_GenauEineUhrzeitGiltUndBleibtErhalten()
         Dim vKB As Kalenderblatt = Hauptfenster()
         vKB.vWocheGelesen = False
