@@ -61,6 +61,29 @@ Partial Public Class Kalenderblatt
     End Sub
 
     ''' <summary>
+    ''' Under Mono not every shortcut key reaches its item of the main menu (F5 of Aktualisieren does
+    ''' nothing, on a calendar slot or in a text box): a key that nothing else took performs the
+    ''' enabled menu item with that shortcut (KeyPreview is on).
+    ''' </summary>
+    Private Sub Kalenderblatt_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
+        If e.Handled Then Exit Sub
+        Dim vItem As ToolStripMenuItem = MenuepunktZurTaste(MenuStrip1.Items, e.KeyData)
+        If vItem Is Nothing Then Exit Sub
+        e.Handled = True
+        vItem.PerformClick()
+    End Sub
+
+    ''' <summary>The enabled item among pItems and their drop-downs whose ShortcutKeys are pTaste, or Nothing.</summary>
+    Private Function MenuepunktZurTaste(pItems As ToolStripItemCollection, pTaste As Keys) As ToolStripMenuItem
+        For Each vItem As ToolStripMenuItem In pItems.OfType(Of ToolStripMenuItem)()
+            If vItem.Enabled AndAlso vItem.ShortcutKeys = pTaste Then Return vItem
+            Dim vUnterpunkt As ToolStripMenuItem = MenuepunktZurTaste(vItem.DropDownItems, pTaste)
+            If vUnterpunkt IsNot Nothing Then Return vUnterpunkt
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>
     ''' Opens the editor of the group templates, as the button of Form_Gruppenauswahl does.
     ''' </summary>
     Private Sub GruppentermineDefinierenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GruppentermineDefinierenToolStripMenuItem.Click

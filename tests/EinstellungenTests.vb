@@ -391,6 +391,27 @@ Public Class EinstellungenTests
     End Sub
 
     <Fact>
+    Public Sub Kurzbefehl_F5AufEinemTerminfeld_AktualisiertEinmal()
+        Dim vKB As Kalenderblatt = Hauptfenster()
+        Dim vKlicks As Integer = 0
+        Dim vZaehlen As EventHandler = Sub() vKlicks += 1
+        AddHandler vKB.AktualisierenToolStripMenuItem.Click, vZaehlen
+        Try
+            ' F5 as Mono hands it to the slot grid with the focus; the window sees it first (KeyPreview).
+            Dim vGitter As DataGridView = vKB.BehandlerTagHolen(0, 0).DataGridView1
+            Dim vArgumente() As Object = {Message.Create(vGitter.Handle, &H100, New IntPtr(Keys.F5), IntPtr.Zero)}
+            vKB.vWocheGelesen = False
+            Dim vGenommen As Boolean = CBool(GetType(Control).GetMethod("ProcessKeyMessage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(vGitter, vArgumente))
+            Warten(Function() vKB.vWocheGelesen)                               ' Aktualisieren reads the week
+            Assert.True(vGenommen)
+            Assert.Equal(1, vKlicks)
+        Finally
+            RemoveHandler vKB.AktualisierenToolStripMenuItem.Click, vZaehlen
+            vKB.Timer_Aktualisieren.Stop()
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Tagesbeginn_GenauEineUhrzeitGiltUndBleibtErhalten()
         Dim vKB As Kalenderblatt = Hauptfenster()
         vKB.vWocheGelesen = False
