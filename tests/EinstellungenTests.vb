@@ -216,13 +216,35 @@ Public Class EinstellungenTests
 
     <Fact>
     Public Sub Grafikdatei_SpeichertDasKalenderblattAlsPNG()
-        Dim vKB As Kalenderblatt = Wochenplan.My.MyProject.Forms.Kalenderblatt
         Dim vDatei As String = TempDatei(".png")
+        Dim vGroesse As Size
         Try
-            vKB.GrafikdateiSchreiben(vDatei)
-            Using vBild As Image = Image.FromFile(vDatei)
+            TerminUi.Ausfuehren(
+                Async Function()
+                    ' The window as the user sees it, without the program's start (Form1_Shown).
+                    Dim vKB As Kalenderblatt = Wochenplan.My.MyProject.Forms.Kalenderblatt
+                    RemoveHandler vKB.Shown, AddressOf vKB.Form1_Shown
+                    vKB.Show()
+                    AddHandler vKB.Shown, AddressOf vKB.Form1_Shown
+                    Try
+                        Await TerminUi.WocheAnzeigen(TerminUi.Werktag(0, 0))
+                        vKB.GrafikdateiSchreiben(vDatei)
+                        vGroesse = vKB.Panel_Kalender.Size
+                    Finally
+                        vKB.Hide()
+                    End Try
+                End Function)
+            Using vBild As New Bitmap(vDatei)
                 Assert.Equal(Imaging.ImageFormat.Png.Guid, vBild.RawFormat.Guid)
-                Assert.Equal(vKB.Panel_Kalender.Size, vBild.Size)
+                Assert.Equal(vGroesse, vBild.Size)
+                ' Headers, time axes and grids, not the bare panel in one colour.
+                Dim vFarben As New HashSet(Of Integer)
+                For x As Integer = 0 To vBild.Width - 1 Step 4
+                    For y As Integer = 0 To vBild.Height - 1 Step 4
+                        vFarben.Add(vBild.GetPixel(x, y).ToArgb())
+                    Next
+                Next
+                Assert.True(vFarben.Count > 1)
             End Using
         Finally
             File.Delete(vDatei)
@@ -332,6 +354,61 @@ Public Class EinstellungenTests
         Next
         vKB.SichtbareSpalten.SelectedIndex = vKB.SichtbareSpalten.Items.IndexOf("7 Tage")
         Assert.Equal(vSpaltenbreite(0), vKB.TableLayoutPanel1.ColumnStyles(7).Width)
+    End Sub
+
+    <Fact>
+    Public Sub SichtbareSpalten_GeltenNachDemNeustart()
+        Dim vKB As Kalenderblatt = Hauptfenster()
+        AnsichtSpeichern("SichtbareSpalten", "4")
+        vKB.vSichtbareSpalten = 0                                               ' not read yet, as at the start
+        Try
+            vKB.Form1NeuAufbauen()
+            Assert.Equal(vSpaltenbreite(0), vKB.TableLayoutPanel1.ColumnStyles(4).Width)
+            Assert.Equal(0.0F, vKB.TableLayoutPanel1.ColumnStyles(5).Width)
+            vKB.ToolStripMenuItem1.ShowDropDown()
+            vKB.ToolStripMenuItem1.HideDropDown()
+            Assert.Equal("4 Tage", vKB.SichtbareSpalten.Text)
+        Finally
+            vKB.Timer_Aktualisieren.Stop()
+            vKB.vSichtbareSpalten = 7
+            vKB.SichtbareSpaltenAnwenden()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub MobileAnsicht_GewaehlterBehandlerBleibtErhalten()
+        Dim vKB As Kalenderblatt = Hauptfenster()
+        Dim vVorher As Integer = vHandymodusBehandler
+        Try
+            vKB.vWocheGelesen = False
+            vKB.UC_KalenderHeader1.Behandler2ToolStripMenuItem.PerformClick()   ' header menu of the mobile view
+            Warten(Function() vKB.vWocheGelesen)
+            Assert.Equal("1", iniLesen("wochenplan_lokal.ini", "ANSICHT", "HandymodusBehandler", False, ""))
+        Finally
+            vKB.Timer_Aktualisieren.Stop()
+            vHandymodusBehandler = vVorher
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Kurzbefehl_F5AufEinemTerminfeld_AktualisiertEinmal()
+        Dim vKB As Kalenderblatt = Hauptfenster()
+        Dim vKlicks As Integer = 0
+        Dim vZaehlen As EventHandler = Sub() vKlicks += 1
+        AddHandler vKB.AktualisierenToolStripMenuItem.Click, vZaehlen
+        Try
+            ' F5 as Mono hands it to the slot grid with the focus; the window sees it first (KeyPreview).
+            Dim vGitter As DataGridView = vKB.BehandlerTagHolen(0, 0).DataGridView1
+            Dim vArgumente() As Object = {Message.Create(vGitter.Handle, &H100, New IntPtr(Keys.F5), IntPtr.Zero)}
+            vKB.vWocheGelesen = False
+            Dim vGenommen As Boolean = CBool(GetType(Control).GetMethod("ProcessKeyMessage", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(vGitter, vArgumente))
+            Warten(Function() vKB.vWocheGelesen)                               ' Aktualisieren reads the week
+            Assert.True(vGenommen)
+            Assert.Equal(1, vKlicks)
+        Finally
+            RemoveHandler vKB.AktualisierenToolStripMenuItem.Click, vZaehlen
+            vKB.Timer_Aktualisieren.Stop()
+        End Try
     End Sub
 
     <Fact>
