@@ -53,13 +53,15 @@ start_bg() { # start_bg NAME COMMAND... -> runs COMMAND in the background, recor
 sql_root() { mariadb --no-defaults --socket="$SOCK" -u "$ME" "$@"; }
 
 start_db() {
+    # A temporary folder of its own: a server that starts in /tmp removes another's temporary tables.
+    mkdir -p "$RUN/tmp"
     if [ ! -d "$DATADIR/mysql" ]; then
         mkdir -p "$DATADIR"
-        mariadb-install-db --no-defaults --user="$ME" --datadir="$DATADIR" --skip-test-db \
+        mariadb-install-db --no-defaults --user="$ME" --datadir="$DATADIR" --tmpdir="$RUN/tmp" --skip-test-db \
             >"$RUN/mariadb-install-db.log" 2>&1 || { cat "$RUN/mariadb-install-db.log" >&2; exit 1; }
     fi
     if ! running mariadb; then
-        start_bg mariadb mariadbd --no-defaults --user="$ME" --datadir="$DATADIR" \
+        start_bg mariadb mariadbd --no-defaults --user="$ME" --datadir="$DATADIR" --tmpdir="$RUN/tmp" \
             --socket="$SOCK" --port="$WP_DB_PORT" --bind-address=127.0.0.1 \
             --pid-file="$RUN/mysqld.pid" --log-error="$RUN/mysqld.err" \
             --character-set-server=utf8mb4 --collation-server=utf8mb4_general_ci
