@@ -4,6 +4,10 @@
 set -u
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
+# The tests have two UI threads; Mono's X input method (XIM) is not safe for that: creating a window's
+# input context on one while the other filters events crashed Mono natively. The tests type no text
+# through X, so it is switched off for them.
+export MONO_WINFORMS_XIM_STYLE=disabled
 # The program works with German dates and numbers, as on the practice's machines.
 unset LC_ALL; export LANG=de_DE.UTF-8
 # The tests' own stand-ins, apart from a running start.sh environment (and from a system MariaDB).
