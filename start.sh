@@ -10,11 +10,11 @@ EXE=src/bin/Debug/net48/Wochenplan.exe
 dotnet build src/Wochenplan.vbproj -nologo -v q -clp:ErrorsOnly
 bash stubs/env.sh start
 # Points the user setting TP_Pfad at the stand-in folder: Mono keeps user settings in
-# ~/.local/share/Wochenplan/Wochenplan.exe_Url_<sha1 of the exe's file URL>/user.config.
+# $XDG_DATA_HOME (else ~/.local/share)/Wochenplan/Wochenplan.exe_Url_<sha1 of the exe's file URL>/user.config.
 python3 - "$(readlink -f "$EXE")" "$RUN/tp" <<'PY'
 import hashlib, os, re, sys
 exe, tp = sys.argv[1], sys.argv[2]
-d = os.path.expanduser('~/.local/share/Wochenplan/Wochenplan.exe_Url_' + hashlib.sha1(('file://' + exe).encode()).hexdigest())
+d = os.path.join(os.environ.get('XDG_DATA_HOME') or os.path.expanduser('~/.local/share'), 'Wochenplan/Wochenplan.exe_Url_' + hashlib.sha1(('file://' + exe).encode()).hexdigest())
 p = os.path.join(d, 'user.config')
 os.makedirs(d, exist_ok=True)
 s = open(p, encoding='utf-8').read() if os.path.exists(p) else ''

@@ -294,7 +294,8 @@ Partial Public Class Kalenderblatt
                 If vTabellenasicht Then
                     vHoehe = pZeilenHoehe
                 Else
-                    vHoehe = CInt(Math.Round((vEnden(r) - pStartMinute) * pPixelMinute)) - CInt(Math.Round((vStarts(r) - pStartMinute) * pPixelMinute))
+                    ' What lies before the day start is cut off, so every row stands at its own time.
+                    vHoehe = CInt(Math.Round((Math.Max(vEnden(r), pStartMinute) - pStartMinute) * pPixelMinute)) - CInt(Math.Round((Math.Max(vStarts(r), pStartMinute) - pStartMinute) * pPixelMinute))
                 End If
                 vZeile.MinimumHeight = 2
                 vZeile.Height = Math.Max(vHoehe, 2)

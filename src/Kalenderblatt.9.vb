@@ -11,6 +11,8 @@ Partial Public Class Kalenderblatt
         Try
             frm_TerminfolgeAktiv = True
             frm_Terminfolge.Show()
+            ' Load makes the proposals only at the first Show; a later Show makes them for the marked slot.
+            If markierterTermin(0) > -1 And markierterTermin(1) > -1 And markierterTermin(2) > -1 Then frm_Terminfolge.Terminfolge_Vorschlagslisten_initialisieren()
             frm_Terminfolge.TopMost = True
             frm_Terminfolge.TopMost = False
         Catch ex As Exception

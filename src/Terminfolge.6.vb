@@ -33,6 +33,11 @@ Partial Public Class Terminfolge
             Kalenderblatt.bgw_WocheLesen.CancelAsync()
         End If
 
+        Dim temp_aktueller_behandler_string As String = iniLesen("wochenplan_lokal.ini", "BEHANDLER", "Set", False, "1") 'Wert, welcher in Globale_Variable eingelesen wurde
+        ' Behandler is overwritten on each pass, so the seven original values are kept here
+        ' and written back after all passes.
+        Dim speicher_Behandler_Ursprungswerte As Byte() = {Behandler(0), Behandler(1), Behandler(2), Behandler(3), Behandler(4), Behandler(5), Behandler(6)}
+        Dim vAbgebrochen As Boolean = False
         Try
             UseWaitCursor = True
             Dim editierpanel_s_vorgangsstatus As String = Editierpanel_N_Neu.Text
@@ -47,10 +52,6 @@ Partial Public Class Terminfolge
             Terminlistenfeld = New String(6, 99) {}
             TerminlisteCount = 0
 
-            Dim temp_aktueller_behandler_string As String = iniLesen("wochenplan_lokal.ini", "BEHANDLER", "Set", False, "1") 'Wert, welcher in Globale_Variable eingelesen wurde
-            ' Behandler is overwritten on each pass, so the seven original values are kept here
-            ' and written back after all passes.
-            Dim speicher_Behandler_Ursprungswerte As Byte() = {Behandler(0), Behandler(1), Behandler(2), Behandler(3), Behandler(4), Behandler(5), Behandler(6)}
             ' The previous Set value, read with a default of "1", is written back after all
             ' passes.
             iniSchreiben("wochenplan_lokal.ini", "BEHANDLER", "Set", "0")
@@ -302,7 +303,19 @@ Partial Public Class Terminfolge
             UseWaitCursor = False
 
             If Time_aktualisieren_war_enabled Then Kalenderblatt.Timer_Aktualisieren.Start()
+            vAbgebrochen = True
         End Try
+        ' A refused booking leaves the therapists, the ini and the view as they were (no Await in Catch).
+        If vAbgebrochen Then
+            iniSchreiben("wochenplan_lokal.ini", "BEHANDLER", "Set", temp_aktueller_behandler_string)
+            For i = 0 To 6
+                iniSchreiben("wochenplan_lokal.ini", "BEHANDLER", "Behandler" & (i + 1).ToString, speicher_Behandler_Ursprungswerte(i).ToString)
+            Next
+            GlobaleVariablenLesen(Nothing)
+            Kalenderblatt.Form1NeuAufbauen()
+            Await Kalenderblatt.KalenderAnzeigen(0, True, False)
+            Await DatumAnzeigen()
+        End If
     End Sub
 
 End Class

@@ -75,6 +75,7 @@ Partial Public Class UC_BehandlerTag
             Form_TerminDetailsVerfuegbar.ShowDialog()
             If Form_TerminDetailsVerfuegbar.DialogResult = DialogResult.OK Then
                 frm_Terminfolge.Show()
+                frm_Terminfolge.Terminfolge_Vorschlagslisten_initialisieren()   ' Load makes them only at the first Show
                 frm_Terminfolge.TopMost = True
                 'sonst sieht man den Terminfolgedatensatz nicht (Minimiert beim Anmelden) - erst wenn man das Fenster-AUF/ZU-Klickt
                 frm_Terminfolge.TopMost = False

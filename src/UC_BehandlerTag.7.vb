@@ -108,6 +108,7 @@ Partial Public Class UC_BehandlerTag
                 If Form_TerminDetailsVerfuegbar.DialogResult = DialogResult.OK Then
                     'nach Bearbeitung des Termins einen Vorschlag für die Anschlusstermine durch die Terminfolge prüfen und Vorschläge unterbreiten
                     frm_Terminfolge.Show()
+                    frm_Terminfolge.Terminfolge_Vorschlagslisten_initialisieren()   ' Load makes them only at the first Show
                     ' Setting TopMost on and straight off brings the window to the front once
                     ' without keeping it above other windows.
                     frm_Terminfolge.TopMost = True

@@ -36,6 +36,13 @@ Public Class TerminbearbeitungTests
                     ' as the context menu item does it after its confirmation
                     vSpalte.FruehterminZulassen()
                     Await Warten(Function() TerminUi.Tag(vTag, 2)(0) = "|@FREI|05:00|07:00")
+                    ' A workstation with Tagesstart 6 Uhr draws the 08:00 slot on the 08:00 line.
+                    vTagesbeginn = {False, True, False}
+                    Await MyProject.Forms.Kalenderblatt.KalenderAnzeigen(-100, True, False)
+                    Dim vGrid As DataGridView = vSpalte.DataGridView1
+                    Dim vZeile As Integer = vGrid.Rows.Cast(Of DataGridViewRow).First(Function(z) CStr(z.Cells(0).Value).StartsWith("08:00")).Index
+                    Dim vPixelMinute As Double = If(Val(MySettings.Default.Pixel_je_Stunde) > 0, Val(MySettings.Default.Pixel_je_Stunde), 40) / 60
+                    Assert.Equal(CInt(Math.Round(120 * vPixelMinute)), If(vGrid.ColumnHeadersVisible, vGrid.ColumnHeadersHeight, 0) + vGrid.Rows.Cast(Of DataGridViewRow).Take(vZeile).Sum(Function(z) z.Height))
                 End Function)
             Dim vNachher As List(Of String) = TerminUi.Tag(vTag, 2)
             Assert.Equal({"|@FREI|05:00|07:00", "|@FREI|07:00|08:00"}, vNachher.Take(2).ToArray())

@@ -109,13 +109,21 @@ Public Class TerminfolgeTests
     Public Sub Terminfolge_vomMarkiertenFreienSlot_schlaegtBehandlerUndTagVorUndSperrtDiesen()
         TerminUi.Ausfuehren(
             Async Function()
-                ' Therapist 02 (the second column), not the first one.
-                Dim vDienstag As Date = TerminUi.Werktag(1, 1)
+                ' The window was shown and closed for therapist 01's Tuesday; then therapist 02 (the second
+                ' column) on the next Tuesday: the available-slot dialog's "Termin(e)" shows it again.
+                Dim vDienstag As Date = TerminUi.Werktag(2, 1)
                 TerminUi.TagZuruecksetzen(vDienstag, 2)
-                Await TagMarkieren(vDienstag, 2)
+                Await TagMarkieren(TerminUi.Werktag(1, 1), 1)
                 Dim vForm As Terminfolge = frm_Terminfolge
                 vForm.ButtonListeLoeschen.PerformClick()
                 Menue("TerminfolgeAnlegenToolStripMenuItem")
+                vForm.Close()
+                Dim vTag As UC_BehandlerTag = MyProject.Forms.Kalenderblatt.BehandlerTagHolen(DatumToIndexTag(vDienstag, 0), Await TagMarkieren(vDienstag, 2))
+                Using w As New WAZTests.Dialogwaechter(Sub(dlg) CType(dlg, Form_TerminDetailsVerfuegbar).DialogResult = DialogResult.OK)   ' "Termin(e)" 
+                    GetType(UC_BehandlerTag).GetMethod("DataGridView1_CellDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+                        Invoke(vTag, {vTag.DataGridView1, New DataGridViewCellEventArgs(0, markierterTermin(2))})
+                End Using
+                Assert.True(vForm.Visible)
                 vForm.Editierpanel_T_Neu.Text = "Musterfrau, Erika\2"
                 Assert.Empty(TerminUi.vMeldungen)
                 Assert.Equal(Matchcode(2) & vbCrLf & vDienstag.ToString("dd.MM.yyyy"), CStr(vForm.DataGridView1.TopLeftHeaderCell.Value))
@@ -130,6 +138,11 @@ Public Class TerminfolgeTests
                     Assert.Equal("02BEHANDLER" & vDienstag.ToString("dd.MM.yyyy"), CStr(vCmd.ExecuteScalar()))
                 End Using
                 vForm.ButtonListeLoeschen.PerformClick()
+                vForm.Close()
+                ' The menu shows it again for therapist 01's Tuesday.
+                Await TagMarkieren(TerminUi.Werktag(1, 1), 1)
+                Menue("TerminfolgeAnlegenToolStripMenuItem")
+                Assert.Equal(Matchcode(1) & vbCrLf & TerminUi.Werktag(1, 1).ToString("dd.MM.yyyy"), CStr(vForm.DataGridView1.TopLeftHeaderCell.Value))
                 vForm.Close()
             End Function)
     End Sub
@@ -438,6 +451,48 @@ Public Class TerminfolgeTests
                 Assert.False(vForm.Visible)
                 Assert.False(frm_TerminfolgeAktiv)
                 Assert.Same(vForm, frm_Terminfolge)
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub Terminfolge_abgewieseneBuchung_laesstBehandlerUndIniWieVorher()
+        TerminUi.Ausfuehren(
+            Async Function()
+                Dim vDienstag As Date = TerminUi.Werktag(1, 1)
+                TerminUi.TagZuruecksetzen(vDienstag, 1)
+                Await TagMarkieren(vDienstag)
+                Dim vForm As Terminfolge = frm_Terminfolge
+                vForm.Show()
+                vForm.ButtonListeLoeschen.PerformClick()
+                vForm.Editierpanel_T_Neu.Text = "Musterfrau, Erika\2"
+                vForm.NumericUpDown_TD.Value = 30
+                vForm.Terminfolge_Vorschlagslisten_initialisieren()
+                GetType(Terminfolge).GetMethod("DataGridView1_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+                    Invoke(vForm, {vForm.DataGridView1, New DataGridViewCellEventArgs(1, 0)})
+                ' Another workstation takes the reserved 08:00 before "Buchen".
+                Dim vSlot As Integer = TerminUi.Tag(vDienstag, 1).FindIndex(Function(s) s.StartsWith("||08:00|")) + 1
+                Using vConn = TerminUi.Verbindung(), vCmd As New MySqlConnector.MySqlCommand("UPDATE flexkc SET T" & vSlot & "=@t, N" & vSlot & "=@n WHERE BEHANDLER='01BEHANDLER' AND DATUM=@datum", vConn)
+                    vCmd.Parameters.AddWithValue("@t", "Fremd, Fritz\7")
+                    vCmd.Parameters.AddWithValue("@n", "KG7007")
+                    vCmd.Parameters.AddWithValue("@datum", vDienstag.Date)
+                    vCmd.ExecuteNonQuery()
+                End Using
+                Dim vBehandler As Byte() = Behandler.Take(7).ToArray()
+                Dim vSet As String = iniLesen("wochenplan_lokal.ini", "BEHANDLER", "Set", False, "1")
+                vForm.Button_Buchen.PerformClick()
+                Dim vEnde As Date = Now.AddSeconds(60)
+                While Not (TerminUi.vMeldungen.Count >= 2 AndAlso Behandler.Take(7).SequenceEqual(vBehandler)) AndAlso Now < vEnde
+                    Await Task.Delay(100)
+                End While
+                Await Task.Delay(2000)
+                Assert.Contains(TerminUi.vMeldungen, Function(m) m.StartsWith("Terminkonflikt"))
+                Assert.Equal(vBehandler, Behandler.Take(7).ToArray())
+                Assert.Equal(vSet, iniLesen("wochenplan_lokal.ini", "BEHANDLER", "Set", False, "1"))
+                Assert.Equal(vBehandler.Select(Function(b) b.ToString), Enumerable.Range(1, 7).Select(Function(i) iniLesen("wochenplan_lokal.ini", "BEHANDLER", "Behandler" & i, False, "0")))
+                Assert.Contains("Fremd, Fritz\7|KG7007|08:00|08:30", TerminUi.Tag(vDienstag, 1))
+                vForm.ButtonListeLoeschen.PerformClick()
+                vForm.Close()
+                TerminUi.TagZuruecksetzen(vDienstag, 1)
             End Function)
     End Sub
 
