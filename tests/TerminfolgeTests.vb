@@ -46,6 +46,15 @@ Public Class TerminfolgeTests
         Return vSpalte
     End Function
 
+    ''' <summary>Resets and marks therapist 01's day pDatum and shows the series window with an empty list.</summary>
+    Private Shared Async Function LeeresFenster(pDatum As Date) As Task(Of Terminfolge)
+        TerminUi.TagZuruecksetzen(pDatum, 1)
+        Await TagMarkieren(pDatum)
+        frm_Terminfolge.Show()
+        frm_Terminfolge.ButtonListeLoeschen.PerformClick()
+        Return frm_Terminfolge
+    End Function
+
     ''' <summary>
     ''' Runs the Click handler of a main menu item. (The main window is not shown in the tests, and
     ''' Mono ignores PerformClick on items of a hidden menu.)
@@ -197,11 +206,7 @@ Public Class TerminfolgeTests
         TerminUi.Ausfuehren(
             Async Function()
                 Dim vDienstag As Date = TerminUi.Werktag(1, 1)
-                TerminUi.TagZuruecksetzen(vDienstag, 1)
-                Await TagMarkieren(vDienstag)
-                Dim vForm As Terminfolge = frm_Terminfolge
-                vForm.Show()
-                vForm.ButtonListeLoeschen.PerformClick()
+                Dim vForm As Terminfolge = Await LeeresFenster(vDienstag)
                 vForm.Editierpanel_T_Neu.Text = "Mustermann, Max\1"
                 vForm.Editierpanel_N_Neu.Text = "KG1001"
                 ' The name change reloads the patient's appointments behind a progress window.
@@ -245,11 +250,7 @@ Public Class TerminfolgeTests
         TerminUi.Ausfuehren(
             Async Function()
                 Dim vDienstag As Date = TerminUi.Werktag(1, 1)
-                TerminUi.TagZuruecksetzen(vDienstag, 1)
-                Await TagMarkieren(vDienstag)
-                Dim vForm As Terminfolge = frm_Terminfolge
-                vForm.Show()
-                vForm.ButtonListeLoeschen.PerformClick()
+                Dim vForm As Terminfolge = Await LeeresFenster(vDienstag)
                 vForm.Editierpanel_T_Neu.Text = "Mustermann, Max\1"
                 vForm.NumericUpDown_TD.Value = 30
                 ' 30 minutes of travel before and after are entered, but not ticked.
@@ -459,11 +460,7 @@ Public Class TerminfolgeTests
         TerminUi.Ausfuehren(
             Async Function()
                 Dim vDienstag As Date = TerminUi.Werktag(1, 1)
-                TerminUi.TagZuruecksetzen(vDienstag, 1)
-                Await TagMarkieren(vDienstag)
-                Dim vForm As Terminfolge = frm_Terminfolge
-                vForm.Show()
-                vForm.ButtonListeLoeschen.PerformClick()
+                Dim vForm As Terminfolge = Await LeeresFenster(vDienstag)
                 vForm.Editierpanel_T_Neu.Text = "Musterfrau, Erika\2"
                 vForm.NumericUpDown_TD.Value = 30
                 vForm.Terminfolge_Vorschlagslisten_initialisieren()
