@@ -99,6 +99,7 @@ Public Class Form_Gruppenauswahl
             SQLCommandB.Connection = ConnectionB
             Dim readerB = newSQLdataReader()
             Dim sqlB As String = ""
+            Try
 
             ' At most 999 templates are listed.
             sqlB = "SELECT * FROM flexkcgruppentermine WHERE vorlage=1 LIMIT 999"
@@ -114,9 +115,9 @@ Public Class Form_Gruppenauswahl
                                        "ja / nein")
 
                 dgv_Gruppen1.Rows.Item(dgv_Gruppen1.RowCount - 1).Cells(6).ToolTipText = "Teilnehmende Personen:" & vbNewLine
-                ' Each pass also reads T(iT+1) and N(iT+1), so the table needs columns T1 to T31
-                ' and N1 to N31. A missing column throws, and the method returns False.
-                For iT As Integer = 1 To 30
+                ' Each pass reads two participants, T(iT)/N(iT) and T(iT+1)/N(iT+1), so the table needs
+                ' columns T1 to T60 and N1 to N60. A missing column throws, and the method returns False.
+                For iT As Integer = 1 To 59 Step 2
 
                     dgv_Gruppen1.Rows.Item(dgv_Gruppen1.RowCount - 1).Cells(6).ToolTipText = (dgv_Gruppen1.Rows.Item(dgv_Gruppen1.RowCount - 1).Cells(6).ToolTipText &
                                                       readerB("T" & iT.ToString).ToString & vbTab &
@@ -127,13 +128,15 @@ Public Class Form_Gruppenauswahl
                 Next
 
             End While
-            readerB.Close()
-
-            ConnectionB.Close()
-            SQLCommandB.Dispose()
-            ConnectionB.Dispose()
 
             Return True
+            Finally
+                If readerB IsNot Nothing Then readerB.Close()
+
+                ConnectionB.Close()
+                SQLCommandB.Dispose()
+                ConnectionB.Dispose()
+            End Try
 
         Catch ex As Exception
 
