@@ -181,6 +181,17 @@ Public Class Form_Progressbar
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Hand)
             e.Result = {"ERROR", ex.Message}
 
+            ' Leser und standalone connection auch im Fehlerfall schließen
+            Try
+                If dbreader IsNot Nothing AndAlso Not dbreader.IsClosed Then dbreader.Close()
+                If gMyConnection Is Nothing AndAlso dbconnection IsNot Nothing Then
+                    If dbcommand IsNot Nothing Then dbcommand.Dispose()
+                    dbconnection.close()
+                    dbconnection.dispose()
+                End If
+            Catch
+            End Try
+
         End Try
 
     End Sub
