@@ -38,13 +38,26 @@ Public Class Form_Terminkalender_Leeren
         Kalenderblatt.bitte_warten.Visible = True
         Kalenderblatt.Panel_Kalender.Visible = False
         Kalenderblatt.StatusStrip1.Visible = False
-        ' Paired with ResumeLayout after a successful deletion.
+        ' Paired with ResumeLayout after the deletion, successful or not.
         Kalenderblatt.SuspendLayout()
 
         ' Ausführen der asynchronen Funktion und auf das Ergebnis warten
-        If Not Await (SQL_TerminkalenderLeeren(DatumStart.Value, DatumZiel.Value, ComboBox1.SelectedIndex)) Then
-            ' Wenn das Ergebnis "False" ist, eine Warnung des aufrufenden Programmteils auslösen
-            Throw New Exception("Die Kalenderdatenbank - Termin leeren - konnte nicht aktualisiert werden (Zeitüberschreitung)!")
+        ' Zeitüberschreitung und Datenbankfehler kommen als Ausnahme: protokollieren, die Meldung folgt unten
+        Dim vGeleert As Boolean = False
+        Try
+            vGeleert = Await (SQL_TerminkalenderLeeren(DatumStart.Value, DatumZiel.Value, ComboBox1.SelectedIndex))
+        Catch ex As Exception
+            WriteLogging("Fehler", ex.Message & Environment.NewLine & ex.StackTrace, 9999, TraceEventType.Error)
+        End Try
+        If Not vGeleert Then
+            ' Wenn das Ergebnis "False" ist, die UI wieder einblenden und eine Warnung anzeigen
+            Kalenderblatt.bitte_warten.Visible = False
+            Kalenderblatt.Panel_Kalender.Visible = True
+            Kalenderblatt.StatusStrip1.Visible = True
+            Kalenderblatt.ResumeLayout()
+            UseWaitCursor = False
+            MessageBox.Show("Die Kalenderdatenbank - Termin leeren - konnte nicht aktualisiert werden (Zeitüberschreitung)!",
+                            "Termine leeren", MessageBoxButtons.OK, MessageBoxIcon.Error)
         Else
             Kalenderblatt.bitte_warten.Visible = False
             Kalenderblatt.Panel_Kalender.Visible = True
