@@ -38,8 +38,20 @@ Public Class Form_WAZ_Leeren
             Kalenderblatt.Panel_Kalender.Visible = False
             Kalenderblatt.StatusStrip1.Visible = False
             Kalenderblatt.SuspendLayout()
-            If Not Await Module_Kalenderbearbeitung.SQL_WAZLeeren(CheckBox_Montag.Checked, CheckBox_Dienstag.Checked, CheckBox_Mittwoch.Checked, CheckBox_Donnerstag.Checked, CheckBox_Freitag.Checked, CheckBox_Samstag.Checked, CheckBox_Sonntag.Checked, ComboBox1.SelectedIndex) Then
-                Throw New Exception("Die Kalenderdatenbank - Termin leeren - konnte nicht aktualisiert werden (Zeitüberschreitung)!")
+            ' Zeitüberschreitung und Datenbankfehler kommen als Ausnahme: protokollieren, die Meldung folgt unten
+            Dim vGeleert As Boolean = False
+            Try
+                vGeleert = Await Module_Kalenderbearbeitung.SQL_WAZLeeren(CheckBox_Montag.Checked, CheckBox_Dienstag.Checked, CheckBox_Mittwoch.Checked, CheckBox_Donnerstag.Checked, CheckBox_Freitag.Checked, CheckBox_Samstag.Checked, CheckBox_Sonntag.Checked, ComboBox1.SelectedIndex)
+            Catch ex As Exception
+                Module_Allgemein.WriteLogging("Fehler", ex.Message & Environment.NewLine & ex.StackTrace, 9999, TraceEventType.Error)
+            End Try
+            If Not vGeleert Then
+                Kalenderblatt.bitte_warten.Visible = False
+                Kalenderblatt.Panel_Kalender.Visible = True
+                Kalenderblatt.StatusStrip1.Visible = True
+                Kalenderblatt.ResumeLayout()
+                Me.UseWaitCursor = False
+                MessageBox.Show("Die Kalenderdatenbank - Termin leeren - konnte nicht aktualisiert werden (Zeitüberschreitung)!", "WAZ leeren", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Else
                 Kalenderblatt.bitte_warten.Visible = False
                 Kalenderblatt.Panel_Kalender.Visible = True
