@@ -197,21 +197,25 @@ Partial Module Module_Kalenderbearbeitung
                         sqlCmd.ExecuteNonQuery()
                         ' Only a connection opened here is closed, and the shared gMyConnection
                         ' stays open.
+                        sqlCmd.Dispose()
                         If gMyConnection Is Nothing Then
                             If Not (gMyConnection_Local Is Nothing) Then
-                                sqlCmd.Dispose()
                                 gMyConnection_Local.close()
                                 gMyConnection_Local.dispose()
                             End If
                         End If
+                        calTabelle(markierterTermin(0), markierterTermin(1), ersetzeplan, 0) = newData(ersetzeplan, 0)
+                        calTabelle(markierterTermin(0), markierterTermin(1), ersetzeplan, 1) = newData(ersetzeplan, 1)
                         MessageBox.Show("Terminbearbeitung ist fehlgeschlagen (Datenbansatz wurde nicht korrekt geschrieben)!",
                                         Application.ProductName & " - Terminbearbeitung", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        MeinReturnInt = 0
+                        Return False
                     Else
                         sqlCmd.CommandText = "COMMIT"
                         sqlCmd.ExecuteNonQuery()
+                        sqlCmd.Dispose()
                         If gMyConnection Is Nothing Then
                             If Not (gMyConnection_Local Is Nothing) Then
-                                sqlCmd.Dispose()
                                 gMyConnection_Local.close()
                                 gMyConnection_Local.dispose()
                             End If
