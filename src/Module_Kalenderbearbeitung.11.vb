@@ -106,9 +106,9 @@ Partial Module Module_Kalenderbearbeitung
                 'gleichen Tag und Behandler nur einmal buchen
                 If Not m = (pCheck.length \ 3) - 1 Then
                     ' Runs backwards and skips an entry when the previously handled one has the
-                    ' same weekday/date and the same first three Matchcode letters. Only adjacent
+                    ' same weekday/date and the same practitioner. Only adjacent
                     ' duplicates are caught. With Option Compare Text the comparison ignores case.
-                    If Convert.ToDateTime(pCheck(0, m + 1)).ToString("ddd,dd.MM.yyyy") & "," & sLeft(Matchcode(Convert.ToByte(Behandler(a(CInt(pCheck(1, m + 1)))))), 3) = Convert.ToDateTime(pCheck(0, m)).ToString("ddd,dd.MM.yyyy") & "," & sLeft(Matchcode(Convert.ToByte(Behandler(a(CInt(pCheck(1, m)))))), 3) Then
+                    If Convert.ToDateTime(pCheck(0, m + 1)).ToString("ddd,dd.MM.yyyy") & "," & Convert.ToByte(Behandler(a(CInt(pCheck(1, m + 1))))).ToString = Convert.ToDateTime(pCheck(0, m)).ToString("ddd,dd.MM.yyyy") & "," & Convert.ToByte(Behandler(a(CInt(pCheck(1, m))))).ToString Then
                         Continue For
                     End If
                 End If
@@ -121,7 +121,9 @@ Partial Module Module_Kalenderbearbeitung
                         ' A slot is booked only when its two-digit number is absent from the slot
                         ' string. For "0307", slots 3 and 7 go to the report instead.
                         If InStr(pCheck(2, m), z.ToString("00")) = 0 Then
-                            If KalenderWAZ(d, a(Val(pCheck(1, m))), z - 1, 1).EndsWith(vTerminstatusString(2)) AndAlso vGruppenVerwenden Then
+                            If KalenderWAZ(d, a(Val(pCheck(1, m))), z - 1, 1) Is Nothing Then
+                                c = Nothing
+                            ElseIf KalenderWAZ(d, a(Val(pCheck(1, m))), z - 1, 1).EndsWith(vTerminstatusString(2)) AndAlso vGruppenVerwenden Then
                                 g = "INSERT INTO flexkcgruppentermine(Bezeichnung, Beschreibung, Vorbereitung, Nachbereitung, Personenanzahl"
                                 For y = 1 To 60
                                     g &= ", T" & y.ToString
