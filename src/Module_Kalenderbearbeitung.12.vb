@@ -66,11 +66,13 @@ Partial Module Module_Kalenderbearbeitung
         End If
         SQLBefehl += ")"
 
+        Try
         vSQLcmd.CommandText = SQLBefehl
         vSQLcmd.ExecuteNonQuery()
 
         'Buchung anlegen
         frm_Buchungsliste.WriteBuchung("Terminkalender leeren", vBehandlername, pDatumStart, "bis " & pDatumEnde.ToString("dd.MM.yyyy"), "", "", "")
+        Finally
         ' The connection is closed only when it was opened here. The shared gMyConnection stays
         ' open.
         If gMyConnection Is Nothing Then
@@ -80,6 +82,7 @@ Partial Module Module_Kalenderbearbeitung
                 vMyTempConnection.dispose()
             End If
         End If
+        End Try
 
 
         Return True
@@ -125,14 +128,17 @@ Partial Module Module_Kalenderbearbeitung
             vSQLcmd.CommandText = vSQLAnweisung
             ' Val reads only the leading digits, so the status suffix does not affect the id check
             ' below.
-            Dim vNewID As String = vSQLcmd.ExecuteScalar.ToString & vTerminstatusString(2)
-
+            Dim vNewID As String = ""
+            Try
+            vNewID = vSQLcmd.ExecuteScalar.ToString & vTerminstatusString(2)
+            Finally
             ' The temporary connection is released before Termin_neuAnlegen runs.
             If gMyConnection Is Nothing Then
                 vSQLcmd.Dispose()
                 vMyTempConnection.close()
                 vMyTempConnection.dispose()
             End If
+            End Try
 
             'Einen Termin setzen
             If Val(vNewID) > 0 Then
@@ -224,9 +230,10 @@ Partial Module Module_Kalenderbearbeitung
         ' selected weekday.
         If pBehandler > 0 Then SQLBefehl += " AND BEHANDLER='" & pBehandler.ToString("00") & "BEHANDLER'"
 
+        Try
         vSQLcmd.CommandText = SQLBefehl
         vSQLcmd.ExecuteNonQuery()
-
+        Finally
         If gMyConnection Is Nothing Then
             If vMyTempConnection IsNot Nothing Then
                 vSQLcmd.Dispose()
@@ -234,6 +241,7 @@ Partial Module Module_Kalenderbearbeitung
                 vMyTempConnection.dispose()
             End If
         End If
+        End Try
 
 
         Return True
