@@ -36,6 +36,8 @@ Partial Module Module_Kalenderbearbeitung
             SQLcommand.CommandText = "LOCK TABLES flexkc WRITE WAIT 10"
             SQLcommand.ExecuteNonQuery()
 
+            Try
+
             For i = 0 To datetimeTage - 1
                 Form_Progressbar.ProgressBar_Gesamtstatus.PerformStep()
 
@@ -74,6 +76,8 @@ Partial Module Module_Kalenderbearbeitung
                 Next
             Next
 
+            Finally
+            Form_Progressbar.Close()
             ' The commit comes before the table lock is released.
             SQLcommand.CommandText = "COMMIT"
             SQLcommand.ExecuteNonQuery()
@@ -83,8 +87,7 @@ Partial Module Module_Kalenderbearbeitung
             DBconnection.Close()
             SQLcommand.Dispose()
             DBconnection.Dispose()
-
-            Form_Progressbar.Close()
+            End Try
 
             MessageBox.Show("Das Kalenderjahr " + jahr + " wurde angelegt. Sie können nun in thera-pi die Feiertage aktualisieren und dann die Dauertermine/WAZ übertragen.", "Kalenderjahr anlegen", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
