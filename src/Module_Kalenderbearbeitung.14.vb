@@ -5,7 +5,7 @@ Imports MySqlConnector
 Partial Module Module_Kalenderbearbeitung
 
     ''' <summary>
-    ''' Returns True once the UPDATE has been sent. All validation failures return False without
+    ''' Returns True once the UPDATE has changed the row. All validation failures return False without
     ''' touching the database.
     ''' </summary>
     Public Async Function Termin_neuAnlegen(Optional ByVal pBuchungszweck As String = "Termin neu anlegen",
@@ -276,7 +276,7 @@ Partial Module Module_Kalenderbearbeitung
 
                 ' Rejects the booking if the shifted rows would run past datenMaxTermine cells, or
                 ' if the end lies beyond the last cell.
-                If KE_Ubersprung + KE_Parameter(5) > datenMaxTermine Or KE_Parameter(1) > datenMaxTermine - 1 Then
+                If KE_Ubersprung + KE_Parameter(5) > datenMaxTermine Or KE_Parameter(1) > datenMaxTermine - 1 Or (KE_Parameter(1) = -1 And KE_EintragneuSplit(4) > KalenderEdit(2, 0, 2)) Then
                     WriteLogging(cTexte(9), loggingText & " - ...Limit erreicht...", 1413, TraceEventType.Warning, False, False)
                     If pMeldungenaktiv Then MessageBox.Show("Keine weiteren Termineinträge möglich!", "Terminanzahl - Limit erreicht", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     SQL_editCommand.Dispose()
@@ -452,7 +452,7 @@ Partial Module Module_Kalenderbearbeitung
                 SQL_editCommand.CommandText = strSQLcommand
                 WriteLogging(cTexte(9), "sel=" & strSQLcommand, 1420, TraceEventType.Verbose, False, False)
 
-                ' COMMIT is sent whether or not a row matched.
+                ' COMMIT is sent whether or not a row matched. No match returns False.
                 If SQL_editCommand.ExecuteNonQuery = 0 Then
                     SQL_editCommand.CommandText = "COMMIT"
                     SQL_editCommand.ExecuteNonQuery()
@@ -464,6 +464,7 @@ Partial Module Module_Kalenderbearbeitung
                         End If
                     End If
                     If pMeldungenaktiv Then MessageBox.Show("Terminbearbeitung ist fehlgeschlagen (Datenbansatz wurde nicht korrekt geschrieben)!", Application.ProductName & " - Terminbearbeitung", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                    Return False
                 Else
                     SQL_editCommand.CommandText = "COMMIT"
                     SQL_editCommand.ExecuteNonQuery()
