@@ -65,6 +65,7 @@ Partial Module Module_Kalenderbearbeitung
 
             Dim oSQLconnection = newSQLconnection()
             Dim oSQLcommand = newSQLcommand()
+            Try
             oSQLcommand.Connection = oSQLconnection
 
             ' The buffer holds 60 appointments with 5 fields each. A datenMaxTermine above 60
@@ -92,6 +93,11 @@ Partial Module Module_Kalenderbearbeitung
 
             Return result
 
+            Finally
+                oSQLcommand.Dispose()
+                oSQLconnection.Dispose()
+            End Try
+
         Catch ex As Exception
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Hand)
             MessageBox.Show(ex.StackTrace & vbCrLf & vbCrLf & ex.Message, "Fehlermeldung")
@@ -115,6 +121,7 @@ Partial Module Module_Kalenderbearbeitung
 
             Dim oSQLconnection = newSQLconnection()
             Dim oSQLcommand = newSQLcommand()
+            Try
             oSQLcommand.Connection = oSQLconnection
 
             Dim myCommand As String
@@ -242,6 +249,11 @@ Partial Module Module_Kalenderbearbeitung
             oSQLconnection.Dispose()
 
             Return result
+
+            Finally
+                oSQLcommand.Dispose()
+                oSQLconnection.Dispose()
+            End Try
 
         Catch ex As Exception
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Hand)
