@@ -70,7 +70,7 @@ Partial Module Module_Kalenderbearbeitung
         Dim AnzTermine As Integer = BelegteTermineWAZ(pTag, pBehandlerIndex)
 
         For intK = 1 To AnzTermine
-            If (KalenderWAZ(pTag, pBehandlerIndex, intK - 1, 1) <> "@FREI" AndAlso KalenderWAZ(pTag, pBehandlerIndex, intK - 1, 0) <> "" Or KalenderWAZ(pTag, pBehandlerIndex, intK - 1, 1) <> "" Or Not pTemptyOK) Then
+            If (KalenderWAZ(pTag, pBehandlerIndex, intK - 1, 1) <> "@FREI" AndAlso (KalenderWAZ(pTag, pBehandlerIndex, intK - 1, 0) <> "" Or KalenderWAZ(pTag, pBehandlerIndex, intK - 1, 1) <> "" Or Not pTemptyOK)) Then
 
                 Dim firstTypeChar = Left(KalenderWAZ(pTag, pBehandlerIndex, intK - 1, 2), 5)
                 Dim firstNameChar = Left(KalenderWAZ(pTag, pBehandlerIndex, intK - 1, 4), 5)
@@ -101,8 +101,9 @@ Partial Module Module_Kalenderbearbeitung
     End Function
 
     Friend Sub WAZdauertermineLaden()
+        Dim MyConnection As Object = Nothing
+        Dim myReader As Object = Nothing
         Try
-            Dim MyConnection As Object
             If gMyConnection Is Nothing Then
                 MyConnection = newSQLconnection()
             Else
@@ -110,7 +111,7 @@ Partial Module Module_Kalenderbearbeitung
             End If
             Dim cmd = newSQLcommand()
             cmd.Connection = MyConnection
-            Dim myReader = newSQLdataReader()
+            myReader = newSQLdataReader()
             Dim sql As String = " ("
             For Tag = 0 To 6
                 If Behandler(Tag) > 0 Then
@@ -171,6 +172,11 @@ Partial Module Module_Kalenderbearbeitung
 
         Catch ex As Exception
             ErrorLogging(ex)
+            If myReader IsNot Nothing Then myReader.Close()
+            If MyConnection IsNot Nothing AndAlso MyConnection IsNot gMyConnection Then
+                MyConnection.close()
+                MyConnection.dispose()
+            End If
         End Try
     End Sub
 
