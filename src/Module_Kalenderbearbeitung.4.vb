@@ -175,6 +175,7 @@ Partial Module Module_Kalenderbearbeitung
                         End If
 
                         MessageBox.Show("Terminbearbeitung ist fehlgeschlagen (Datenbansatz wurde nicht korrekt geschrieben)!", Application.ProductName & " - Terminbearbeitung", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                        MeinReturnInt = 0 'default - Fehler
                     Else
 
                         cmd.CommandText = "COMMIT"  'nötig, sonst bekommt die Konsole keine Rückmeldung = Table-Lock
@@ -185,12 +186,12 @@ Partial Module Module_Kalenderbearbeitung
                             cn.close()
                             cn.dispose()
                         End If
+                        MeinReturnInt = 1
+                        ' The booking entry repeats the 07:00 start and 900 minutes from the UPDATE,
+                        ' so keep both in step.
+                        frm_Buchungsliste.WriteBuchung("Freizeit", Matchcode(Behandler(markierterTermin(1))), DateAdd("d", markierterTermin(0), monDatum), "07:00:00", "900", "", " | NEU: @FREI")
+                        WriteLogging(cTexte(6), loggingText & " - ...fertig", 1170)
                     End If
-                    MeinReturnInt = 1
-                    ' The booking entry repeats the 07:00 start and 900 minutes from the UPDATE,
-                    ' so keep both in step.
-                    frm_Buchungsliste.WriteBuchung("Freizeit", Matchcode(Behandler(markierterTermin(1))), DateAdd("d", markierterTermin(0), monDatum), "07:00:00", "900", "", " | NEU: @FREI")
-                    WriteLogging(cTexte(6), loggingText & " - ...fertig", 1170)
                 Else
                     'oh oh, es läuft was schief
                     'Termine sind nicht übereinstimmend, PopupMessage und Ausgabe
@@ -209,6 +210,14 @@ Partial Module Module_Kalenderbearbeitung
         Catch ex As Exception
             ' Any exception is only logged, and MeinReturnInt is not set on this path.
             ErrorLogging(ex, 0)
+        Finally
+            If Not rst Is Nothing Then
+                rst.Close()
+            End If
+            If gMyConnection Is Nothing AndAlso Not cn Is Nothing Then
+                cn.Close()
+                cn.Dispose()
+            End If
         End Try
     End Sub
     ''' <summary>
