@@ -145,6 +145,12 @@ Partial Module Module_Kalenderbearbeitung
             ' loaded.
             ErrorLogging(ex, po, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
             MessageBox.Show(ex.StackTrace & vbNewLine & vbNewLine & ex.Message, "Fehlermeldung")
+            If My_Read IsNot Nothing Then My_Read.Close()
+            If My_Com IsNot Nothing Then My_Com.Dispose()
+            If gMyConnection Is Nothing AndAlso My_Con IsNot Nothing Then
+                My_Con.close()
+                My_Con.dispose()
+            End If
         End Try
 
 
