@@ -220,6 +220,12 @@ Partial Module Module_Kalenderbearbeitung
 
         Catch ex As Exception
             ErrorLogging(ex)
+            If vMyReader IsNot Nothing Then vMyReader.Close()
+            If vMyCommand IsNot Nothing Then vMyCommand.Dispose()
+            If gMyConnection Is Nothing AndAlso vMyConnectionLocal IsNot Nothing Then
+                vMyConnectionLocal.close()
+                vMyConnectionLocal.dispose()
+            End If
             Return False
         End Try
 
