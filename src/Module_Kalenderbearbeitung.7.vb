@@ -148,11 +148,15 @@ Partial Module Module_Kalenderbearbeitung
         ' --- Jetzt kann ZUSAMMENGEFASST werden - je nach Wunsch
         ' --- "S.UpdateKalender_vbVERFÜGBAR.vb" 
         If vAutoZusammenfassen Then
-            ' If merging fails, an exception is raised here. The progress window then stays open
-            ' and the timer stays stopped, because the lines below are not reached.
-            If Not Await BlockbildungVerfuegbar(pWochentag, pBehandlerINDEX) Then
-                Throw New Exception("Die Kalenderdatenbank - Termin ändern/Zusammmenfassung - konnte nicht aktualisiert werden (Zeitüberschreitung)!")
-            End If
+            ' If merging fails, a message is shown here. The progress window is still closed and
+            ' the timer restored by the lines below.
+            Try
+                If Not Await BlockbildungVerfuegbar(pWochentag, pBehandlerINDEX) Then
+                    Throw New Exception("Die Kalenderdatenbank - Termin ändern/Zusammmenfassung - konnte nicht aktualisiert werden (Zeitüberschreitung)!")
+                End If
+            Catch ex As Exception
+                ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End Try
 
             ' Merging changes the stored blocks, so the week is shown again even if the write
             ' above reported no change.
@@ -320,11 +324,15 @@ Partial Module Module_Kalenderbearbeitung
         ' --- Jetzt kann ZUSAMMENGEFASST werden - je nach Wunsch
         ' --- "S.UpdateKalender_vbVERFÜGBAR.vb" 
         If vAutoZusammenfassen Then
-            ' If merging fails, an exception is raised here. The progress window then stays open
-            ' and the timer stays stopped, because the lines below are not reached.
-            If Not Await BlockbildungVerfuegbar(pWochentag, pBehandlerINDEX) Then
-                Throw New Exception("Die Kalenderdatenbank - Termin ändern/Zusammmenfassung - konnte nicht aktualisiert werden (Zeitüberschreitung)!")
-            End If
+            ' If merging fails, a message is shown here. The progress window is still closed and
+            ' the timer restored by the lines below.
+            Try
+                If Not Await BlockbildungVerfuegbar(pWochentag, pBehandlerINDEX) Then
+                    Throw New Exception("Die Kalenderdatenbank - Termin ändern/Zusammmenfassung - konnte nicht aktualisiert werden (Zeitüberschreitung)!")
+                End If
+            Catch ex As Exception
+                ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            End Try
 
             ' Merging changes the stored blocks, so the week is shown again even if the write
             ' above reported no change.
