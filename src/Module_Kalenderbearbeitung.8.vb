@@ -138,6 +138,11 @@ Partial Module Module_Kalenderbearbeitung
         ' Without a start time in the first slot there is nothing to merge, and nothing is
         ' written.
         If KalenderEdit(1, 0, 2) <= " " Then
+            If (gMyConnection Is Nothing) AndAlso (Not xMyConnection Is Nothing) Then
+                sqlcommand1.Dispose()
+                xMyConnection.close()
+                xMyConnection.dispose()
+            End If
             Return False
         End If
 
@@ -229,7 +234,7 @@ Partial Module Module_Kalenderbearbeitung
             End If
 
             If KalenderEdit(1, i, 3) > " " Then
-                where = where & " AND " & "TD" & (i + 1).ToString & "='" & parseSQL(KalenderEdit(1, i, 3)) & "'"
+                where = where & " AND " & "COALESCE(TD" & (i + 1).ToString & ",'0')='" & parseSQL(KalenderEdit(1, i, 3)) & "'"
             End If
 
             If KalenderEdit(1, i, 4) > " " Then
