@@ -48,6 +48,7 @@ Partial Module Module_Kalenderbearbeitung
         End If
 
         Kalenderblatt.Timer_Aktualisieren.Stop()
+        Try
 
         ' CancelAsync only requests cancellation and does not wait for the worker to stop.
         If Kalenderblatt.bgw_WocheLesen.IsBusy Then Kalenderblatt.bgw_WocheLesen.CancelAsync()
@@ -229,6 +230,15 @@ Partial Module Module_Kalenderbearbeitung
                     WriteLogging(cTexte(13), "sel=" & ptSel, 2040, TraceEventType.Verbose)
                     NewCommand.CommandText = ptSel
                     If NewCommand.ExecuteNonQuery = 0 Then
+                        ' flexkc and masken are MyISAM, so no transaction undoes the first update: the
+                        ' first slot gets its own T and N back.
+                        NewCommand.Parameters.Clear()
+                        NewCommand.CommandText = "UPDATE " & datenTabelle & " SET T" & ptTauschId(0).ToString & "=@tAlt, N" & ptTauschId(0).ToString & "=@nAlt WHERE " & If(WAZaktiv, "ART", "DATUM") & "=@tag AND BEHANDLER=@behandler"
+                        NewCommand.Parameters.AddWithValue("@tAlt", pT(0))
+                        NewCommand.Parameters.AddWithValue("@nAlt", pN(0))
+                        NewCommand.Parameters.AddWithValue("@tag", If(WAZaktiv, DatumToIndexTag(Convert.ToDateTime(pDatum(0)), 1).ToString, pDatum(0)))
+                        NewCommand.Parameters.AddWithValue("@behandler", pBehandlerXX(0) & "BEHANDLER")
+                        NewCommand.ExecuteNonQuery()
                         NewCommand.CommandText = "COMMIT"
                         NewCommand.ExecuteNonQuery()
                         .GroupBox2.Text &= "FEHLER"
@@ -247,6 +257,7 @@ Partial Module Module_Kalenderbearbeitung
                 NewCommand.Dispose()
                 NewSQLConnection.close()
                 NewSQLConnection.dispose()
+                NewSQLConnection = Nothing
             End If
 
             ' The delay is awaited, so the progress form stays visible without blocking the UI
@@ -258,10 +269,18 @@ Partial Module Module_Kalenderbearbeitung
                 MessageBox.Show("Terminbearbeitung ist fehlgeschlagen (Datenbansatz wurde nicht korrekt geschrieben)!", Application.ProductName & " - Termin tauschen", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
             End If
 
-            If old_TimerAktualisieren = True Then Kalenderblatt.Timer_Aktualisieren.Start()
         End With
 
         Return result_terminVorhanden
+        Finally
+            If TypeOf NewReader Is MySqlDataReader AndAlso Not NewReader.IsClosed Then NewReader.Close()
+            If gMyConnection Is Nothing AndAlso NewSQLConnection IsNot Nothing Then
+                NewCommand.Dispose()
+                NewSQLConnection.close()
+                NewSQLConnection.dispose()
+            End If
+            If old_TimerAktualisieren = True Then Kalenderblatt.Timer_Aktualisieren.Start()
+        End Try
     End Function
 
 End Module
