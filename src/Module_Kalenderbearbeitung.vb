@@ -119,7 +119,12 @@ Partial Module Module_Kalenderbearbeitung
                             myConnection.close()
                             myConnection.dispose()
                         End If
+                        WZeiger(markierterTermin(0), markierterTermin(1), aTag, 0) = aTermine(aTag, 0)
+                        WZeiger(markierterTermin(0), markierterTermin(1), aTag, 1) = aTermine(aTag, 1)
+                        WriteLogging(cTexte(6), loggingText & " - ...fehlgeschlagen", 1180, TraceEventType.Warning)
                         MessageBox.Show("Terminbearbeitung ist fehlgeschlagen (Datenbansatz wurde nicht korrekt geschrieben)!", Application.ProductName & " - Terminbearbeitung", MessageBoxButtons.OK, MessageBoxIcon.Warning)
+                        MeinReturnInt = 0
+                        Exit Sub
                     Else
                         ' COMMIT
                         cmd.CommandText = "COMMIT"
