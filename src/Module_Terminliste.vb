@@ -67,9 +67,8 @@ Module Module_Terminliste
             Teminreihentag = Replace(Teminreihentag, "<!--TE-->", Terminlistenfeld(5, i))
             Teminreihentag = Replace(Teminreihentag, "<!--BEHANDLER-->", Terminlistenfeld(6, i))
             For x = 0 To 25
-                ' Fills STAMM00 to STAMM25 from the 26 master data fields of entry i,
-                ' HTML-encoded.
-                Teminreihentag = Teminreihentag.Replace("<!--STAMM" & x.ToString("00") & "-->", System.Web.HttpUtility.HtmlEncode(Terminliste.vData(x, i)))
+                ' Fills STAMM00 to STAMM25 from the 26 master data fields of entry i.
+                Teminreihentag = Teminreihentag.Replace("<!--STAMM" & x.ToString("00") & "-->", Terminliste.vData(x, i))
             Next
 
         Next i
@@ -160,7 +159,7 @@ Module Module_Terminliste
                     Suchindizes(5) = InStr(tmpListe(i - 1), "DTEND:", CompareMethod.Text) + 14
                     Listenindizes(5) = tmpListe(i - 1).Substring(Suchindizes(5), 6)
 
-                    Listenindizes(4) = ((Val(Listenindizes(5)) - Val(Listenindizes(1))) \ 100).ToString
+                    Listenindizes(4) = ((Val(Left(Listenindizes(5), 2)) * 60 + Val(Listenindizes(5).Substring(2, 2))) - (Val(Left(Listenindizes(1), 2)) * 60 + Val(Listenindizes(1).Substring(2, 2)))).ToString
 
                     'In Terminliste einfügen
                     lok_Index += 1
