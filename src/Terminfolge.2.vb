@@ -245,10 +245,10 @@ Partial Public Class Terminfolge
             Next i
 
             ' More than row 0 means the list has entries, so the name inputs are locked.
+            Button_NameGruppe.Enabled = Form5_Anmelden.Userlevel(20) And vGruppenVerwenden   'Button zur Benennung der Vorschläge als zusammenhängend/Gruppe
             If TerminfolgeListe.GetLength(0) > 1 Then
                 Eingabefelder_sperren()
             End If
-            Button_NameGruppe.Enabled = Form5_Anmelden.Userlevel(20) And vGruppenVerwenden   'Button zur Benennung der Vorschläge als zusammenhängend/Gruppe
         Catch ex As Exception
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Try
@@ -271,6 +271,8 @@ Partial Public Class Terminfolge
 
     Private Sub Eingabefelder_freigeben()
         Try
+            Editierpanel_T_Neu.ReadOnly = False
+            Editierpanel_N_Neu.ReadOnly = False
             ButtonNamenSuchen.Enabled = True
             Button_NameAusKalenderblatt.Enabled = True
             Button_NameGruppe.Enabled = Form5_Anmelden.Userlevel(20) And vGruppenVerwenden   'Button zur Benennung der Vorschläge als zusammenhängend/Gruppe
