@@ -7,7 +7,7 @@ Partial Public Class Terminfolge
     Private Sub DataGridView1_CellClick(sender As Object, e As DataGridViewCellEventArgs) Handles DataGridView1.CellClick
         Try
             '*** Terminzeit (Oper./Cave(Ok/Soll)) mit einer markierten Zelle wird übernommen in Vormerkliste (wenn Editierfelder vollständig)
-            If (e.ColumnIndex = 1 Or e.ColumnIndex = 3) AndAlso
+            If e.RowIndex >= 0 AndAlso (e.ColumnIndex = 1 Or e.ColumnIndex = 3) AndAlso
                (DataGridView1.Rows(e.RowIndex).Cells(e.ColumnIndex - 1).Style.BackColor <> Color.Red) Then
                 ' Orange marks a collision with a recurring appointment. Cancel leaves the list
                 ' untouched.
@@ -359,7 +359,7 @@ Partial Public Class Terminfolge
                         If Not vGefunden Then
                             ListView2.Items(ListView2.Items.Count - 1).Remove()
                         Else '*********************************** zeige die Wochengruppe an
-                            If vTestDatum >= monDatum Then
+                            If vTestDatum >= monDatum AndAlso ListView2.Items.Count > 0 Then
                                 vTimedifferenz = vTestDatum - monDatum
                                 ' Example: a date 10 days after monDatum goes to group 1.
                                 ' ListView2 needs groups up to vTageAnzahl \ 7.
@@ -438,7 +438,7 @@ Partial Public Class Terminfolge
                 If Not vGefunden Then
                     ' The last date has no following change, so it is closed here.
                     ListView2.Items(ListView2.Items.Count - 1).Remove()
-                Else
+                ElseIf ListView2.Items.Count > 0 Then
                     vTimedifferenz = vTestDatum - monDatum
                     vGruppenIndex = CInt(vTimedifferenz.TotalDays \ 7)
                     ListView2.Groups(vGruppenIndex).Header = vWochenText(vGruppenIndex)
@@ -452,6 +452,8 @@ Partial Public Class Terminfolge
                     vConnection.dispose()
                 End If
             Catch ex As Exception
+                If TypeOf vDBreader Is System.Data.IDataReader AndAlso Not vDBreader.IsClosed Then vDBreader.Close()
+                If gMyConnection Is Nothing AndAlso vConnection IsNot Nothing Then vConnection.close()
                 ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
             End Try
         End If
