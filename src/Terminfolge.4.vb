@@ -349,7 +349,7 @@ Partial Public Class Terminfolge
             DateTimePicker_AkutVon.Value = Today
             DateTimePicker_AkutVon.Checked = False
         End If
-        DateTimePicker_AkutVon.CalendarForeColor = Control.DefaultForeColor
+        Label20.ForeColor = Control.DefaultForeColor
         TextBox_AkutBehandler.Text = vTerminfolgePatRead(16)
         If IsDate(vTerminfolgePatRead(17)) = True Then
             DateTimePicker_AkutBis.Value = Convert.ToDateTime(vTerminfolgePatRead(17))
@@ -358,7 +358,7 @@ Partial Public Class Terminfolge
             DateTimePicker_AkutBis.Value = Today
             DateTimePicker_AkutBis.Checked = False
         End If
-        DateTimePicker_AkutBis.CalendarForeColor = Control.DefaultForeColor
+        Label19.ForeColor = Control.DefaultForeColor
         TextBox_AkutTermin1.Text = vTerminfolgePatRead(18)
         TextBox_AkutTermin2.Text = vTerminfolgePatRead(19)
         ' Reset last, since the assignments above run change handlers that may enable the buttons
@@ -428,6 +428,7 @@ Partial Public Class Terminfolge
             vGruppenteilnehmer = neuerTermin.ReturnTeilnehmer
             VerfuegbarkeitslisteAktualisieren()
         End If
+        neuerTermin.Dispose()
     End Sub
 
     Private Sub Terminfolge_Activated(sender As Object, e As EventArgs) Handles Me.Activated
@@ -447,11 +448,13 @@ Partial Public Class Terminfolge
             Button_Terminzettel.Visible = False
         Else
             ' Activated fires every time the window regains focus, so outside WAZ mode the list
-            ' and patient data are refreshed on each return.
+            ' is refreshed on each return, and the patient data too while no edit is unsaved.
             Button_InfoEinAus.Visible = True
             Button_Terminzettel.Visible = True
             VerfuegbarkeitslisteAktualisieren()
-            PatientenStammdatenAktualisieren()
+            If Not (Button_PatInfoSpeichern.Enabled Or Button_StammSpeichern.Enabled Or Button_AkutSpeichern.Enabled) Then
+                PatientenStammdatenAktualisieren()
+            End If
         End If
         ' Runs only when the mode differs from the one seen at the last activation. Because
         ' lastModeWAZ starts False, the first activation with WAZaktiv set also reloads the form
