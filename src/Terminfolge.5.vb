@@ -102,7 +102,7 @@ Partial Public Class Terminfolge
             Else
                 Form_Fristencheck.DataGridView1.Rows(ii + 2).Cells(2).Style.ForeColor = Color.Green
             End If
-            If Val(vFristTeile(6)) > 0 And vFrist(2, 0) > Val(vFristTeile(6)) Then
+            If Val(vFristTeile(6)) > 0 And vFrist(2, 0) > Val(vFristTeile(6)) And (ListView1.Items.Count <= 6 Or Val(vFristTeile(7)) <= 0) Then
                 Form_Fristencheck.DataGridView1.Rows(ii + 2).Cells(3).Style.ForeColor = Color.Red
             ElseIf Val(vFristTeile(7)) > 0 And vFrist(2, 0) > Val(vFristTeile(7)) Then
                 Form_Fristencheck.DataGridView1.Rows(ii + 2).Cells(3).Style.ForeColor = Color.Red
