@@ -59,6 +59,7 @@ Partial Public Class Terminfolge
             Dim sw = New Stopwatch()
             sw.Start()
             Me.UseWaitCursor = True
+            Try
             ' Keep the flag off while both fields are filled so the TextChanged handler skips its
             ' own reload; this handler then reloads everything exactly once.
             vIsLoaded = False
@@ -89,6 +90,13 @@ Partial Public Class Terminfolge
             Form_Progressbar.Close()
             Me.UseWaitCursor = False
             sw.Stop()
+            Catch ex As Exception
+                vIsLoaded = True
+                Form_Progressbar.Close()
+                Me.UseWaitCursor = False
+                sw.Stop()
+                ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Hand)
+            End Try
         End If
     End Sub
 
