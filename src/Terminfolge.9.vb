@@ -44,6 +44,7 @@ Partial Public Class Terminfolge
         CurrentBehandlerSet(5) = Behandler(5)
         CurrentBehandlerSet(6) = Behandler(6)
 
+        Try
         ' Set stays "0" until it is written back from CurrentSetting.
         iniSchreiben("wochenplan_lokal.ini", "BEHANDLER", "Set", "0")
 
@@ -128,6 +129,9 @@ Partial Public Class Terminfolge
         Next
 
 
+        Catch ex As Exception
+            ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Hand)
+        End Try
         'INI-Datei Reset
         iniSchreiben("wochenplan_lokal.ini", "BEHANDLER", "Set", CurrentSetting)
         For bb = 0 To 6
@@ -155,9 +159,11 @@ Partial Public Class Terminfolge
         Await DatumAnzeigen()
 
         'MariaDB Freigeben
-        gMyConnection.Close()
-        gMyConnection.Dispose()
-        gMyConnection = Nothing
+        If gMyConnection IsNot Nothing Then
+            gMyConnection.Close()
+            gMyConnection.Dispose()
+            gMyConnection = Nothing
+        End If
 
         Form_Progressbar.Close()
         Me.UseWaitCursor = False
