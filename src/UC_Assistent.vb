@@ -29,7 +29,7 @@ Public Class UC_Assistent
             MyDataReader = MyCommand.ExecuteReader
             Do While MyDataReader.Read
                 codeArray(0) = Val(MyDataReader("PAT_INTERN").ToString())
-                codeArray(1) = Convert.ToDateTime(MyDataReader("REZ_DATUM").ToString).ToString("dd.MM.yyyy")
+                If MyDataReader("REZ_DATUM").ToString <> "" Then codeArray(1) = Convert.ToDateTime(MyDataReader("REZ_DATUM").ToString).ToString("dd.MM.yyyy")
                 If MyDataReader("DRINGLICH").ToString() = "T" Then codeArray(2) = "TRUE"
             Loop
             MyDataReader.close()
@@ -95,6 +95,9 @@ Public Class UC_Assistent
             DataGridView1.DefaultCellStyle.Font = My.Settings.Schriftart
             DataGridView1.RowsDefaultCellStyle.BackColor = Color.White
             DataGridView1.AlternatingRowsDefaultCellStyle.BackColor = Color.WhiteSmoke
+            Dim MyConnection0 As Object = Nothing
+            Dim MyCommand0 As Object = Nothing
+            Dim MyDataReader0 As Object = Nothing
             Try
                 Cursor = Cursors.WaitCursor
                 '###########################################################################################################################
@@ -102,10 +105,10 @@ Public Class UC_Assistent
                 Dim Mdauer(1) As Integer
                 Dim temptime(1) As Integer
 
-                Dim MyConnection0 = newSQLconnection()
-                Dim MyCommand0 = newSQLcommand()
+                MyConnection0 = newSQLconnection()
+                MyCommand0 = newSQLcommand()
                 MyCommand0.Connection = MyConnection0
-                Dim MyDataReader0 = newSQLdataReader()
+                MyDataReader0 = newSQLdataReader()
 
                 Dim rString, sString As String
                 Dim rCheck As Boolean
@@ -133,13 +136,15 @@ Public Class UC_Assistent
                     If zlTemp > 1 Then sString += " OR "   '1=TERM1, 2=TERM2, 3=TERM3, 4=TERM4, ....
                     Dim tempStr = zlTemp.ToString
                     If tempA(0) <> "-1" Then sString = String.Concat(sString, "T", tempStr, " LIKE '%", parseSQL("\" & tempA(0)), "'")
-                    sString = String.Concat(sString, " OR N", tempStr, " REGEXP (")
                     Dim zlCount As Integer
-                    For zlCount = 3 To tempA.Length - 1
-                        sString = String.Concat(sString, "'^", parseSQL(tempA(zlCount)), "$'|'^", parseSQL(tempA(zlCount) & "\"), "'")
-                        If zlCount < tempA.Length - 1 Then sString = String.Concat(sString, "|")
-                    Next
-                    sString = String.Concat(sString, ")")
+                    If tempA.Length > 3 Then
+                        sString = String.Concat(sString, " OR N", tempStr, " REGEXP ('")
+                        For zlCount = 3 To tempA.Length - 1
+                            sString = String.Concat(sString, "^", parseSQLwhere(tempA(zlCount)), "$|^", parseSQLwhere(tempA(zlCount) & "\"))
+                            If zlCount < tempA.Length - 1 Then sString = String.Concat(sString, "|")
+                        Next
+                        sString = String.Concat(sString, "')")
+                    End If
                 Next
                 sString += " ORDER BY id DESC LIMIT 100"
                 MyCommand0.CommandText() = sString
@@ -212,12 +217,12 @@ Public Class UC_Assistent
                     If Trim(pName) > "" Then
                         sString = String.Concat(sString, " (T", tempStr, " = '", parseSQLwhere(Trim(pName)), "'")
                     Else
-                        sString = String.Concat(sString, " ((T", tempStr, " = '", parseSQLwhere(Trim(pName)), "' OR T", tempStr, " = NULL)")
+                        sString = String.Concat(sString, " ((T", tempStr, " = '", parseSQLwhere(Trim(pName)), "' OR T", tempStr, " IS NULL)")
                     End If
                     If Trim(pCode) > "" Then
                         sString = String.Concat(sString, " AND N", tempStr, " = '", parseSQLwhere(Trim(pCode)), "')")
                     Else
-                        sString = String.Concat(sString, " AND (N", tempStr, " = '", parseSQLwhere(Trim(pCode)), "' OR N", tempStr, " = NULL))")
+                        sString = String.Concat(sString, " AND (N", tempStr, " = '", parseSQLwhere(Trim(pCode)), "' OR N", tempStr, " IS NULL))")
                     End If
                     If ix < datenMaxTermine Then sString = String.Concat(sString, " OR ")
                 Next
@@ -272,27 +277,27 @@ Public Class UC_Assistent
                                     temptime(0) = 0
                                     temptime(1) = 0
                                 End If
-                                If (MyDataReader0("DATUM").ToString()) IsNot DBNull.Value Then
+                                If MyDataReader0("DATUM") IsNot DBNull.Value Then
                                     tempOBJECT(0) = Convert.ToDateTime(MyDataReader0("DATUM")).ToString("ddd dd.MM.yyyy")
                                 Else
                                     tempOBJECT(0) = ""
                                 End If
-                                If (MyDataReader0("TS" & zlSlot + 1.0).ToString()) IsNot DBNull.Value Then
+                                If MyDataReader0("TS" & zlSlot + 1.0) IsNot DBNull.Value Then
                                     tempOBJECT(1) = Convert.ToDateTime(MyDataReader0("TS" & zlSlot + 1.0)).AddMinutes(Mdauer(0)).ToString("HH:mm")
                                 Else
                                     tempOBJECT(1) = ""
                                 End If
-                                If (MyDataReader0("TE" & zlSlot + 1.0).ToString()) IsNot DBNull.Value Then
+                                If MyDataReader0("TE" & zlSlot + 1.0) IsNot DBNull.Value Then
                                     tempOBJECT(2) = Convert.ToDateTime(MyDataReader0("TE" & zlSlot + 1.0)).AddMinutes(Mdauer(1) * -1).ToString("HH:mm")
                                 Else
                                     tempOBJECT(2) = ""
                                 End If
-                                If (MyDataReader0("T" & zlSlot + 1.0).ToString()) IsNot DBNull.Value Then
+                                If MyDataReader0("T" & zlSlot + 1.0) IsNot DBNull.Value Then
                                     tempOBJECT(3) &= MyDataReader0("T" & zlSlot + 1.0)
                                 Else
                                     tempOBJECT(3) &= ""
                                 End If
-                                If (MyDataReader0("N" & zlSlot + 1.0).ToString()) IsNot DBNull.Value Then
+                                If MyDataReader0("N" & zlSlot + 1.0) IsNot DBNull.Value Then
                                     tempOBJECT(4) &= MyDataReader0("N" & zlSlot + 1.0)
                                 Else
                                     tempOBJECT(4) &= ""
@@ -329,6 +334,12 @@ Public Class UC_Assistent
 
             Catch ex As Exception
                 ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Hand)
+                If MyDataReader0 IsNot Nothing Then MyDataReader0.Close()
+                If MyCommand0 IsNot Nothing Then MyCommand0.Dispose()
+                If MyConnection0 IsNot Nothing Then
+                    MyConnection0.Close()
+                    MyConnection0.Dispose()
+                End If
                 Cursor = Cursors.Default
                 MessageBox.Show(ex.StackTrace & vbCrLf & vbCrLf & ex.Message, "Fehlermeldung")
             End Try
