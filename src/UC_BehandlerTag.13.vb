@@ -18,6 +18,11 @@ Partial Public Class UC_BehandlerTag
         ' The wait cursor is cleared before each message box and the dialog and set again
         ' afterwards.
         Me.UseWaitCursor = True
+        ' Keeps the displayed week's start, because monDatum is switched to the source day
+        ' during a move further down.
+        Dim ct_Datum As Date = monDatum
+        Dim vAktualisierungsAufgaben As Boolean
+        Dim vNeuAnzeigen As Boolean
         Try
             Dim vTerminBlockExistenz() As String
             Dim DialogErgebnis As DialogResult
@@ -72,8 +77,8 @@ Partial Public Class UC_BehandlerTag
             If vZielZeile.Length > 0 Then
                 ' Status of the first and last marked source rows in column 7, the appointment
                 ' column; vStatusVor feeds code 4, vStatusNach the window end for code 3.
-                vStatusVor = CType(TerminStatusErmitteln(7, CShort(Val(KalenderMarkierung(1))), CShort(Val(vZielZeile(0)))), String())
-                vStatusNach = CType(TerminStatusErmitteln(7, CShort(Val(KalenderMarkierung(1))), CShort(Val(vZielZeile(vZielZeile.Length - 1)))), String())
+                vStatusVor = CType(TerminStatusErmitteln(7, CShort(Val(KalenderMarkierung(2))), CShort(Val(vZielZeile(0)))), String())
+                vStatusNach = CType(TerminStatusErmitteln(7, CShort(Val(KalenderMarkierung(2))), CShort(Val(vZielZeile(vZielZeile.Length - 1)))), String())
             End If
 
             ' einfügewert ermittlung
@@ -85,8 +90,14 @@ Partial Public Class UC_BehandlerTag
             vTerminBlockExistenz = CType(TerminBlockCheck(CShort(pWochenTag), CShort(pBehandlerIndex), CShort(pRow), "7;" & KalenderMarkierung(2) & ";" & KalenderMarkierung(3), pRemove), String())
             '------------------------------------------------------
             If vTerminBlockExistenz(0) = "-1" Then 'Quellauswahl  und Zielbeginn kollidieren 
+                Me.UseWaitCursor = False
+                DataGridView1.Rows(pRow).DividerHeight = 0
+                If pRow > 0 Then DataGridView1.Rows(pRow - 1).DividerHeight = 0
                 Exit Function
             ElseIf vTerminBlockExistenz(0) = "-2" Then 'Quellauswahl   und Zielbeginn kollidieren 
+                Me.UseWaitCursor = False
+                DataGridView1.Rows(pRow).DividerHeight = 0
+                If pRow > 0 Then DataGridView1.Rows(pRow - 1).DividerHeight = 0
                 Exit Function
             ElseIf WAZaktiv Then  ' only QM
                 ' Target day label: abbreviated weekday, then dd.MM.yyyy in the current culture.
@@ -152,6 +163,7 @@ Partial Public Class UC_BehandlerTag
                     vPreWindowTime = 0
 
                 Else
+                    Me.UseWaitCursor = False
                     MessageBox.Show("Die Blockauswahl kann am gewünschten Termin nicht eingefügt werden." & vbNewLine &
                                 "Der Vorgang wird abgebrochen.", "Terminanlge - Abbruch", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     ' Clears the divider on the target row and, when one exists, on the row above;
@@ -331,7 +343,7 @@ Partial Public Class UC_BehandlerTag
                 Form_TerminblockVerschiebenDialogA.newBlock(0) = vStatusVor(10)
                 Form_TerminblockVerschiebenDialogA.newBlock(1) = vStatusZiel(11)
                 If vStatusVor(4) = "5" Then
-                    vStatusDavor = CType(TerminStatusErmitteln(CShort(Val(KalenderMarkierung(0))), CShort(Val(KalenderMarkierung(1))), CShort(Val(vZielZeile(0)) - 1)), String())
+                    vStatusDavor = CType(TerminStatusErmitteln(7, CShort(Val(KalenderMarkierung(2))), CShort(Val(vZielZeile(0)) - 1)), String())
                     ' CType needs vDragBlock(0, 4) to be numeric text and throws otherwise, where
                     ' Val elsewhere reads text as 0. Not applies to the whole comparison: the lead
                     ' is dropped only when bit 2 is clear and the preceding row's field 4 is "3"
@@ -408,10 +420,6 @@ Partial Public Class UC_BehandlerTag
             DataGridView1.Rows(pRow).DividerHeight = 0
             If pRow > 0 Then DataGridView1.Rows(pRow - 1).DividerHeight = 0
 
-            ' Keeps the displayed week's start, because monDatum is switched to the source day
-            ' during a move further down.
-            Dim ct_Datum As Date = monDatum
-            Dim vAktualisierungsAufgaben As Boolean
             ' Wochenanzeige initialisieren
             If WAZaktiv Then
                 ' Recomputed the same way after the dialog; vBTagTermin is the source day for the
@@ -496,8 +504,13 @@ Partial Public Class UC_BehandlerTag
             Me.UseWaitCursor = False
         Catch ex As Exception
             Me.UseWaitCursor = False
+            vNeuAnzeigen = monDatum <> ct_Datum
+            monDatum = ct_Datum
+            If vAktualisierungsAufgaben Then Kalenderblatt.Timer_Aktualisieren.Start()
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
+        ' The week shown is the source week when the error came during the move.
+        If vNeuAnzeigen Then Await DatumAnzeigen()
     End Function
 
 #End Region
