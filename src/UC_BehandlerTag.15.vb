@@ -105,6 +105,8 @@ hell:
             vTastensperre = True
 
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
+            vTastensperre = True
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Hand)
         End Try
 
@@ -141,6 +143,7 @@ hell:
         'Status 1
         Form_Progressbar.ProgressBar_Gesamtstatus.PerformStep()
 
+        Try
         'Automatische Terminzusammenfassung
         If vAutoZusammenfassen Then
             If Not Await BlockbildungVerfuegbar(vDay, vBehandler) Then Throw New Exception("Die Kalenderdatenbank - Termine zusammmenfassen - konnte nicht aktualisiert werden (Zeitüberschreitung)!")
@@ -154,6 +157,10 @@ hell:
         ' Keeps the progress bar visible for two seconds.
         Await Task.Delay(2000)
         Form_Progressbar.Close()
+        Catch ex As Exception
+            Form_Progressbar.Close()
+            ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Hand)
+        End Try
 
         'Aktualiserung starten
         If vTimerAktiv Then Kalenderblatt.Timer_Aktualisieren.Start()
