@@ -165,8 +165,10 @@ Partial Public Class UC_BehandlerTag
                     End If
                     If rZahl <> sender.HitTest(sender.PointToClient(New Point(MousePosition)).X, sender.PointToClient(New Point(MousePosition)).Y).RowIndex Then
                         ' Beim Verschieben nach unten, wird die Unterkante verwendet
-                        Dim AutoScrollOffset As Point = Kalenderblatt.SplitContainer2.Panel2.AutoScrollOffset
-                        AutoScrollOffset.Offset(0, rndDown(2))
+                        If Kalenderblatt.SplitContainer2.Panel2.VerticalScroll.Value + rndDown(2) < Kalenderblatt.SplitContainer2.Panel2.VerticalScroll.Minimum Then
+                            Kalenderblatt.SplitContainer2.Panel2.VerticalScroll.Value = Kalenderblatt.SplitContainer2.Panel2.VerticalScroll.Minimum
+                        Else : Kalenderblatt.SplitContainer2.Panel2.VerticalScroll.Value += rndDown(2)
+                        End If
                         Dim rect As Rectangle = DataGridView1.GetCellDisplayRectangle(0, rZahl, False)
                         Dim p As Point = Me.PointToScreen(rect.Location)
                         Cursor.Position = p + New Point(DataGridView1.CurrentCell.Size.Width / 2, DataGridView1.CurrentCell.Size.Height / 2)
