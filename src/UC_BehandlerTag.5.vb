@@ -206,6 +206,7 @@ Partial Public Class UC_BehandlerTag
                 vinhalt(vreihenfolge.Length - 1, 4) = vKalender(vTag, vBeh, Val(vStatusdrop(1)), 1)
                 vinhalt(vreihenfolge.Length - 1, 5) = vKalender(vTag, vBeh, Val(vStatusdrop(1)), 3)
             ElseIf vStatus(0) = "5" Then
+                vStatusdrop = TerminStatusErmitteln(Val(vDropInfo(0)), Val(vDropInfo(1)), vVonZeile + 1)
                 vreihenfolge(vreihenfolge.Length - 1) = 1005
                 vinhalt(vreihenfolge.Length - 1, 0) = "1005"
                 vinhalt(vreihenfolge.Length - 1, 1) = (vVonZeile + 1).ToString
@@ -279,7 +280,7 @@ Partial Public Class UC_BehandlerTag
                     vDragBlock(0, 0) = vDragBlock(1, 4)
                     vDragBlock(0, 1) = "0"
                     vDragBlock(0, 2) = "0"
-                    vDragBlock(0, 3) = monDatum.AddDays(vTag).ToString("ddd dd.MM.yyyy") & ";" & vBeh.ToString
+                    vDragBlock(0, 3) = monDatum.AddDays(vTag).ToString(If(WAZaktiv, "dddd", "ddd dd.MM.yyyy")) & ";" & vBeh.ToString
                     vDragBlock(0, 4) = "0"
                     AddHandler DataGridView1.SelectionChanged, AddressOf DataGridView1_SelectionChanged
                     Return vDrop
@@ -376,6 +377,8 @@ Partial Public Class UC_BehandlerTag
             ' On any failure the error is logged and Nothing is returned, because vReturn is only
             ' set at the end.
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Hand)
+            RemoveHandler DataGridView1.SelectionChanged, AddressOf DataGridView1_SelectionChanged
+            AddHandler DataGridView1.SelectionChanged, AddressOf DataGridView1_SelectionChanged
         End Try
 
         Return vReturn 'String das Terminvorschlag zurückgibt
