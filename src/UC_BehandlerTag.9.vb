@@ -44,6 +44,7 @@ Partial Public Class UC_BehandlerTag
         ' The drop is handled only for a text payload from a control on a form with this form's
         ' name; anything else only reports the payload type.
         If (e.Data.GetDataPresent(DataFormats.Text) And sender.FindForm().Name = Me.FindForm().Name) Then
+            If RowIndexN < 0 Then Exit Sub
 
             'DropZeile highlighten - Oberkante
             If RowIndexN > 0 Then DataGridView1.Rows(RowIndexN - 1).DividerHeight = 2
@@ -80,7 +81,11 @@ Partial Public Class UC_BehandlerTag
             newBlockCheck = TerminBlockCheck(vDayIndex, vRang, RowIndexN, TerminZeile, True)
             ' Compared as text, so only exactly "-1" or "-2" end here; these return without a
             ' message.
-            If newBlockCheck(0) = "-1" OrElse newBlockCheck(0) = "-2" Then Exit Sub
+            If newBlockCheck(0) = "-1" OrElse newBlockCheck(0) = "-2" Then
+                DataGridView1.Rows(RowIndexN).DividerHeight = 0
+                If RowIndexN > 0 Then DataGridView1.Rows(RowIndexN - 1).DividerHeight = 0
+                Exit Sub
+            End If
             ' niegendos verschiebbar!
             ' verschieben unmöglich, Abbruch! Status bereits durch Terminblockcheck gesetzt
 
@@ -497,8 +502,8 @@ Partial Public Class UC_BehandlerTag
                     monDatum = NeuDatum
                     If Await DatumAnzeigen() Then
                         Await TerminMoveDelete()
-                        monDatum = OrigDatum
                     End If
+                    monDatum = OrigDatum
                 End If
             End If
 
