@@ -186,7 +186,7 @@ Partial Module Module_Kalenderbearbeitung
                     If newData(ersetzeplan, 0) > " " Then sqlCommand &= " AND T" & (ersetzeplan + 1) & "='" & parseSQL(newData(ersetzeplan, 0)) & "'"
                     If newData(ersetzeplan, 1) > " " Then sqlCommand &= " AND N" & (ersetzeplan + 1) & "='" & parseSQL(newData(ersetzeplan, 1)) & "'"
                     sqlCommand &= " AND TS" & (ersetzeplan + 1) & "='" & parseSQL(newData(ersetzeplan, 2)) & "'"
-                    sqlCommand &= " AND TD" & (ersetzeplan + 1) & "='" & parseSQL(newData(ersetzeplan, 3)) & "'"
+                    sqlCommand &= " AND COALESCE(TD" & (ersetzeplan + 1) & ",'0')='" & parseSQL(newData(ersetzeplan, 3)) & "'"
                     sqlCommand &= " AND TE" & (ersetzeplan + 1) & "='" & parseSQL(newData(ersetzeplan, 4)) & "'"
 
                     WriteLogging(cTexte(2), "sel=" & sqlCommand, 1060, TraceEventType.Verbose)

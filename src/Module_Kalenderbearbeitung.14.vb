@@ -444,7 +444,7 @@ Partial Module Module_Kalenderbearbeitung
                     If KalenderEdit(1, i, 0) > " " Then strlogging = strlogging & " AND T" & (i + 1).ToString & "='" & parseSQL(KalenderEdit(1, i, 0)) & "'"
                     If KalenderEdit(1, i, 1) > " " Then strlogging = strlogging & " AND N" & (i + 1).ToString & "='" & parseSQL(KalenderEdit(1, i, 1)) & "'"
                     If KalenderEdit(1, i, 2) > " " Then strlogging = strlogging & " AND TS" & (i + 1).ToString & "='" & parseSQL(KalenderEdit(1, i, 2)) & "'"
-                    If KalenderEdit(1, i, 3) > " " Then strlogging = strlogging & " AND TD" & (i + 1).ToString & "='" & parseSQL(KalenderEdit(1, i, 3)) & "'"
+                    If KalenderEdit(1, i, 3) > " " Then strlogging = strlogging & " AND COALESCE(TD" & (i + 1).ToString & ",'0')='" & parseSQL(KalenderEdit(1, i, 3)) & "'"
                     If KalenderEdit(1, i, 4) > " " Then strlogging = strlogging & " AND TE" & (i + 1).ToString & "='" & parseSQL(KalenderEdit(1, i, 4)) & "'"
                 Next
                 strSQLcommand = strSQLcommand & strlogging

@@ -250,7 +250,7 @@ Partial Module Module_Kalenderbearbeitung
                     vSql &= " AND N" & vNr & "=@altN" & s
                     vCmd.Parameters.AddWithValue("@altN" & s, aTermine(vSlots(s), 1))
                 End If
-                vSql &= " AND TS" & vNr & "=@altTS" & s & " AND TD" & vNr & "=@altTD" & s & " AND TE" & vNr & "=@altTE" & s
+                vSql &= " AND TS" & vNr & "=@altTS" & s & " AND COALESCE(TD" & vNr & ",'0')=@altTD" & s & " AND TE" & vNr & "=@altTE" & s
                 vCmd.Parameters.AddWithValue("@altTS" & s, aTermine(vSlots(s), 2) & "")
                 vCmd.Parameters.AddWithValue("@altTD" & s, aTermine(vSlots(s), 3) & "")
                 vCmd.Parameters.AddWithValue("@altTE" & s, aTermine(vSlots(s), 4) & "")

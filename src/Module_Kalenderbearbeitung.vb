@@ -96,7 +96,7 @@ Partial Module Module_Kalenderbearbeitung
                     ' TS, TD and TE are always compared, so the UPDATE only hits a row that still
                     ' holds the values read into aTermine; otherwise it affects zero rows.
                     sel = sel & " AND TS" & aTag + 1 & "=@TS"
-                    sel = sel & " AND TD" & aTag + 1 & "=@TD"
+                    sel = sel & " AND COALESCE(TD" & aTag + 1 & ",'0')=@TD"
                     sel = sel & " AND TE" & aTag + 1 & "=@TE"
                     cmd.CommandText = sel
                     cmd.Parameters.Clear()
