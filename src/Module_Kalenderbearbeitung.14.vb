@@ -456,9 +456,9 @@ Partial Module Module_Kalenderbearbeitung
                 If SQL_editCommand.ExecuteNonQuery = 0 Then
                     SQL_editCommand.CommandText = "COMMIT"
                     SQL_editCommand.ExecuteNonQuery()
+                    SQL_editCommand.Dispose()
                     If gMyConnection Is Nothing Then
                         If Not MysqlConn Is Nothing Then
-                            SQL_editCommand.Dispose()
                             MysqlConn.close()
                             MysqlConn.dispose()
                         End If
@@ -468,9 +468,9 @@ Partial Module Module_Kalenderbearbeitung
                 Else
                     SQL_editCommand.CommandText = "COMMIT"
                     SQL_editCommand.ExecuteNonQuery()
+                    SQL_editCommand.Dispose()
                     If gMyConnection Is Nothing Then
                         If Not MysqlConn Is Nothing Then
-                            SQL_editCommand.Dispose()
                             MysqlConn.close()
                             MysqlConn.dispose()
                         End If

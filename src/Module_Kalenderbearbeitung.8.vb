@@ -255,8 +255,8 @@ Partial Module Module_Kalenderbearbeitung
 
             ' Only a connection opened here by the background worker is closed; the global
             ' connection stays open.
+            sqlcommand1.Dispose()
             If (gMyConnection Is Nothing) AndAlso (Not xMyConnection Is Nothing) Then
-                sqlcommand1.Dispose()
                 xMyConnection.close()
                 xMyConnection.dispose()
             End If
@@ -267,9 +267,9 @@ Partial Module Module_Kalenderbearbeitung
 
         sqlcommand1.CommandText = "COMMIT"
         sqlcommand1.ExecuteNonQuery()
+        sqlcommand1.Dispose()
 
         If (gMyConnection Is Nothing) AndAlso (Not xMyConnection Is Nothing) Then
-            sqlcommand1.Dispose()
             xMyConnection.close()
             xMyConnection.dispose()
         End If
