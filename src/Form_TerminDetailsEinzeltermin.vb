@@ -186,7 +186,11 @@ Public Class Form_TerminDetailsEinzeltermin
                                     pT_Org, pN_Org, Behandler(pBehandlerIndex), vDatum, pTS_Org, CShort((pTE_Org - pTS_Org).TotalMinutes), pTE_Org, True)
                 Await Termin_neuAnlegen("Termin ändern rückgängig", False, True)
             ElseIf vAutoZusammenfassen Then
-                Await BlockbildungVerfuegbar(pTag, pBehandlerIndex)
+                Try
+                    Await BlockbildungVerfuegbar(pTag, pBehandlerIndex)
+                Catch ex As Exception
+                    ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End Try
             End If
         End If
 
