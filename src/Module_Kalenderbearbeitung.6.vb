@@ -158,8 +158,10 @@ Partial Module Module_Kalenderbearbeitung
         Catch ex As Exception
             ErrorLogging(ex)
 
-            gMyConnection.Close()
-            gMyConnection.Dispose()
+            If gMyConnection IsNot Nothing Then
+                gMyConnection.Close()
+                gMyConnection.Dispose()
+            End If
             gMyConnection = Nothing
 
             Form_Progressbar.Close()

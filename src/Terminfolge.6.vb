@@ -287,8 +287,10 @@ Partial Public Class Terminfolge
 
             If Time_aktualisieren_war_enabled Then Kalenderblatt.Timer_Aktualisieren.Start()
         Catch ex As Exception
-            gMyConnection.Close()
-            gMyConnection.Dispose()
+            If gMyConnection IsNot Nothing Then
+                gMyConnection.Close()
+                gMyConnection.Dispose()
+            End If
             gMyConnection = Nothing
             ErrorLogging(ex, 0, TraceEventType.Error, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Form_Progressbar.Close()
