@@ -16,6 +16,7 @@ Partial Module Module_Kalenderbearbeitung
             Dim cmd = newSQLcommand()
             cmd.Connection = MyConnection
             Dim myReader = newSQLdataReader()
+            Try
             Dim sql As String = "SELECT TITEL, ANREDE, V_NAME, N_NAME, STRASSE, LAND, PLZ, ORT, TELEFONP, TELEFONG, TELEFONM, anamnese, pat_text, GEBOREN, Akutpat, Akutdat, THERAPEUT, Akutbis, Termine1, Termine2 FROM pat5 WHERE "
             sql &= "id = '" & pID.ToString & "' "
             cmd.CommandText = sql
@@ -52,12 +53,14 @@ Partial Module Module_Kalenderbearbeitung
 
                 result(0) = pID.ToString
             End While
-            myReader.Close()
-            MyConnection.Close()
-            cmd.Dispose()
-            MyConnection.Dispose()
 
             Return result
+            Finally
+                If myReader IsNot Nothing Then myReader.Close()
+                MyConnection.Close()
+                cmd.Dispose()
+                MyConnection.Dispose()
+            End Try
 
         Catch ex As Exception
             ErrorLogging(ex)
