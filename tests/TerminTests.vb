@@ -324,6 +324,16 @@ Public Class TerminTests
                 Assert.True(Await TerminUi.Buchen(vDatum, TerminUi.Spalte(1), "Test, Tina\9", "KG7001", "08:30", "09:00"))
             End Function)
         Assert.Contains("Test, Tina\9|KG7001|08:30|09:00", TerminUi.Tag(vDatum, 1))
+        ' A slot of the day without a stored duration (TD NULL) does not keep the booking from being saved.
+        Using vConn = TerminUi.Verbindung(), vCmd As New MySqlCommand("UPDATE flexkc SET TD19=NULL WHERE BEHANDLER='01BEHANDLER' AND DATUM=@datum", vConn)
+            vCmd.Parameters.AddWithValue("@datum", vDatum.Date)
+            vCmd.ExecuteNonQuery()
+        End Using
+        TerminUi.Ausfuehren(
+            Async Function()
+                Assert.True(Await TerminUi.Buchen(vDatum, TerminUi.Spalte(1), "Test, Tom\8", "KG7002", "09:00", "09:30"))
+            End Function)
+        Assert.Contains("Test, Tom\8|KG7002|09:00|09:30", TerminUi.Tag(vDatum, 1))
     End Sub
 
     <Fact>
@@ -644,6 +654,18 @@ Public Class TerminTests
                 Assert.Contains(TerminUi.vMeldungen, Function(m) m.StartsWith("Sicherheitsabfrage"))
             End Function)
         Assert.Equal({"|@FREI|07:00|22:00"}, TerminUi.Tag(vDatum, 1).ToArray())
+        ' A day not created yet (no stored row): nothing is saved, so the journal gets no "Freizeit" booking.
+        Dim vOhneZeile As Date = TerminUi.Werktag(6, 1)
+        TerminUi.Ausfuehren(
+            Async Function()
+                Await TerminUi.WocheAnzeigen(vOhneZeile)
+                markierterTermin = {DatumToIndexTag(vOhneZeile, 0), TerminUi.Spalte(1), 0}
+                Dim vBuchungen As Integer = frm_Buchungsliste.DataGridView1.Rows.Count
+                MyProject.Forms.Kalenderblatt.BehandlertagLöschenToolStripMenuItem.PerformClick()
+                Await Task.Delay(3000)
+                Assert.Contains(TerminUi.vMeldungen, Function(m) m.Contains("Terminbearbeitung"))
+                Assert.Equal(vBuchungen, frm_Buchungsliste.DataGridView1.Rows.Count)
+            End Function)
     End Sub
 
     <Fact>

@@ -416,6 +416,33 @@ Public Class TerminfolgeTests
     End Sub
 
     <Fact>
+    Public Sub Terminliste_icsOeffnen_liestDauerInMinuten()
+        TerminUi.Ausfuehren(
+            Async Function()
+                Terminlistenfeld = New String(6, 99) {}
+                Terminlistenfeld(0, 1) = "15.12.2026" : Terminlistenfeld(1, 1) = "09:00" : Terminlistenfeld(2, 1) = "Mustermann, Max\1"
+                Terminlistenfeld(3, 1) = "KG1001" : Terminlistenfeld(4, 1) = "60" : Terminlistenfeld(5, 1) = "10:00" : Terminlistenfeld(6, 1) = Matchcode(1)
+                TerminlisteCount = 1
+                Dim vDatei As String = IO.Path.Combine(vRun, "test_liste.ics")
+                IO.File.WriteAllText(vDatei, Get_icsExportString(0, True))
+                ' Mono's file dialog: the path goes into its file name box, then "Öffnen" is clicked.
+                Using w As New WAZTests.Dialogwaechter(
+                    Sub(dlg)
+                        Dim vDialog As Object = dlg.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg)
+                        CType(GetType(FileDialog).GetField("fileNameComboBox", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(vDialog), ComboBox).Text = vDatei
+                        CType(GetType(FileDialog).GetField("openSaveButton", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(vDialog), Button).PerformClick()
+                    End Sub)
+                    Load_icsExportFile()
+                End Using
+                IO.File.Delete(vDatei)
+                Assert.Equal(1, TerminlisteCount)
+                Assert.Equal("09:00", Terminlistenfeld(1, 1))
+                Assert.Equal("60", Terminlistenfeld(4, 1))
+                Await Task.Delay(1)
+            End Function)
+    End Sub
+
+    <Fact>
     Public Sub Terminzettel_seitenvorlageNimmtPraxiszeilenAusDerSeitenPraxisdatei()
         TerminUi.Ausfuehren(
             Async Function()
