@@ -265,6 +265,7 @@ Public Class TerminfolgeTests
                 vForm.NumericUpDown_AnfahrtDauer.Value = 0
                 vForm.NumericUpDown_AbfahrtDauer.Value = 0
                 Dim vNeu As ListViewItem = vForm.ListView1.Items.Cast(Of ListViewItem).Single(Function(x) x.SubItems(5).Text = "offen")
+                Dim vGesperrt As Boolean = vForm.Editierpanel_T_Neu.ReadOnly
                 vForm.ButtonListeLoeschen.PerformClick()
                 vForm.Close()
                 ' The free 30-minute slots are proposed whole (travel would leave no room in them)...
@@ -272,6 +273,48 @@ Public Class TerminfolgeTests
                 Assert.Contains("11:30", vBeginne)
                 ' ...and the reservation carries no travel minutes (Anfahrt, Abfahrt), so none is booked.
                 Assert.Equal({"0", "0"}, {vNeu.SubItems(7).Text, vNeu.SubItems(8).Text})
+                ' The reservation locked name and prescription; "Liste löschen" opens them for the next patient.
+                Assert.True(vGesperrt)
+                Assert.False(vForm.Editierpanel_T_Neu.ReadOnly)
+                Assert.False(vForm.Editierpanel_N_Neu.ReadOnly)
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub Terminfolge_Assistent_listetPatientenOhneUndMitVerordnung()
+        TerminUi.Ausfuehren(
+            Async Function()
+                Dim vForm As Terminfolge = Await LeeresFenster(TerminUi.Werktag(1, 1))
+                ' A new patient without any prescription (no rows in verordn or faktura).
+                vForm.UC_Assistent1.Aktualisieren("Neu, Patient\77", "")
+                Assert.Empty(TerminUi.vMeldungen)
+                ' Patient 1 and the prescriptions: KG1001's Monday appointments are listed.
+                vForm.UC_Assistent1.Aktualisieren("Mustermann, Max\1", "KG1001")
+                Assert.Empty(TerminUi.vMeldungen)
+                Assert.True(vForm.UC_Assistent1.DataGridView1.Rows.Count > 0)
+                vForm.Close()
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub Terminfolge_Aktivieren_aktualisiertVerfuegbarkeitUndBehaeltUngespeicherteNotiz()
+        TerminUi.Ausfuehren(
+            Async Function()
+                Dim vForm As Terminfolge = Await LeeresFenster(TerminUi.Werktag(1, 1))
+                vForm.Editierpanel_T_Neu.Text = "Mustermann, Max\1"
+                ' 60 minutes: the shown week has only 30-minute free slots, so it lists no day of its own.
+                Dim vDauer As Decimal = vForm.NumericUpDown_TD.Value
+                vForm.NumericUpDown_TD.Value = 60
+                vForm.TextBox_Notizen.Text = "ungespeichert"
+                ' The user comes back to the window (Activated).
+                GetType(Terminfolge).GetMethod("Terminfolge_Activated", BindingFlags.NonPublic Or BindingFlags.Instance).
+                    Invoke(vForm, {vForm, EventArgs.Empty})
+                Dim vNotiz As String = vForm.TextBox_Notizen.Text
+                vForm.Button_PatInfoAbbruch.PerformClick()
+                vForm.NumericUpDown_TD.Value = vDauer
+                vForm.Close()
+                Assert.Empty(TerminUi.vMeldungen)
+                Assert.Equal("ungespeichert", vNotiz)
             End Function)
     End Sub
 
