@@ -1,7 +1,7 @@
 Imports MySqlConnector
 Imports Wochenplan.My
 
-' Tests of issue 6 (login, therapist columns, therapist selection, patient lookup, master data,
+' Tests of the dialogs (login, therapist columns, therapist selection, patient lookup, master data,
 ' deadline report, appointment search). They run the program's own code on the UI thread of
 ' TerminUi (TerminTests.vb) against the stub MariaDB of stubs/env.sh; dialogs and message boxes
 ' are answered by WAZTests.Dialogwaechter.

@@ -1,7 +1,7 @@
 Imports System.IO
 Imports System.Text
 
-' Templates, receipt printer and export (issue 10) and the settings of the ⚙ menu (issue 11),
+' Templates, receipt printer and export, and the settings of the ⚙ menu,
 ' through the program's own forms and routines. Message boxes the code shows are answered by
 ' Meldungen, so no test waits for a click.
 Public Class EinstellungenTests
@@ -54,7 +54,7 @@ Public Class EinstellungenTests
         Return Path.Combine(Path.GetTempPath(), "wp_opts_" & Guid.NewGuid().ToString("N") & pEndung)
     End Function
 
-#Region "Issue 10: Vorlagen, Belegdrucker, Export"
+#Region "Vorlagen, Belegdrucker, Export"
 
     <Fact>
     Public Sub Belegdrucker_EinrichtenUndTestdruck_BytesKommenAmNetzwerkdruckerAn()
@@ -257,7 +257,7 @@ Public Class EinstellungenTests
 
 #End Region
 
-#Region "Issue 11: Einstellungen im Menü ⚙"
+#Region "Einstellungen im Menü ⚙"
 
     ''' <summary>
     ''' The main form as the program uses it (default instance), started up far enough for the

@@ -3,7 +3,7 @@ Imports System.Threading
 Imports MySqlConnector
 Imports Wochenplan.My
 
-' Tests of issue 7 (appointment dialogs, groups, block moves, connection worker, hidden
+' Tests of the appointments (appointment dialogs, groups, block moves, connection worker, hidden
 ' shortcuts). They run the program's own code against the stub MariaDB of stubs/env.sh.
 '
 ' The program keeps its forms as default instances per thread and expects every continuation on

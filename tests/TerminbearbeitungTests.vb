@@ -1,7 +1,7 @@
 Imports MySqlConnector
 Imports Wochenplan.My
 
-' Tests of issue 16 (early slot, confirmed treatments, merging available times) through the
+' Tests of the early slot, confirmed treatments and merging available times through the
 ' routines the context menu of a calendar column calls, against the stub MariaDB of stubs/env.sh.
 Public Class TerminbearbeitungTests
 

@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports Wochenplan.My
 
-' Tests of issue 8 (appointment series window Terminfolge, appointment slip Terminliste). They run
+' Tests of the appointment series window (Terminfolge) and the appointment slip (Terminliste). They run
 ' the program's own code on the UI thread of TerminUi (TerminTests.vb) against the stand-ins of
 ' stubs/env.sh: the seeded practice (therapist 01: Tuesdays free from 08:00 to 12:00 and 13:00 to
 ' 17:00 in 30-minute slots; Mondays 08:30 "Mustermann, Max\1" / KG1001), the host folder with
@@ -489,7 +489,7 @@ Public Class TerminfolgeTests
     Public Sub Terminzettel_seitenvorlageNimmtPraxiszeilenAusDerSeitenPraxisdatei()
         TerminUi.Ausfuehren(
             Async Function()
-                ' Issue 17: <!--PRAXISn--> of a page template is line n of [TERMIN_DRUCK] FilePraxis (HTML code).
+                ' <!--PRAXISn--> of a page template is line n of [TERMIN_DRUCK] FilePraxis (HTML code).
                 Dim vOrdner As String = IO.Path.Combine(vRun, "tp", "vorlagen", vMandant)
                 IO.File.WriteAllText(IO.Path.Combine(vOrdner, "test_praxis.shtml"), "Praxis Seite" & vbCrLf & "<i>Zeile 2</i>" & vbCrLf)
                 IO.File.WriteAllText(IO.Path.Combine(vOrdner, "test_kopf.shtml"), "<p><!--PRAXIS2--></p>")
