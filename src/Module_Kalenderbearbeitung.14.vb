@@ -490,7 +490,7 @@ Partial Module Module_Kalenderbearbeitung
 
                 EditierfelderSetzen(Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Nothing, Kalenderblatt.UserControl3_Editierfeld1.T_Neu.Text, Kalenderblatt.UserControl3_Editierfeld1.N_Neu.Text, Behandler(Kalenderblatt.UserControl3_Editierfeld1.Behandler_Neu.SelectedIndex - 1), Kalenderblatt.UserControl3_Editierfeld1.Datum_Neu.Value, Kalenderblatt.UserControl3_Editierfeld1.TS_Neu.Value, Val(Kalenderblatt.UserControl3_Editierfeld1.TD_Neu.Text), Kalenderblatt.UserControl3_Editierfeld1.TE_Neu.Value, True)
 
-                ' These values are reloaded from the input fields because step 312 may have
+                ' These values are reloaded from the input fields because an earlier step may have
                 ' changed end and TD. The booking record gets the times as entered.
                 KE_EintragneuSplit(0) = .T_Neu.Text
                 KE_EintragneuSplit(1) = .N_Neu.Text
