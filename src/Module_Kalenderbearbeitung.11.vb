@@ -119,7 +119,7 @@ Partial Module Module_Kalenderbearbeitung
                 If dbLock(a(Val(pCheck(1, m))), Convert.ToDateTime(pCheck(0, m)).ToString("dd.MM.yyyy"), -1) Then
                     For z = 1 To BelegteTermineWAZ(d, a(Val(pCheck(1, m))))
                         ' A slot is booked only when its two-digit number is absent from the slot
-                        ' string. For "0307", slots 3 and 7 go to the report instead.
+                        ' string. For "03 07 ", slots 3 and 7 go to the report instead.
                         If InStr(pCheck(2, m), z.ToString("00")) = 0 Then
                             If KalenderWAZ(d, a(Val(pCheck(1, m))), z - 1, 1) Is Nothing Then
                                 c = Nothing
