@@ -62,11 +62,17 @@ Friend NotInheritable Class TerminUi
                                          Else
                                              Application.DoEvents()
                                          End If
-                                     Loop
+                                     Loop Until vWarteschlange.IsAddingCompleted
                                  End Sub)
             vThread.SetApartmentState(ApartmentState.STA)
             vThread.IsBackground = True
             vThread.Start()
+            ' The thread ends before the test domain is unloaded: an abort that met it inside a window's
+            ' message handling went to the program's error dialog, and the unload waited for that dialog.
+            AddHandler AppDomain.CurrentDomain.DomainUnload, Sub()
+                                                                  vWarteschlange.CompleteAdding()
+                                                                  vThread.Join(10000)
+                                                              End Sub
         End SyncLock
     End Sub
 
