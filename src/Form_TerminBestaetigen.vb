@@ -319,7 +319,7 @@ Public Class Form_TerminBestaetigen
         SQLcommand = newSQLcommand()
         SQLcommand.Connection = SQLconnection
         SQLdataReader = newSQLdataReader()
-        SQLwhere = ""
+        SQLwhere = "'"
         'Verordnung lesen -----------
         SQLstring = "SELECT * FROM verordn WHERE REZ_NR = '" & parseSQLwhere(vRezeptTeile(0)) & "' LIMIT 1"
         SQLcommand.CommandText = SQLstring

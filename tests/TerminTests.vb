@@ -233,7 +233,9 @@ Friend NotInheritable Class TerminUi
             AddHandler vTimer.Tick, Sub()
                                         For Each vForm As Form In Application.OpenForms.Cast(Of Form).ToList()
                                             If vForm.GetType.Name.Contains("MessageBox") Then
-                                                Dim vText As String = vForm.Text & ": " & String.Join(" ", vForm.Controls.Cast(Of Control).Select(Function(c) c.Text))
+                                                ' Mono draws a message box's text itself and keeps it in msgbox_text.
+                                                Dim vFeld = vForm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                                Dim vText As String = vForm.Text & ": " & If(vFeld Is Nothing, "", CStr(vFeld.GetValue(vForm)) & " ") & String.Join(" ", vForm.Controls.Cast(Of Control).Select(Function(c) c.Text))
                                                 vTexte.Add(vText)
                                                 vMeldungen.Add(vText)
                                                 Console.WriteLine("Meldung: " & vText)

@@ -63,6 +63,24 @@ Public Class TerminbearbeitungTests
                 Async Function()
                     Await TerminUi.Grundzustand()
                     vMatchcode = Matchcode(1)
+                    ' A prescription number without a row: nothing to choose, OK gives the failure message.
+                    With MyProject.Forms.Form_TerminBestaetigen
+                        .Rezept = "KG9999"
+                        .Behandlungsdatum = vTage(0)
+                        .Behandlerindex = TerminUi.Spalte(1)
+                        .Patient = "Neu, Paula\9"
+                        .Sichtbarkeit = False
+                        Using vKlick As New System.Windows.Forms.Timer With {.Interval = 500}
+                            AddHandler vKlick.Tick, Sub()
+                                                        If Not .Visible Then Exit Sub
+                                                        vKlick.Stop()
+                                                        .Button_OK.PerformClick()
+                                                    End Sub
+                            vKlick.Start()
+                            Assert.Equal(DialogResult.Cancel, .ShowDialog())
+                        End Using
+                    End With
+                    Assert.Contains(TerminUi.vMeldungen, Function(m) m.Contains("kein Einzeltermin gefunden"))
                     For Each vTag As Date In vTage
                         ' as the context menu item does it, for Schmidt's KG1002 (one position)
                         With MyProject.Forms.Form_TerminBestaetigen
