@@ -698,9 +698,9 @@ Module Module_POS_Drucker
                 vZeilenwert = vZeilenwert.Replace("<!--ENDExx-->", Mid(Terminlistenfeld(5, pTerminIndex), 1, 5))
                 vZeilenwert = vZeilenwert.Replace("<!--BEHANDLERxx-->", Terminlistenfeld(6, pTerminIndex))
                 For vStammindex = 0 To 25
-                    ' Master data is HTML-encoded and gets a trailing space, in the preview and in
-                    ' the printed bytes alike.
-                    vZeilenwert = vZeilenwert.Replace("<!--STAMM" + vStammindex.ToString("00") + "xx-->", Web.HttpUtility.HtmlEncode(Terminliste.vData(vStammindex, pTerminIndex)) & " ")
+                    ' Master data is used as it stands and gets a trailing space, in the preview
+                    ' and in the printed bytes alike.
+                    vZeilenwert = vZeilenwert.Replace("<!--STAMM" + vStammindex.ToString("00") + "xx-->", Terminliste.vData(vStammindex, pTerminIndex) & " ")
                 Next
             End If
             ' Numbered placeholders such as <!--NAME03--> address a fixed appointment from any
@@ -716,7 +716,7 @@ Module Module_POS_Drucker
                 vZeilenwert = vZeilenwert.Replace("<!--ENDE" + vTerminindex2 + "-->", Mid(Terminlistenfeld(5, vTerminzeile), 1, 5))
                 vZeilenwert = vZeilenwert.Replace("<!--BEHANDLER" + vTerminindex2 + "-->", Terminlistenfeld(6, vTerminzeile))
                 For vStammindex = 0 To 25
-                    vZeilenwert = vZeilenwert.Replace("<!--STAMM" + vStammindex.ToString("00") + vTerminindex2 + "-->", Web.HttpUtility.HtmlEncode(Terminliste.vData(vStammindex, vTerminzeile)) & " ")
+                    vZeilenwert = vZeilenwert.Replace("<!--STAMM" + vStammindex.ToString("00") + vTerminindex2 + "-->", Terminliste.vData(vStammindex, vTerminzeile) & " ")
                 Next
             Next
             ' The extra line break yields an empty line after the later split. Empty lines match

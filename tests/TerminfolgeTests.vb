@@ -422,40 +422,58 @@ Public Class TerminfolgeTests
 
     <Fact>
     Public Sub Terminzettel_druckenSendetBelegAnDenBelegdrucker()
-        TerminUi.Ausfuehren(
-            Async Function()
-                        Dim vDatei As String = IO.Path.Combine(vRun, "printer-net.bin")
-                Dim vPort As String = If(Environment.GetEnvironmentVariable("WP_PRINTER_PORT"), "9100")
-                Dim vEinstellung As New Specialized.StringCollection
-                vEinstellung.AddRange({"1", "127.0.0.1", vPort, "", "", "576", "48", "64"})
-                MySettings.Default.ESCPOS = vEinstellung
-                GlobaleVariablenLesen()
-                Terminlistenfeld = New String(6, 99) {}
-                Terminlistenfeld(0, 1) = "15.12.2026" : Terminlistenfeld(1, 1) = "09:00" : Terminlistenfeld(2, 1) = "Mustermann, Max\1"
-                Terminlistenfeld(3, 1) = "KG1001" : Terminlistenfeld(4, 1) = "30" : Terminlistenfeld(5, 1) = "09:30" : Terminlistenfeld(6, 1) = Matchcode(1)
-                TerminlisteCount = 1
-                Dim vVorher As Long = New IO.FileInfo(vDatei).Length
-                Dim vZettel As Terminliste = MyProject.Forms.Terminliste
-                vZettel.Show()
-                Dim vIndex As Integer = -1
-                For i As Integer = 0 To vZettel.ComboBox_Vorlage.Items.Count - 1
-                    If CStr(vZettel.ComboBox_Vorlage.Items(i)).StartsWith("Belegdrucker") Then vIndex = i
-                Next
-                Assert.True(vIndex >= 0)
-                vZettel.ComboBox_Vorlage.SelectedIndex = vIndex
-                vZettel.Button2_Reload.PerformClick()
-                vZettel.Drucken(False)
-                Dim vEnde As Date = Now.AddSeconds(10)
-                While New IO.FileInfo(vDatei).Length = vVorher AndAlso Now < vEnde
-                    Await Task.Delay(100)
-                End While
-                Await Task.Delay(300)
-                Dim vBytes() As Byte = IO.File.ReadAllBytes(vDatei).Skip(CInt(vVorher)).ToArray()
-                Dim vText As String = Text.Encoding.GetEncoding(850).GetString(vBytes)
-                Assert.Contains("15.12.2026 09:00", vText)
-                Assert.Contains("Mustermann, Max", vText)
-                vZettel.Close()
-            End Function)
+        Patientennotiz("Knie & Hüfte")
+        Try
+            TerminUi.Ausfuehren(
+                Async Function()
+                    Dim vDatei As String = IO.Path.Combine(vRun, "printer-net.bin")
+                    Dim vPort As String = If(Environment.GetEnvironmentVariable("WP_PRINTER_PORT"), "9100")
+                    Dim vEinstellung As New Specialized.StringCollection
+                    vEinstellung.AddRange({"1", "127.0.0.1", vPort, "", "", "576", "48", "64"})
+                    MySettings.Default.ESCPOS = vEinstellung
+                    GlobaleVariablenLesen()
+                    ' The shipped slip with a line of master data (the patient's note) in each appointment.
+                    Dim vOrdner As String = IO.Path.Combine(vRun, "tp", "vorlagen", vMandant)
+                    IO.File.WriteAllText(IO.Path.Combine(vOrdner, "test_beleg.tpl"), IO.File.ReadAllText(IO.Path.Combine(vOrdner, vTerminvorlage_ESCPOS(1, 1))).Replace("[/TERMINE]", "[TEXT]1,<!--STAMM13xx-->" & vbCrLf & "[/TERMINE]"))
+                    vTerminvorlage_ESCPOS(1, 1) = "test_beleg.tpl"
+                    Terminlistenfeld = New String(6, 99) {}
+                    Terminlistenfeld(0, 1) = "15.12.2026" : Terminlistenfeld(1, 1) = "09:00" : Terminlistenfeld(2, 1) = "Mustermann, Max\1"
+                    Terminlistenfeld(3, 1) = "KG1001" : Terminlistenfeld(4, 1) = "30" : Terminlistenfeld(5, 1) = "09:30" : Terminlistenfeld(6, 1) = Matchcode(1)
+                    TerminlisteCount = 1
+                    Dim vVorher As Long = New IO.FileInfo(vDatei).Length
+                    Dim vZettel As Terminliste = MyProject.Forms.Terminliste
+                    vZettel.Show()
+                    Dim vIndex As Integer = -1
+                    For i As Integer = 0 To vZettel.ComboBox_Vorlage.Items.Count - 1
+                        If CStr(vZettel.ComboBox_Vorlage.Items(i)).StartsWith("Belegdrucker") Then vIndex = i
+                    Next
+                    Assert.True(vIndex >= 0)
+                    vZettel.ComboBox_Vorlage.SelectedIndex = vIndex
+                    vZettel.Button2_Reload.PerformClick()
+                    vZettel.Drucken(False)
+                    Dim vEnde As Date = Now.AddSeconds(10)
+                    While New IO.FileInfo(vDatei).Length = vVorher AndAlso Now < vEnde
+                        Await Task.Delay(100)
+                    End While
+                    Await Task.Delay(300)
+                    Dim vBytes() As Byte = IO.File.ReadAllBytes(vDatei).Skip(CInt(vVorher)).ToArray()
+                    Dim vText As String = Text.Encoding.GetEncoding(850).GetString(vBytes)
+                    Assert.Contains("15.12.2026 09:00", vText)
+                    Assert.Contains("Mustermann, Max", vText)
+                    Assert.Contains("Knie & Hüfte", vText)
+                    vZettel.Close()
+                End Function)
+        Finally
+            Patientennotiz("bevorzugt vormittags")
+        End Try
+    End Sub
+
+    ''' <summary>Sets pat5.pat_text of patient 1 (seeded "bevorzugt vormittags").</summary>
+    Private Shared Sub Patientennotiz(pText As String)
+        Using vConn = TerminUi.Verbindung(), vCmd As New MySqlConnector.MySqlCommand("UPDATE pat5 SET pat_text=@t WHERE id=1", vConn)
+            vCmd.Parameters.AddWithValue("@t", pText)
+            vCmd.ExecuteNonQuery()
+        End Using
     End Sub
 
     <Fact>
