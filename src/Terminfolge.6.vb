@@ -227,17 +227,17 @@ Partial Public Class Terminfolge
                     End If
                     ' Terminlistenfeld is sized 0 to 99, and rows are stored from index 1, so slot
                     ' 0 stays empty and rows from the 100th on are not recorded. This runs for
-                    ' every row on every pass, whether or not the row was booked in that pass.
+                    ' every row on every pass, whether or not the row was booked in that pass; the
+                    ' count is the highest row stored.
                     If iTempLoop < 100 Then
-                        TerminlisteCount += 1
+                        TerminlisteCount = Math.Max(TerminlisteCount, iTempLoop)
                         Terminlistenfeld(0, iTempLoop) = sRight(ListView1.Items(iTempLoop - 1).SubItems(2).Text, 10)
                         Terminlistenfeld(1, iTempLoop) = ListView1.Items(iTempLoop - 1).SubItems(3).Text
                         Terminlistenfeld(4, iTempLoop) = ListView1.Items(iTempLoop - 1).SubItems(9).Text
                         Terminlistenfeld(5, iTempLoop) = Convert.ToDateTime(ListView1.Items(iTempLoop - 1).SubItems(3).Text).AddMinutes(Val(ListView1.Items(iTempLoop - 1).SubItems(9).Text)).ToString("HH:mm")
                         Terminlistenfeld(6, iTempLoop) = ListView1.Items(iTempLoop - 1).SubItems(4).Text
-                        ' This reads the global flag from the last save, or the True set for
-                        ' existing rows, not the combined row result.
-                        If StatusSpeichern Then
+                        ' The row's own status: a booked or existing row, else the failed save is noted.
+                        If ListView1.Items(iTempLoop - 1).SubItems(5).Text = "gebucht" OrElse ListView1.Items(iTempLoop - 1).SubItems(5).Text = "bestand" Then
                             Terminlistenfeld(2, iTempLoop) = Editierpanel_T_Neu.Text
                             Terminlistenfeld(3, iTempLoop) = editierpanel_s_vorgangsstatus
                         Else
