@@ -246,6 +246,72 @@ Public Class TerminfolgeTests
     End Sub
 
     <Fact>
+    Public Sub Terminfolge_siebenBehandler_buchtInZweiDurchgaengenUndZaehltJedenTerminEinmal()
+        Dim vDienstag As Date = TerminUi.Werktag(1, 1)
+        ' Four more therapists (04-07) with therapist 01's days of that week, all seven shown.
+        TerminUi.TagZuruecksetzen(vDienstag, 1)
+        Using vConn = TerminUi.Verbindung()
+            For Each vBefehl As String In {"CREATE TEMPORARY TABLE t ENGINE=MyISAM SELECT * FROM flexkc WHERE BEHANDLER='01BEHANDLER' AND DATUM BETWEEN @von AND @von + INTERVAL 6 DAY",
+                                           "ALTER TABLE t MODIFY id INT UNSIGNED NULL", "UPDATE t SET id=NULL",
+                                           "UPDATE t SET BEHANDLER='04BEHANDLER'", "INSERT INTO flexkc SELECT * FROM t", "UPDATE t SET BEHANDLER='05BEHANDLER'", "INSERT INTO flexkc SELECT * FROM t",
+                                           "UPDATE t SET BEHANDLER='06BEHANDLER'", "INSERT INTO flexkc SELECT * FROM t", "UPDATE t SET BEHANDLER='07BEHANDLER'", "INSERT INTO flexkc SELECT * FROM t"}
+                Using vCmd As New MySqlConnector.MySqlCommand(vBefehl, vConn)
+                    vCmd.Parameters.AddWithValue("@von", TerminUi.Werktag(1, 0))
+                    vCmd.ExecuteNonQuery()
+                End Using
+            Next
+        End Using
+        Dim vGezeigt As String() = Nothing
+        Try
+            TerminUi.Ausfuehren(
+                Async Function()
+                    Await TerminUi.Grundzustand()
+                    vGezeigt = Enumerable.Range(1, 7).Select(Function(i) iniLesen("wochenplan_lokal.ini", "BEHANDLER", "Behandler" & i, False, "0")).ToArray()
+                    For i As Integer = 1 To 7
+                        iniSchreiben("wochenplan_lokal.ini", "BEHANDLER", "Behandler" & i, i.ToString)
+                    Next
+                    TerminUi.TagZuruecksetzen(vDienstag, 2)
+                    TerminUi.TagZuruecksetzen(vDienstag, 3)
+                    Await TerminUi.Grundzustand()
+                    Dim vForm As Terminfolge = Await LeeresFenster(vDienstag)
+                    vForm.Editierpanel_T_Neu.Text = "Musterfrau, Erika\2"
+                    Await Task.Delay(1500)
+                    vForm.NumericUpDown_TD.Value = 30
+                    ' The 08:00 proposal of each of the seven therapists' Tuesday.
+                    For i As Integer = 1 To 7
+                        Await TagMarkieren(vDienstag, i)
+                        vForm.Terminfolge_Vorschlagslisten_initialisieren()
+                        GetType(Terminfolge).GetMethod("DataGridView1_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+                            Invoke(vForm, {vForm.DataGridView1, New DataGridViewCellEventArgs(1, 0)})
+                    Next
+                    Assert.Equal(7, vForm.ListView1.Items.Cast(Of ListViewItem).Count(Function(x) x.SubItems(5).Text = "offen"))
+                    vForm.Button_Buchen.PerformClick()
+                    Dim vEnde As Date = Now.AddSeconds(180)
+                    While vForm.ListView1.Items.Cast(Of ListViewItem).Any(Function(x) x.SubItems(5).Text = "offen") AndAlso Now < vEnde
+                        Await Task.Delay(100)
+                    End While
+                    Await Task.Delay(2500)
+                    Assert.DoesNotContain(vForm.ListView1.Items.Cast(Of ListViewItem), Function(x) x.SubItems(5).Text = "offen" OrElse x.SubItems(5).Text = "FEHLER")
+                    ' The slip list holds each row once, none marked as failed.
+                    Assert.Equal(vForm.ListView1.Items.Count, TerminlisteCount)
+                    Assert.All(Enumerable.Range(1, TerminlisteCount), Sub(i) Assert.Equal("Musterfrau, Erika\2", Terminlistenfeld(2, i)))
+                    vForm.ButtonListeLoeschen.PerformClick()
+                    vForm.Close()
+                End Function)
+        Finally
+            Using vConn = TerminUi.Verbindung(), vCmd As New MySqlConnector.MySqlCommand("DELETE FROM flexkc WHERE BEHANDLER IN ('04BEHANDLER', '05BEHANDLER', '06BEHANDLER', '07BEHANDLER')", vConn)
+                vCmd.ExecuteNonQuery()
+            End Using
+            For i As Integer = 1 To If(vGezeigt Is Nothing, 0, 7)
+                iniSchreiben("wochenplan_lokal.ini", "BEHANDLER", "Behandler" & i, vGezeigt(i - 1))
+            Next
+            For i As Integer = 1 To 3
+                TerminUi.TagZuruecksetzen(vDienstag, i)
+            Next
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Terminfolge_ohneFahrtHaken_keineFahrzeitInVorschlagUndVormerkung()
         TerminUi.Ausfuehren(
             Async Function()
