@@ -277,27 +277,36 @@ Public Class TerminfolgeTests
                     vForm.Editierpanel_T_Neu.Text = "Musterfrau, Erika\2"
                     Await Task.Delay(1500)
                     vForm.NumericUpDown_TD.Value = 30
-                    ' The 08:00 proposal of each of the seven therapists' Tuesday.
-                    For i As Integer = 1 To 7
-                        Await TagMarkieren(vDienstag, i)
-                        vForm.Terminfolge_Vorschlagslisten_initialisieren()
-                        GetType(Terminfolge).GetMethod("DataGridView1_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
-                            Invoke(vForm, {vForm.DataGridView1, New DataGridViewCellEventArgs(1, 0)})
+                    ' First without a prescription, then for a group that no longer exists, whose booking fails.
+                    For Each vRezept As String In {"", "999" & vTerminstatusString(2)}
+                        vForm.Editierpanel_N_Neu.Text = vRezept
+                        ' A changed prescription reloads the patient's appointments behind a progress window.
+                        Await Task.Delay(1500)
+                        ' The first proposal of each of the seven therapists' Tuesday.
+                        For i As Integer = 1 To 7
+                            Await TagMarkieren(vDienstag, i)
+                            vForm.Terminfolge_Vorschlagslisten_initialisieren()
+                            GetType(Terminfolge).GetMethod("DataGridView1_CellClick", BindingFlags.NonPublic Or BindingFlags.Instance).
+                                Invoke(vForm, {vForm.DataGridView1, New DataGridViewCellEventArgs(1, 0)})
+                        Next
+                        Dim vZeiten As List(Of String) = vForm.ListView1.Items.Cast(Of ListViewItem).Where(Function(x) x.SubItems(5).Text = "offen").Select(Function(x) x.SubItems(3).Text).ToList()
+                        Assert.Equal(7, vZeiten.Count)
+                        vForm.Button_Buchen.PerformClick()
+                        Dim vEnde As Date = Now.AddSeconds(100)
+                        While vForm.UseWaitCursor AndAlso Now < vEnde
+                            Await Task.Delay(100)
+                        End While
+                        Await Task.Delay(2500)
+                        ' The slip list holds each row once, with the patient for a booked row.
+                        Assert.Equal(vForm.ListView1.Items.Count, TerminlisteCount)
+                        Dim vEintraege As String() = Enumerable.Range(1, TerminlisteCount).Where(Function(i) Terminlistenfeld(0, i) = vDienstag.ToString("dd.MM.yyyy") AndAlso vZeiten.Contains(Terminlistenfeld(1, i))).Select(Function(i) Terminlistenfeld(2, i)).ToArray()
+                        Assert.Equal(Enumerable.Repeat(If(vRezept = "", "Musterfrau, Erika\2", "FEHLER / Belegt"), 7), vEintraege)
+                        vForm.ButtonListeLoeschen.PerformClick()
                     Next
-                    Assert.Equal(7, vForm.ListView1.Items.Cast(Of ListViewItem).Count(Function(x) x.SubItems(5).Text = "offen"))
-                    vForm.Button_Buchen.PerformClick()
-                    Dim vEnde As Date = Now.AddSeconds(180)
-                    While vForm.ListView1.Items.Cast(Of ListViewItem).Any(Function(x) x.SubItems(5).Text = "offen") AndAlso Now < vEnde
-                        Await Task.Delay(100)
-                    End While
-                    Await Task.Delay(2500)
-                    Assert.DoesNotContain(vForm.ListView1.Items.Cast(Of ListViewItem), Function(x) x.SubItems(5).Text = "offen" OrElse x.SubItems(5).Text = "FEHLER")
-                    ' The slip list holds each row once, none marked as failed.
-                    Assert.Equal(vForm.ListView1.Items.Count, TerminlisteCount)
-                    Assert.All(Enumerable.Range(1, TerminlisteCount), Sub(i) Assert.Equal("Musterfrau, Erika\2", Terminlistenfeld(2, i)))
-                    vForm.ButtonListeLoeschen.PerformClick()
+                    Assert.Contains(TerminUi.vMeldungen, Function(m) m.Contains("Gruppenbuchung"))
+                    vForm.Editierpanel_N_Neu.Text = ""
                     vForm.Close()
-                End Function)
+                End Function, 240000)
         Finally
             Using vConn = TerminUi.Verbindung(), vCmd As New MySqlConnector.MySqlCommand("DELETE FROM flexkc WHERE BEHANDLER IN ('04BEHANDLER', '05BEHANDLER', '06BEHANDLER', '07BEHANDLER')", vConn)
                 vCmd.ExecuteNonQuery()
